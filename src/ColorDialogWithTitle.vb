@@ -1,0 +1,52 @@
+Imports System.Windows.Forms
+
+Public Class ColorDialogWithTitle
+    Inherits ColorDialog
+
+    ' Use WM_INITDIALOG for better compatibility with ComDlg32
+    Private Const WM_INITDIALOG As Integer = &H110
+
+    ' P/Invoke for SetWindowText
+    Private Declare Auto Function SetWindowText Lib "user32" (ByVal hWnd As IntPtr, ByVal lpstring As String) As Boolean
+
+    Public Sub New()
+        AllowFullOpen = True
+        FullOpen = True
+        AnyColor = True
+    End Sub
+
+    Private _title As String = String.Empty
+
+    ''' <summary>
+    ''' Set the window title of the ColorDialog, can be different from the parent window title.
+    ''' </summary>
+    Public Property Title As String
+        Get
+            Return _title
+        End Get
+        Set
+            ' A new title resets _titleSet, so the next dialog shown applies it.
+            If value IsNot String.Empty AndAlso value <> _title Then
+                _title = value
+                _titleSet = False
+            End If
+        End Set
+    End Property
+
+    Private _titleSet As Boolean = False
+
+    ''' <summary>
+    ''' Uses ComDlg32 callback to set the title
+    ''' </summary>
+    Protected Overrides Function HookProc(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wparam As IntPtr, ByVal lparam As IntPtr) As IntPtr
+        ' WM_INITDIALOG arrives once per ShowDialog. Because _titleSet stays True, a second show
+        ' keeps the default caption unless Title was changed in between.
+        If msg = WM_INITDIALOG AndAlso Not _titleSet Then
+            SetWindowText(hWnd, _title)
+            _titleSet = True
+        End If
+
+        ' The base hook must still run so ColorDialog can handle its own messages.
+        Return MyBase.HookProc(hWnd, msg, wparam, lparam)
+    End Function
+End Class

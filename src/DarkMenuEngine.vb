@@ -1,0 +1,56 @@
+Public Module DarkMenuEngine
+    Private _renderer As ToolStripProfessionalRenderer
+    Private _isDark As Boolean
+    ''' <summary>
+    ''' Sets the process-wide ToolStripManager renderer, so every strip in professional mode uses
+    ''' it, not only this menu.
+    ''' </summary>
+    Public Sub Apply(menu As MenuStrip, isDark As Boolean)
+        _isDark = isDark
+        _renderer = New DarkRenderer(isDark)
+
+        ToolStripManager.Renderer = _renderer
+        ToolStripManager.RenderMode = ToolStripManagerRenderMode.Professional
+
+        Attach(menu)
+
+        ' Covers top-level items added later; items nested under them afterwards are not attached.
+        AddHandler menu.ItemAdded, AddressOf OnItemAdded
+    End Sub
+
+    Private Sub OnItemAdded(sender As Object, e As ToolStripItemEventArgs)
+        Dim item = TryCast(e.Item, ToolStripMenuItem)
+        If item IsNot Nothing Then AttachItem(item)
+    End Sub
+
+    Private Sub Attach(menu As MenuStrip)
+        For Each item As ToolStripItem In menu.Items
+            Dim menuItem = TryCast(item, ToolStripMenuItem)
+            If menuItem IsNot Nothing Then AttachItem(menuItem)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Recurses only through ToolStripMenuItem children, so separators and other item types are
+    ''' skipped.
+    ''' </summary>
+    Private Sub AttachItem(item As ToolStripMenuItem)
+        item.DropDown.Renderer = _renderer
+        item.DropDown.RenderMode = ToolStripRenderMode.Professional
+        AddHandler item.DropDownOpening, AddressOf OnDropDownOpening
+
+        For Each [sub] As ToolStripItem In item.DropDownItems
+            Dim submenuItem = TryCast([sub], ToolStripMenuItem)
+            If submenuItem IsNot Nothing Then AttachItem(submenuItem)
+        Next
+    End Sub
+
+    Private Sub OnDropDownOpening(sender As Object, e As EventArgs)
+        Dim dropdown = TryCast(sender, ToolStripDropDownMenu)
+        If dropdown IsNot Nothing Then
+            dropdown.Renderer = _renderer
+            dropdown.RenderMode = ToolStripRenderMode.Professional
+        End If
+    End Sub
+
+End Module

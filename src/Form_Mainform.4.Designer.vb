@@ -1,0 +1,4 @@
+Partial Class Form_Mainform
+    Inherits System.Windows.Forms.Form
+
+End Class
