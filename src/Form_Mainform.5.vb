@@ -192,7 +192,7 @@ Partial Public Class Form_Mainform
   End Sub
 
   Private Sub Update_Timer_Panels()
-    If Me.WallpaperImagesList.Count = 0 Then
+    If WallpaperImagesList.Count = 0 Then
       ' With no images, the timer type is forced to 0 in memory only; it is not saved here. The
       ' app timer is stopped so it cannot fire with an empty list.
       App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 0
@@ -270,7 +270,7 @@ Partial Public Class Form_Mainform
     If Me.Lab_Integrate_Background_Image IsNot Nothing Then
       ' SelectedIndex is zero-based and is shown one-based. For example, index 2 of 5 images shows
       ' 3 and 5. With nothing selected, index -1 shows 0.
-      Me.Lab_Integrate_Background_Image.Text = String.Format(My.Resources.Resources.Lab_Select_Background_Image, CStr(Me.Cob_Wallpaper_List_Preview.SelectedIndex + 1), CStr(Me.WallpaperImagesList.Count))
+      Me.Lab_Integrate_Background_Image.Text = String.Format(My.Resources.Resources.Lab_Select_Background_Image, CStr(Me.Cob_Wallpaper_List_Preview.SelectedIndex + 1), CStr(WallpaperImagesList.Count))
       Me.Lab_Integrate_Background_Image.Refresh()
       Me.Lab_Integrate_Background_Image.Invalidate()
     End If

@@ -401,7 +401,7 @@ Partial Public Class Form_Mainform
             t = " (" & My.Resources.Resources.Administrator & ")"
         End If
         ' Must run before its values are read for the About text.
-        Call DllCheck.ba(False)
+        Call DllCheck.LizenzPruefen(False)
         Dim s As String = """" & NativeMethods.Program_Title & """" & t & " - Version: " & NativeMethods.Executable_Version & vbCrLf & vbCrLf &
                     DllCheck.lTrenner & vbCrLf & DllCheck.lTitel & vbCrLf & vbCrLf &
                     DllCheck.lName & " - (" & DllCheck.lMail & ")" & vbCrLf & DllCheck.lTrenner & vbCrLf & vbCrLf &

@@ -206,6 +206,7 @@ Module DllCheck
     Public lMail As String = My.Resources.Main_Version_Shareware1 '    '' E-Mail eines Lizenzinhabers aus Lizenzdatei
     Public lVersion As Integer = -1 ' Versions-Nummer aus Lizenzdatei, -1 Kennung für KEINE LIZENZ vorhanden
     Public sVersion As Integer = -1 ' Versions-Nummer aus Lizenzdatei, -1 Kennung für KEINE LIZENZ vorhanden.
+    Public Beende_Bild_Operation As Boolean = False
     ' ANMERKUNG: in Shareware Version ist  lVersion immer -1 bzw. kein Zugriff Formverlagerung möglich.
     Public lDatei As String = Path.Combine(Executable_Dir, Executable_FileName_WithoutExtension & ".lic") ' hier ist der Dateiname der Lizenzdatei zu setzen!
 

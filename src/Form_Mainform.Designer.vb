@@ -3,7 +3,6 @@ Partial Class Form_Mainform
     Inherits System.Windows.Forms.Form
 
     Private last_Mainform_Size As Size
-    Private PreviewGeladen As Boolean
     Private components As System.ComponentModel.IContainer
     Friend WithEvents Icn_Mondbild_InfoBereichSymbol As NotifyIcon
     Friend WithEvents AppMenu As MenuStrip

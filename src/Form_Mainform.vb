@@ -21,7 +21,6 @@ Partial Public Class Form_Mainform
     ''' </summary>
     Dim ExitLog_Flag As Boolean = True
     Private _LockUpDate As Boolean = False
-    Public PreviewGeladen = False
     Private systray_clickTimer As New Timer()
     Private systray_clickPending As Boolean = False
     ''' <summary>
@@ -245,6 +244,40 @@ Partial Public Class Form_Mainform
             NativeMethods.AktualisiereTooltip(Txb_Common_Working_Folder, My.Resources.ToolTip_Txb_Common_Working_Folder)
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' The screen's DPI, as Control.DeviceDpi gives it on Windows; Mono's Windows Forms lacks it.
+    ''' </summary>
+    Public Shadows ReadOnly Property DeviceDpi As Integer
+        Get
+            Return CInt(DPICalculator.GetDPI() * 96)
+        End Get
+    End Property
+
+    Private Sub Trace_Txb_Default_Moon_Image_TextChanged(sender As Object, e As EventArgs)
+        NativeMethods.AktualisiereTooltip(Txb_Default_Moon_Image, My.Resources.ToolTip_Txb_Default_Moon_Image)
+    End Sub
+    Private Sub Trace_Txb_Default_Moon_Image_Resize(sender As Object, e As EventArgs)
+        NativeMethods.AktualisiereTooltip(Txb_Default_Moon_Image, My.Resources.ToolTip_Txb_Default_Moon_Image)
+    End Sub
+    Private Sub Trace_Cob_Wallpaper_List_Preview_TextChanged(sender As Object, e As EventArgs)
+        NativeMethods.AktualisiereTooltip(Cob_Wallpaper_List_Preview, My.Resources.ToolTip_Cob_Wallpaper_List_Preview)
+    End Sub
+    Private Sub Trace_Cob_Wallpaper_List_Preview_Resize(sender As Object, e As EventArgs)
+        NativeMethods.AktualisiereTooltip(Cob_Wallpaper_List_Preview, My.Resources.ToolTip_Cob_Wallpaper_List_Preview)
+    End Sub
+    Private Sub Trace_Txb_Current_Wallpaper_Folder_TextChanged(sender As Object, e As EventArgs)
+        NativeMethods.AktualisiereTooltip(Txb_Current_Wallpaper_Folder, My.Resources.ToolTip_Txb_Current_Wallpaper_Folder)
+    End Sub
+    Private Sub Trace_Txb_Current_Wallpaper_Folder_Resize(sender As Object, e As EventArgs)
+        NativeMethods.AktualisiereTooltip(Txb_Current_Wallpaper_Folder, My.Resources.ToolTip_Txb_Current_Wallpaper_Folder)
+    End Sub
+    Private Sub Trace_Txb_Common_Working_Folder_TextChanged(sender As Object, e As EventArgs)
+        NativeMethods.AktualisiereTooltip(Txb_Common_Working_Folder, My.Resources.ToolTip_Txb_Common_Working_Folder)
+    End Sub
+    Private Sub Trace_Txb_Common_Working_Folder_Resize(sender As Object, e As EventArgs)
+        NativeMethods.AktualisiereTooltip(Txb_Common_Working_Folder, My.Resources.ToolTip_Txb_Common_Working_Folder)
     End Sub
 
     Private Sub Form_Mainform_ResizeBegin(sender As Object, e As EventArgs) Handles Me.ResizeBegin

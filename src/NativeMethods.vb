@@ -38,6 +38,57 @@ Module NativeMethods
     Public Const WM_HOTKEY As Integer = &H312
     Public Const WM_SETTINGCHANGE As Integer = &H1A
     Public Const WM_COPYDATA As Integer = &H4A
+    Public Enum HOTKEYMESSAGE
+        WM_HOTKEY_MSG_ID = &H312
+    End Enum
+    Public Enum HOTKEY_MESSAGE_HOTKEY_ID
+        PreviousWallpaper = 0
+        NextWallpaper = 1
+        RandomWallpaper = 2
+        DefaultWallpaper = 3
+    End Enum
+    Public Enum TimerType
+        AppTimer = 1
+        TaskTimer = 2
+    End Enum
+    Public Enum AutoStartMode
+        AllUsers = 1
+        CurrentUser = 2
+    End Enum
+    Public Enum TaskType
+        PreviousWallpaper = 0
+        NextWallpaper = 1
+        RandomWallpaper = 2
+        DefaultWallpaper = 3
+    End Enum
+    Public Enum DarkMode
+        Bright = 1
+        Dark = 2
+    End Enum
+    Public Enum Form_Mainform_Tbc_Auswahl_Enum
+        DirectoryTabPage = 1
+        LogTabPage = 2
+    End Enum
+    ''' <summary>
+    ''' Values are this form's control numbers (Get_Control_Number_From_Name).
+    ''' </summary>
+    Public Enum Fast_Setting_Control
+        Hsc_Preview_Moon_Diameter_Adjustment = 3
+        Hsc_Preview_Moon_AI_Refimg_Min_Size_Percent = 4
+        Hsc_Preview_Moon_AI_Refimg_Max_Size_Percent = 5
+        Hsc_Preview_Moon_Edged_Image_Scale = 6
+        Hsc_Preview_Moon_Emboss_Strength = 7
+        Hsc_Preview_Moon_Location_X = 8
+        Hsc_Preview_Moon_Location_Y = 9
+        Hsc_Preview_Moon_Size_Adjust_Width = 10
+        Hsc_Preview_Moon_Size_Adjust_Height = 11
+        Hsc_Preview_Moon_Rotation_Angle = 12
+        ChB_Preview_Moon_AI_Refimg_Only_On_Current_Moon_Phase_Changed = 13
+        ChB_Preview_Stars_AI_Refimg_Only_At_Night_Changed = 14
+        Hsc_Preview_Default_Moon_Image_Index = 15
+        Hsc_Preview_Moon_AI_Refimg_Max_Threads_To_Use_Chance = 16
+        Hsc_Preview_Moon_AI_Refimg_Max_Threads_To_Use_Reduce = 17
+    End Enum
     Public Config_FileWatcher As FileSystemWatcher
     Public Wallpaper_Archieve_FileWatcher As FileSystemWatcher
     Private _Wallpaper_Folder_lastChangedFile As String = ""

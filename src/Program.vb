@@ -7,7 +7,7 @@ Module Program
     Sub Main()
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
-        Application.Run(New Form_Mainform())
+        Application.Run(Form_Mainform)
     End Sub
 
 End Module

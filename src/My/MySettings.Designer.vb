@@ -12,6 +12,7 @@ Namespace My
         Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings()), MySettings)
 
 #Region "My.Settings Auto-Save Functionality"
+#If _MyType = "WindowsForms" Then
         Private Shared addedHandler As Boolean
 
         Private Shared addedHandlerLockObject As New Object
@@ -22,10 +23,12 @@ Namespace My
                 My.Settings.Save()
             End If
         End Sub
+#End If
 #End Region
 
         Public Shared ReadOnly Property [Default]() As MySettings
             Get
+#If _MyType = "WindowsForms" Then
                 If Not addedHandler Then
                     SyncLock addedHandlerLockObject
                         If Not addedHandler Then
@@ -34,8 +37,25 @@ Namespace My
                         End If
                     End SyncLock
                 End If
+#End If
                 Return defaultInstance
             End Get
         End Property
     End Class
+End Namespace
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()> _
+    Friend Module MySettingsProperty
+
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
+        Friend ReadOnly Property Settings() As Global.Real_Moon_Phases_Wallpapers.My.MySettings
+            Get
+                Return Global.Real_Moon_Phases_Wallpapers.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace

@@ -1706,6 +1706,13 @@ Namespace My.Resources
             End Get
         End Property
         
+        Friend ReadOnly Property Logo_WeldeRio_Rund() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Logo_WeldeRio_Rund", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
         Friend ReadOnly Property Main_DriveType0() As String
             Get
                 Return ResourceManager.GetString("Main_DriveType0", resourceCulture)

@@ -1,0 +1,14 @@
+#!/usr/bin/env bash
+# Builds the program, prepares the stand-ins (stubs/) and starts it with Mono, under Xvfb when
+# there is no display. Arguments are handed to the program (e.g. /task).
+set -e
+cd "$(dirname "$0")"
+dotnet build src/RealMoonPhasesWallpapers.vbproj -nologo -v q
+mkdir -p ~/.mono/registry/CurrentUser
+cp -rn stubs/registry/software ~/.mono/registry/CurrentUser/
+export MONO_IOMAP=all
+exe="src/bin/Debug/Real Moon Phases Wallpapers.exe"
+if [ -z "$DISPLAY" ]; then
+    exec xvfb-run -a -s "-screen 0 1600x1000x24" mono "$exe" "$@"
+fi
+exec mono "$exe" "$@"
