@@ -1,9 +1,11 @@
 #!/usr/bin/env bash
-# Builds the program, prepares the stand-ins (stubs/) and starts it with Mono, under Xvfb when
-# there is no display. Arguments are handed to the program (e.g. /task).
+# Builds the program, prepares the stand-ins (stubs/): registry seed and placeholder moon images,
+# and starts it with Mono, under Xvfb when there is no display. Arguments are handed to the program (e.g. /task).
 set -e
 cd "$(dirname "$0")"
 dotnet build src/RealMoonPhasesWallpapers.vbproj -nologo -v q
+dotnet build stubs/MoonImages -nologo -v q
+mono stubs/MoonImages/bin/Debug/net48/MoonImages.exe
 mkdir -p ~/.mono/registry/CurrentUser
 cp -rn stubs/registry/software ~/.mono/registry/CurrentUser/
 export MONO_IOMAP=all

@@ -2,8 +2,24 @@ Imports System.Drawing
 Imports System.IO
 Imports Real_Moon_Phases_Wallpapers
 Imports Xunit
+Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
 
 Public Class MoonRulesTests
+
+    <Theory>
+    <InlineData(0.0, "Moon_01", "Moon_01")>
+    <InlineData(-2.0, "Moon_01", "Moon_01")>
+    <InlineData(30.0, "Moon_02", "Moon_14")>
+    <InlineData(90.0, "Moon_04", "Moon_14")>
+    <InlineData(180.0, "Moon_07", "Moon_07")>
+    <InlineData(270.0, "Moon_10", "Moon_13")>
+    <InlineData(300.0, "Moon_11", "Moon_13")>
+    <InlineData(315.0, "Moon_12", "Moon_13")>
+    <InlineData(720.0, "Moon_01", "Moon_01")>
+    Public Sub PhaseNames_FollowTheAngleBands(angle As Double, name As String, shortName As String)
+        Assert.Equal(Res.ResourceManager.GetString(name, Res.Culture), MoonInfo.GetMoonPhaseName(angle))
+        Assert.Equal(Res.ResourceManager.GetString(shortName, Res.Culture), MoonInfo.GetMoonPhaseNameShort(angle))
+    End Sub
 
     <Theory>
     <InlineData(0.0, 0.0)>
