@@ -7,6 +7,8 @@ Partial Public Class Form_Mainform
     Inherits Form
 
     Private Async Sub Form_Mainform_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Mono raises Shown even for a form closed in Load (the /task start), Windows does not.
+        If IsDisposed Then Exit Sub
         DarkRenderer.CheckDarkWindowsMode(True, False) ' This line activates Darkmode. In this stage because we have a TabControl Menu and that would other way not drawn with darkmode.
         Set_Settings_GUI_Language(False) ' Set GuiLanguage
         Check_Exists_Folders_And_File_Names()

@@ -1,0 +1,88 @@
+Imports System.IO
+Imports System.Threading
+
+''' <summary>
+''' Runs the built program with Mono as a user starts it, in a home folder of its own (settings,
+''' log, archive and documents live there), with the registry seed and the placeholder moon images.
+''' </summary>
+Public Class ProgramRun
+
+    Public ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "rmpw_home_" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly AppData As String = Path.Combine(Home, ".config", "WeldeRio", "Real Moon Phases Wallpapers")
+    Public ReadOnly Archive As String = Path.Combine(Home, "Real Moon Phases Wallpapers", "Wallpaper Images Archive")
+    Public ReadOnly Desktop As String = Path.Combine(Home, "desktop")
+
+    Public Sub New()
+        Dim seed = Path.Combine(RepoRoot(), "stubs", "registry")
+        For Each f In Directory.GetFiles(seed, "values.xml", SearchOption.AllDirectories)
+            Dim target = Path.Combine(Home, ".mono", "registry", "CurrentUser", f.Substring(seed.Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            File.Copy(f, target)
+        Next
+        MoonImages.MoonImages.Make(MoonImages.MoonImages.DefaultFolder())
+    End Sub
+
+    Public ReadOnly Property LogText As String
+        Get
+            Dim logFile = Path.Combine(AppData, "Real Moon Phases Wallpapers.log")
+            Return If(File.Exists(logFile), File.ReadAllText(logFile), "")
+        End Get
+    End Property
+
+    Public ReadOnly Property DesktopWallpaper As String
+        Get
+            Dim stored = Path.Combine(Desktop, "wallpaper")
+            Return If(File.Exists(stored), File.ReadAllText(stored), "")
+        End Get
+    End Property
+
+    Public Function Start(Optional arguments As String = "") As Process
+        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Real Moon Phases Wallpapers.exe")
+        Dim info As New ProcessStartInfo("mono", $"""{exe}"" {arguments}") With {.UseShellExecute = False}
+        info.EnvironmentVariables("HOME") = Home
+        info.EnvironmentVariables.Remove("XDG_CONFIG_HOME")
+        info.EnvironmentVariables("USER32_STANDIN_DIR") = Desktop
+        info.EnvironmentVariables("TASKSCHEDULER_STANDIN_DIR") = Path.Combine(Home, "tasks")
+        info.EnvironmentVariables("MONO_IOMAP") = "all"
+        Return Process.Start(info)
+    End Function
+
+    ''' <summary>
+    ''' Presses a key in the window whose title is given, once it shows (xdotool, as a user would).
+    ''' </summary>
+    Public Shared Function PressKeyIn(title As String, key As String, Optional seconds As Integer = 60) As Boolean
+        Return RunTool("xdotool", $"search --sync --onlyvisible --name ""^{title}$"" key {key}", seconds)
+    End Function
+
+    Public Shared Function WindowShows(title As String, Optional seconds As Integer = 60) As Boolean
+        Return RunTool("xdotool", $"search --sync --onlyvisible --name ""^{title}$""", seconds)
+    End Function
+
+    Private Shared Function RunTool(tool As String, arguments As String, seconds As Integer) As Boolean
+        Using p = Process.Start(New ProcessStartInfo(tool, arguments) With {.UseShellExecute = False})
+            If Not p.WaitForExit(seconds * 1000) Then
+                p.Kill()
+                Return False
+            End If
+            Return p.ExitCode = 0
+        End Using
+    End Function
+
+    Public Shared Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 60) As Boolean
+        Dim limit = DateTime.Now.AddSeconds(seconds)
+        While DateTime.Now < limit
+            If condition() Then Return True
+            Thread.Sleep(200)
+        End While
+        Return condition()
+    End Function
+
+    Public Shared Function RepoRoot() As String
+        Dim dir = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not Directory.Exists(Path.Combine(dir.FullName, "stubs"))
+            dir = dir.Parent
+        End While
+        Return dir.FullName
+    End Function
+
+End Class

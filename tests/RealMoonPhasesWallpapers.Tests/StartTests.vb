@@ -1,0 +1,67 @@
+Imports System.Drawing
+Imports System.Globalization
+Imports System.IO
+Imports Xunit
+Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
+
+Public Class StartTests
+
+    Private Shared Function German(name As String) As String
+        Return Res.ResourceManager.GetString(name, New CultureInfo("de"))
+    End Function
+
+    <Fact>
+    Public Sub FirstStart_ShowsWindow_WritesSettings_AndSendsASecondStartBack()
+        Dim run As New ProgramRun()
+        Using app = run.Start()
+            Try
+                ' No settings yet: the program says it uses the defaults.
+                Assert.True(ProgramRun.PressKeyIn(".*Information$", "Return"))
+                Assert.True(ProgramRun.WindowShows("Real Moon Phases Wallpapers - V1\.0\.0"))
+                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(German("Log_File_App") & ": ")))
+                Assert.True(File.Exists(Path.Combine(run.AppData, "settings.json")))
+                Assert.True(Directory.Exists(Path.Combine(run.AppData, "Temp")))
+                Assert.True(Directory.Exists(run.Archive))
+
+                Using second = run.Start()
+                    Assert.True(ProgramRun.PressKeyIn(".*Information$", "Return"))
+                    Assert.True(second.WaitForExit(60000))
+                End Using
+                Assert.Contains(German("Log_File_App_Restored"), run.LogText)
+                Assert.False(app.HasExited)
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TaskStart_RendersSetsAndLogsTheWallpaper_ThenCloses()
+        Dim run As New ProgramRun()
+        Directory.CreateDirectory(run.Archive)
+        Directory.CreateDirectory(run.AppData)
+        For Each name In {"Night", "Sea"}
+            Using bmp As New Bitmap(640, 400)
+                bmp.Save(Path.Combine(run.Archive, name & ".png"), Imaging.ImageFormat.Png)
+            End Using
+        Next
+        ' The folders as the first start sets them; the scheduled task with the job "next archive image".
+        File.WriteAllText(Path.Combine(run.AppData, "settings.json"), Newtonsoft.Json.JsonConvert.SerializeObject(New With {
+            .Common_Working_Folder = Path.GetDirectoryName(run.Archive),
+            .Common_Wallpaper_Images_Archive = run.Archive,
+            .Timer_Use_Timer_Type = 2,
+            .Timer_Use_Task_Timer_Job = 2}))
+
+        Using task = run.Start("/task")
+            Assert.True(task.WaitForExit(120000))
+        End Using
+
+        Dim wallpaper = run.DesktopWallpaper
+        Assert.Equal(Path.Combine(run.AppData, "Temp"), Path.GetDirectoryName(wallpaper))
+        Assert.Matches("^(Night|Sea)\+Moon_\d{3}.*\.bmp$", Path.GetFileName(wallpaper))
+        Assert.True(File.Exists(wallpaper))
+        Assert.Contains(German("Log_File_Task") & ": " & German("Log_File_App_Started_By_Task"), run.LogText)
+        Assert.Contains(German("Log_File_Task") & ": " & German("Log_File_App_Closed"), run.LogText)
+    End Sub
+
+End Class
