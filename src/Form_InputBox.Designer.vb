@@ -66,8 +66,8 @@ Partial Class Form_InputBox
         'Form_InputBox
         '
         Me.AcceptButton = Me.Btn_Form_InputBox_OK
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(9.0!, 20.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.CancelButton = Me.Btn_Form_InputBox_Cancel
         Me.ClientSize = New System.Drawing.Size(574, 174)
         Me.Controls.Add(Me.Lbl_Form_InputBox_Ausgabe)

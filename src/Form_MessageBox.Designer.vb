@@ -177,8 +177,8 @@ Partial Class Form_MessageBox
         'Form_MessageBox
         '
         Me.AcceptButton = Me.Btn_Form_MessageBox_3
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(9.0!, 20.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.CancelButton = Me.Btn_Form_MessageBox_3
         Me.ClientSize = New System.Drawing.Size(574, 174)
         Me.ControlBox = False

@@ -15,7 +15,8 @@
  *
  *   SystemParametersInfo (+A/W)  SPI_SETDESKWALLPAPER (0x14) stores the path in a file and
  *                                SPI_GETDESKWALLPAPER (0x73) copies it back into the buffer of
- *                                uParam bytes ("" when none), so the running program and a second
+ *                                uParam bytes (Windows' own default wallpaper until one is set),
+ *                                so the running program and a second
  *                                process see the same "desktop". The file is
  *                                $USER32_STANDIN_DIR/wallpaper, else
  *                                $HOME/.config/user32-standin/wallpaper. Other actions fail (0).
@@ -150,7 +151,10 @@ static size_t utf8_prefix(const char *s, size_t len, size_t max)
     return n;
 }
 
-/* Copies the stored path into buf (size bytes, NUL included); "" when none is stored. */
+/* Windows' own wallpaper, which a desktop shows until another is set. */
+#define DEFAULT_WALLPAPER "C:\\Windows\\Web\\Wallpaper\\Windows\\img0.jpg"
+
+/* Copies the stored path into buf (size bytes, NUL included); the default when none is stored. */
 static BOOL get_wallpaper(char *buf, UINT size)
 {
     char *file;
@@ -166,8 +170,10 @@ static BOOL get_wallpaper(char *buf, UINT size)
         return 0;
     f = fopen(file, "rb");
     free(file);
-    if (!f)
-        return 1; /* nothing stored yet: no wallpaper */
+    if (!f) {
+        strncat(buf, DEFAULT_WALLPAPER, (size_t)size - 1);
+        return 1;
+    }
     for (;;) {
         size_t n;
         if (len == cap) {

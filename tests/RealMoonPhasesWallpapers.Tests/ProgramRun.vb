@@ -51,7 +51,7 @@ Public Class ProgramRun
     ''' Presses a key in the window whose title is given, once it shows (xdotool, as a user would).
     ''' </summary>
     Public Shared Function PressKeyIn(title As String, key As String, Optional seconds As Integer = 60) As Boolean
-        Return RunTool("xdotool", $"search --sync --onlyvisible --name ""^{title}$"" key {key}", seconds)
+        Return WindowShows(title, seconds) AndAlso RunTool("xdotool", "key " & key, seconds)
     End Function
 
     Public Shared Function WindowShows(title As String, Optional seconds As Integer = 60) As Boolean

@@ -28,7 +28,8 @@ Public Class StartTests
                     Assert.True(second.WaitForExit(60000))
                 End Using
                 Assert.Contains(German("Log_File_App_Restored"), run.LogText)
-                Assert.False(app.HasExited)
+                ' The first one runs on through its every-second checks.
+                Assert.False(app.WaitForExit(3000))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
