@@ -13,13 +13,20 @@ Public Class ProgramRun
     Public ReadOnly Desktop As String = Path.Combine(Home, "desktop")
 
     Public Sub New()
+        SeedRegistry(Home)
+        MoonImages.MoonImages.Make(MoonImages.MoonImages.DefaultFolder())
+    End Sub
+
+    ''' <summary>
+    ''' Copies stubs/registry into Mono's registry of the given home folder, as start.sh does.
+    ''' </summary>
+    Public Shared Sub SeedRegistry(homeFolder As String)
         Dim seed = Path.Combine(RepoRoot(), "stubs", "registry")
         For Each f In Directory.GetFiles(seed, "values.xml", SearchOption.AllDirectories)
-            Dim target = Path.Combine(Home, ".mono", "registry", "CurrentUser", f.Substring(seed.Length + 1))
+            Dim target = Path.Combine(homeFolder, ".mono", "registry", "CurrentUser", f.Substring(seed.Length + 1))
             Directory.CreateDirectory(Path.GetDirectoryName(target))
-            File.Copy(f, target)
+            File.Copy(f, target, True)
         Next
-        MoonImages.MoonImages.Make(MoonImages.MoonImages.DefaultFolder())
     End Sub
 
     Public ReadOnly Property LogText As String
