@@ -227,6 +227,7 @@ Partial Public Class Form_Mainform
         Chb_Settings_Also_Create_Default_Moon_Image.Checked = Mnu_Settings_Also_Create_Default_Moon_Image.Checked
         App_Json_Config_Manager.Current.Settings_Also_Create_Default_Moon_Image =
         Mnu_Settings_Also_Create_Default_Moon_Image.Checked
+        App_Json_Config_Manager.Save("Mnu_Program_Also_Create_Default_Moon_Image_Click")
         ' Refills the timer combo boxes after the flag changes.
         Call Fill_Cobs_Timers()
     End Sub
@@ -623,6 +624,7 @@ Partial Public Class Form_Mainform
         Mnu_Settings_Also_Create_Default_Moon_Image.Checked = Chb_Settings_Also_Create_Default_Moon_Image.Checked
         App_Json_Config_Manager.Current.Settings_Also_Create_Default_Moon_Image =
         Chb_Settings_Also_Create_Default_Moon_Image.Checked
+        App_Json_Config_Manager.Save("Chb_Program_Also_Create_Default_Moon_Image_Click")
         Call Fill_Cobs_Timers()
     End Sub
 

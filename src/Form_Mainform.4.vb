@@ -13,8 +13,8 @@ Partial Public Class Form_Mainform
 
         Dim LogZeile As String = Nothing
 
-        ' True logs the preview source path; False logs the default moon background path.
-        If Preview_Shows_Default_Moon_Wallpaper Then
+        ' An archive image logs the preview source path; the default moon its background path.
+        If Not Preview_Shows_Default_Moon_Wallpaper Then
             LogZeile = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Log_File_Set_Preview_As_Wallpaper, App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path)
         Else
             LogZeile = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Log_File_Set_Preview_As_Wallpaper, App_Json_Config_Manager.Current.Default_Moon_Image_Background_Image_Path)

@@ -118,6 +118,7 @@ Partial Public Class Form_Mainform
         NativeMethods.UnregisterHotKey(Me.Handle, CInt(NativeMethods.HOTKEY_MESSAGE_HOTKEY_ID.PreviousWallpaper))
         NativeMethods.UnregisterHotKey(Me.Handle, CInt(NativeMethods.HOTKEY_MESSAGE_HOTKEY_ID.NextWallpaper))
         NativeMethods.UnregisterHotKey(Me.Handle, CInt(NativeMethods.HOTKEY_MESSAGE_HOTKEY_ID.RandomWallpaper))
+        NativeMethods.UnregisterHotKey(Me.Handle, CInt(NativeMethods.HOTKEY_MESSAGE_HOTKEY_ID.DefaultWallpaper))
         MyBase.OnHandleDestroyed(e)
         ' Aufräumen, z. B. Hotkeys deregistrieren
     End Sub

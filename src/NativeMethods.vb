@@ -646,9 +646,9 @@ Module NativeMethods
 
                 End If
 
-                ' duration is in seconds: 1.5 becomes 1500 ms, after which playback is cut off
-                ' even if the file is longer.
-                Await Task.Delay(Convert.ToInt32(duration * 1000))
+                ' duration is in milliseconds, after which playback is cut off even if the file is
+                ' longer.
+                Await Task.Delay(Convert.ToInt32(duration))
                 Hotkeys_MediaPlayer.controls.stop()
 
             End Function)
@@ -757,11 +757,10 @@ Module NativeMethods
     End Sub
     Public Sub Check_WallpaperOnAppStart()
 
-        ' Prüfen, ob der erste Dateiname mit "MoonImage" beginnt
+        ' Prüfen, ob der Dateiname ein Mondbild "<Hintergrund>+Moon_…" ist
         Dim firstFileName As String = Path.GetFileNameWithoutExtension(WallpaperClassic.Get_Wallpaper)
-        ' StartsWith with a String is case-sensitive and uses the current culture. Any other
-        ' wallpaper file name marks the moon image index as unknown (-1).
-        If Not firstFileName.StartsWith("MoonImage") Then
+        ' Any other wallpaper file name marks the moon image index as unknown (-1).
+        If Not firstFileName.Contains("+Moon_") Then
             'Wallpaper wurde wohl geändert
             App_Json_Config_Manager.Current.Current_Moon_Image_File_Index = -1
         End If

@@ -66,9 +66,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
                 Current_Preview = New WallpaperConfig()
                 LogZeile = $"{Date.Now} - {source}: {String.Format(My.Resources.Log_File_Preview_Image_Settings_New_Default, Path.GetFileName(Image_Name))}"
                 Append_Application_LogZeile()
-                ' This saves against the path shown in the preview combobox, not Image_Name.
-                ' Save_Wallpaper_Config writes nothing if that path is not an existing file.
-                Save_Wallpaper_Config(source, MainInstance.Cob_Wallpaper_List_Preview.Text, True)
+                Save_Wallpaper_Config(source, Path.Combine(App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive, Path.GetFileName(Image_Name)), True)
             Else
                 ' Up to 50 reads, 100 ms apart, so about 5 seconds at most. Only IOException is
                 ' retried. A parse error goes straight to the outer Catch.
@@ -111,7 +109,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
             Current_Preview = New WallpaperConfig()
             LogZeile = $"{Date.Now} - {source}: {String.Format(My.Resources.Log_File_Preview_Image_Settings_Error_Default, Path.GetFileName(Image_Name))}"
             Append_Application_LogZeile()
-            Save_Wallpaper_Config(source, MainInstance.Cob_Wallpaper_List_Preview.Text, True)
+            Save_Wallpaper_Config(source, Path.Combine(App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive, Path.GetFileName(Image_Name)), True)
         End Try
     End Sub
 
@@ -133,9 +131,8 @@ Public NotInheritable Class Wallpaper_Json_Manager
                 Current_Wallpaper = New WallpaperConfig()
                 LogZeile = $"{Date.Now} - {source}: {String.Format(My.Resources.Log_File_Preview_Image_Settings_New_Default, Path.GetFileName(Image_Name))}"
                 Append_Application_LogZeile()
-                ' Passing False makes Save_Wallpaper_Config serialize Current_Wallpaper. The
-                ' target path still comes from the preview combobox.
-                Save_Wallpaper_Config(source, MainInstance.Cob_Wallpaper_List_Preview.Text, False)
+                ' Passing False makes Save_Wallpaper_Config serialize Current_Wallpaper.
+                Save_Wallpaper_Config(source, Path.Combine(App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive, Path.GetFileName(Image_Name)), False)
             Else
                 For versuch As Integer = 1 To 50
                     Try
@@ -166,7 +163,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
             Current_Wallpaper = New WallpaperConfig()
             LogZeile = $"{Date.Now} - {source}: {String.Format(My.Resources.Log_File_Preview_Image_Settings_Error_Default, Path.GetFileName(Image_Name))}"
             Append_Application_LogZeile()
-            Save_Wallpaper_Config(source, MainInstance.Cob_Wallpaper_List_Preview.Text, False)
+            Save_Wallpaper_Config(source, Path.Combine(App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive, Path.GetFileName(Image_Name)), False)
         End Try
     End Sub
     ''' <summary>
