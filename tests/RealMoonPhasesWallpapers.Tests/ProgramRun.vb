@@ -61,6 +61,13 @@ Public Class ProgramRun
         Return WindowShows(title, seconds) AndAlso RunTool("xdotool", "key " & key, seconds)
     End Function
 
+    ''' <summary>
+    ''' Clicks the control or window whose text matches the pattern, once it shows (xdotool).
+    ''' </summary>
+    Public Shared Function Click(title As String, Optional seconds As Integer = 60) As Boolean
+        Return RunTool("xdotool", $"search --sync --onlyvisible --name ""{title}"" mousemove --window %1 5 5 click 1", seconds)
+    End Function
+
     Public Shared Function WindowShows(title As String, Optional seconds As Integer = 60) As Boolean
         Return RunTool("xdotool", $"search --sync --onlyvisible --name ""^{title}$""", seconds)
     End Function
