@@ -3,6 +3,9 @@
 # and starts it with Mono, under Xvfb when there is no display. Arguments are handed to the program (e.g. /task).
 set -e
 cd "$(dirname "$0")"
+# The help PDFs open through the desktop's opener (xdg-open) in a PDF viewer.
+command -v xdg-open >/dev/null && command -v mupdf >/dev/null ||
+    { apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq xdg-utils mupdf >/dev/null; }
 dotnet build src/RealMoonPhasesWallpapers.vbproj -nologo -v q
 dotnet build stubs/MoonImages -nologo -v q
 mono stubs/MoonImages/bin/Debug/net48/MoonImages.exe

@@ -18,7 +18,7 @@ Module Autostart
         ' Autostart-Eintrag für alle Benutzer erstellen.
         If schalter = 1 Then
             ' Startup Path for Admin Rights
-            shortcutStartupPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonStartup) & "\" & Application.ProductName & ".lnk"
+            shortcutStartupPath = StartupFolder(True) & "\" & Application.ProductName & ".lnk"
             shortcutTargetPath = Application.ExecutablePath
             If Not File.Exists(shortcutStartupPath) Then
                 If File.Exists(aep) Then
@@ -48,7 +48,7 @@ Module Autostart
             End If
             ' Startup Path for None Admin Rights.
             ' Remove if it exists.
-            shortcutStartupPath = Environment.GetFolderPath(Environment.SpecialFolder.Startup) & "\" & Application.ProductName & ".lnk"
+            shortcutStartupPath = StartupFolder(False) & "\" & Application.ProductName & ".lnk"
             ' The per-user entry is deleted right away, without waiting for the elevated helper to
             ' finish.
             If File.Exists(shortcutStartupPath) Then
@@ -58,7 +58,7 @@ Module Autostart
             ' Autostart-Eintrag für den aktuellen Benutzer erstellen.
             If schalter = 2 Then
                 '  Startup Path for None Admin Rights
-                shortcutStartupPath = Environment.GetFolderPath(Environment.SpecialFolder.Startup) & "\" & Application.ProductName & ".lnk"
+                shortcutStartupPath = StartupFolder(False) & "\" & Application.ProductName & ".lnk"
                 shortcutTargetPath = Application.ExecutablePath
                 If Not File.Exists(shortcutStartupPath) Then
                     If Not File.Exists(shortcutStartupPath) Then
@@ -67,7 +67,7 @@ Module Autostart
                 End If
                 ' Startup Path for Admin Rights.
                 ' Remove if it exists.
-                shortcutStartupPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonStartup) & "\" & Application.ProductName & ".lnk"
+                shortcutStartupPath = StartupFolder(True) & "\" & Application.ProductName & ".lnk"
                 If File.Exists(shortcutStartupPath) Then
                     File.Delete(shortcutStartupPath)
                 End If
@@ -75,13 +75,13 @@ Module Autostart
                 ' We should clean up all autostart-entries
                 If schalter = 0 Then
                     ' Get Startup for Admin Rights
-                    shortcutStartupPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonStartup) & "\" & Application.ProductName & ".lnk"
+                    shortcutStartupPath = StartupFolder(True) & "\" & Application.ProductName & ".lnk"
                     If File.Exists(shortcutStartupPath) Then
                         File.Delete(shortcutStartupPath)
                     End If
 
                     ' Startup Path for None Admin Rights.
-                    shortcutStartupPath = Environment.GetFolderPath(Environment.SpecialFolder.Startup) & "\" & Application.ProductName & ".lnk"
+                    shortcutStartupPath = StartupFolder(False) & "\" & Application.ProductName & ".lnk"
                     If File.Exists(shortcutStartupPath) Then
                         File.Delete(shortcutStartupPath)
                     End If
@@ -90,14 +90,21 @@ Module Autostart
         End If
     End Sub
 
+    ' Mono has no startup folders (GetFolderPath gives "" for both, so both entries would be one
+    ' file), so off Windows the freedesktop autostart folders stand in: the user's under
+    ' XDG_CONFIG_HOME (~/.config), all users' under the first of XDG_CONFIG_DIRS (/etc/xdg).
+    Private Function StartupFolder(allUsers As Boolean) As String
+        If Environment.OSVersion.Platform <> PlatformID.Unix Then Return Environment.GetFolderPath(If(allUsers, Environment.SpecialFolder.CommonStartup, Environment.SpecialFolder.Startup))
+        Dim config = If(allUsers, If(Environment.GetEnvironmentVariable("XDG_CONFIG_DIRS"), "/etc/xdg").Split(":"c)(0), Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData))
+        Return Directory.CreateDirectory(Path.Combine(config, "autostart")).FullName
+    End Function
+
     Private Function CreateShortcut(sLinkFile As String, sTargetFile As String, Optional sArguments As String = "",
         Optional sDescription As String = "", Optional sWorkingDir As String = "") As Boolean
         ' Creates a shortcut
         Try
-            ' The COM class is looked up by CLSID and cast to WshShell. CreateShortcut only builds
-            ' the shortcut object in memory.
-            Dim shellType = Marshal.GetTypeFromCLSID(New Guid("72C24DD5-D70A-438B-8A42-98424B88AFB8"))
-            Dim shell = CType(Activator.CreateInstance(shellType), WshShell)
+            ' CreateShortcut only builds the shortcut object in memory.
+            Dim shell As New WshShell()
             Dim shortcut = CType(shell.CreateShortcut(sLinkFile), IWshRuntimeLibrary.IWshShortcut)
 
             shortcut.TargetPath = sTargetFile

@@ -356,10 +356,9 @@ Partial Public Class Form_Mainform
 
         If File.Exists(PDF_Manual) Then
             Try
-                ' The path is quoted for the shell, and the PDF opens in the program associated
-                ' with .pdf. A missing file shows an error; a launch failure shows a warning with
-                ' the exception message.
-                Process.Start("""" + PDF_Manual + """")
+                ' The PDF opens in the program associated with .pdf. A missing file shows an error;
+                ' a launch failure shows a warning with the exception message.
+                Process.Start(Open_Document_Info(PDF_Manual))
             Catch ex As Exception
                 Dim m = New Form_MessageBox
                 m.Initialisiere(String.Format(My.Resources.Resources.Error_PDF_Manual_Name_Open_Exception, PDF_Manual, ex.Message), String.Format(My.Resources.Resources.Program_Information_Title, NativeMethods.Program_Name),
@@ -379,8 +378,8 @@ Partial Public Class Form_Mainform
 
         If File.Exists(PDF_Images) Then
             Try
-                ' Same quoting and error handling as the manual.
-                Process.Start("""" + PDF_Images + """")
+                ' Same error handling as the manual.
+                Process.Start(Open_Document_Info(PDF_Images))
             Catch ex As Exception
                 Dim m = New Form_MessageBox
                 m.Initialisiere(String.Format(My.Resources.Resources.Error_PDF_Example_Images_Open_Exception, PDF_Images, ex.Message), String.Format(My.Resources.Resources.Program_Information_Title, NativeMethods.Program_Name),
@@ -394,6 +393,13 @@ Partial Public Class Form_Mainform
             m.Dispose()
         End If
     End Sub
+
+    ' Mono (since 6.6) no longer hands a document to the desktop's opener, so off Windows the file
+    ' goes to xdg-open, the desktop's opener, itself.
+    Private Function Open_Document_Info(file As String) As ProcessStartInfo
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Return New ProcessStartInfo("xdg-open", """" & file & """")
+        Return New ProcessStartInfo(file)
+    End Function
 
     Private Sub Show_About_Window()
         Dim t As String = ""

@@ -168,7 +168,7 @@ Partial Public Class Form_Mainform
 
         ' Wiederherstellen der letzten aktivien Page vom Menu
         Dim GUI_Active_Page As Integer = Current.GUI_Active_Page
-        If GUI_Active_Page > Tbc_Auswahl.TabPages.Count Then GUI_Active_Page = Tbc_Auswahl.TabPages.Count
+        If GUI_Active_Page > Tbc_Auswahl.TabPages.Count - 1 Then GUI_Active_Page = Tbc_Auswahl.TabPages.Count - 1
 
         ' Doppeltes Ausführen weil Der Wechsel  zwischen zwei identischen Werten nicht erkannt wird, sonst würde der Text nicht richtig sein...
         Tbc_Auswahl.SelectedIndex = -1
