@@ -171,6 +171,8 @@ Partial Public Class Form_Mainform
         If GUI_Active_Page > Tbc_Auswahl.TabPages.Count - 1 Then GUI_Active_Page = Tbc_Auswahl.TabPages.Count - 1
 
         ' Doppeltes Ausführen weil Der Wechsel  zwischen zwei identischen Werten nicht erkannt wird, sonst würde der Text nicht richtig sein...
+        ' Mono leaves the page shown when the selection goes to -1, so it is hidden first.
+        Tbc_Auswahl.SelectedTab?.Hide()
         Tbc_Auswahl.SelectedIndex = -1
         Lab_Tab_Auswahl(GUI_Active_Page)
 
