@@ -51,6 +51,8 @@ Public Class ProgramRun
         info.EnvironmentVariables("USER32_STANDIN_DIR") = Desktop
         info.EnvironmentVariables("TASKSCHEDULER_STANDIN_DIR") = Path.Combine(Home, "tasks")
         info.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' The all-users autostart folder (first of XDG_CONFIG_DIRS) inside the run's own home.
+        info.EnvironmentVariables("XDG_CONFIG_DIRS") = Path.Combine(Home, "xdg")
         Return Process.Start(info)
     End Function
 
@@ -59,6 +61,13 @@ Public Class ProgramRun
     ''' </summary>
     Public Shared Function PressKeyIn(title As String, key As String, Optional seconds As Integer = 60) As Boolean
         Return WindowShows(title, seconds) AndAlso RunTool("xdotool", "key " & key, seconds)
+    End Function
+
+    ''' <summary>
+    ''' Clicks (button 1 left, 3 right) into the window whose title is given, once it shows.
+    ''' </summary>
+    Public Shared Function Click(title As String, Optional button As Integer = 1) As Boolean
+        Return RunTool("xdotool", $"search --sync --onlyvisible --name ""^{title}$"" mousemove --window %1 5 5 click {button}", 60)
     End Function
 
     Public Shared Function WindowShows(title As String, Optional seconds As Integer = 60) As Boolean

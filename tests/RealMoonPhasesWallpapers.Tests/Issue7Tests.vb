@@ -1,0 +1,149 @@
+Imports System.Globalization
+Imports System.IO
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+Imports Xunit
+Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
+
+''' <summary>
+''' Program options, pages, log page, help, restart, autostart and close, each run from the
+''' running program as a user does (page labels instead of the menu bar, check boxes and buttons
+''' found by their text).
+''' </summary>
+<Collection("Desktop")>
+Public Class Issue7Tests
+
+    Private Shared Function German(name As String) As String
+        Return Res.ResourceManager.GetString(name, New CultureInfo("de"))
+    End Function
+
+    ''' <summary>A German text as a window title pattern (xdotool matches bytes, so umlauts match any).</summary>
+    Private Shared Function Title(name As String) As String
+        Dim text = German(name).Replace(".", "\.").Replace("(", "\(").Replace(")", "\)")
+        Return String.Concat(text.Select(Function(c) If(AscW(c) > 127, ".+", c.ToString())))
+    End Function
+
+    ''' <summary>Settings as a user left them: page labels instead of the menu bar, on the given page.</summary>
+    Private Shared Function Prepared(page As Integer, Optional holdEntries As Integer = 2000) As ProgramRun
+        Dim run As New ProgramRun()
+        Directory.CreateDirectory(run.Archive)
+        Directory.CreateDirectory(run.AppData)
+        File.WriteAllText(Path.Combine(run.AppData, "settings.json"), JsonConvert.SerializeObject(New With {
+            .Common_Working_Folder = Path.GetDirectoryName(run.Archive),
+            .Common_Wallpaper_Images_Archive = run.Archive,
+            .Settings_Show_Menu_Bar = False,
+            .GUI_Active_Page = page,
+            .Settings_Log_File_Hold_Last_Entries = holdEntries}))
+        Return run
+    End Function
+
+    ''' <summary>Started: the first log line is written once the window takes input.</summary>
+    Private Shared Function Started(run As ProgramRun) As Boolean
+        Return ProgramRun.WaitFor(Function() run.LogText.Contains(German("Log_File_App") & ": "))
+    End Function
+
+    Private Shared Function Setting(run As ProgramRun, name As String) As JToken
+        Return JObject.Parse(File.ReadAllText(Path.Combine(run.AppData, "settings.json")))(name)
+    End Function
+
+    <Fact>
+    Public Sub SettingsPage_OptionAndAutostartModes_AreSavedAndApplied_CloseLogsAndSaves()
+        Dim run = Prepared(3)
+        Dim allUsers = Path.Combine(run.Home, "xdg", "autostart", "Real Moon Phases Wallpapers.lnk")
+        Dim currentUser = Path.Combine(run.Home, ".config", "autostart", "Real Moon Phases Wallpapers.lnk")
+        Using app = run.Start()
+            Try
+                Assert.True(Started(run))
+                ' The settings page, shown last, comes back.
+                Assert.True(ProgramRun.Click(Title("Mnu_Program_StartMinimized")))
+                Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Settings_Start_App_Minimized").Value(Of Boolean)()))
+
+                ' All users: through the Autostart Entry helper.
+                Assert.True(ProgramRun.Click(Title("Mnu_Program_Settings_Autostart_All_Users")))
+                Assert.True(ProgramRun.WaitFor(Function() File.Exists(allUsers)))
+                Assert.Contains("TargetPath=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Real Moon Phases Wallpapers.exe"), File.ReadAllText(allUsers))
+                ' Current user: its own shortcut, the all-users one goes.
+                Assert.True(ProgramRun.Click(Title("Mnu_Program_Settings_Autostart_Current_User")))
+                Assert.True(ProgramRun.WaitFor(Function() File.Exists(currentUser) AndAlso Not File.Exists(allUsers)))
+                ' Unchecked again: off, both gone.
+                Assert.True(ProgramRun.Click(Title("Mnu_Program_Settings_Autostart_Current_User")))
+                Assert.True(ProgramRun.WaitFor(Function() Not File.Exists(currentUser) AndAlso Setting(run, "Settings_Autostart").Value(Of Integer)() = 0))
+
+                File.WriteAllText(Path.Combine(run.AppData, "Temp", "left.bmp"), "")
+                Assert.True(ProgramRun.Click(Title("Btn_Close_Application")))
+                Assert.True(app.WaitForExit(30000))
+                Assert.EndsWith(German("Log_File_App_Closed"), run.LogText.TrimEnd())
+                Assert.False(File.Exists(Path.Combine(run.AppData, "Temp", "left.bmp")))
+                Assert.Equal(3, Setting(run, "GUI_Active_Page").Value(Of Integer)())
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PageBeyondTheLast_ShowsHelp_ManualOpens_RestartGoesThroughTheLauncher()
+        Dim run = Prepared(9)
+        Using app = run.Start()
+            Try
+                Assert.True(Started(run))
+                ' Clamped to the last page, Help: the manual opens in the desktop's PDF viewer.
+                Assert.True(ProgramRun.Click(Title("PDF_Manual_Name") & " .*"))
+                Assert.True(ProgramRun.WindowShows(Title("PDF_Manual_Name") & "\.pdf.*"))
+                CloseViewerOf(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, German("PDF_Manual_Name") & ".pdf"))
+
+                ' Restart as normal user: the launcher starts the program again once this one ended.
+                ' The first click after the viewer closed may only bring the window back to the front.
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click(Title("Tab_Page_Program")) AndAlso ProgramRun.WindowShows(Title("Mnu_Program_Settings_Start_As_Administrator"), 2)))
+                Assert.True(ProgramRun.Click(Title("Mnu_Program_Settings_Start_As_Administrator")))
+                Assert.True(ProgramRun.WindowShows(Title("Restart_Required_Title")))
+                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+                Assert.True(app.WaitForExit(30000))
+                Dim startLine = German("Log_File_Start_As_User").Split("("c)(0)
+                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({startLine}, StringSplitOptions.None).Length = 3))
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click(Title("Btn_Close_Application")) AndAlso
+                    ProgramRun.WaitFor(Function() run.LogText.TrimEnd().EndsWith(German("Log_File_App_Closed")), 2)))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogPage_RightClickSetsTheEntriesKept_CleanKeepsTheLastOnes()
+        Dim run = Prepared(2)
+        File.WriteAllLines(Path.Combine(run.AppData, "Real Moon Phases Wallpapers.log"), Enumerable.Range(1, 9).Select(Function(i) "old " & i))
+        Using app = run.Start()
+            Try
+                Assert.True(Started(run))
+                Assert.True(ProgramRun.Click(Title("Btn_Clean_Log_File"), 3))
+                Assert.True(ProgramRun.PressKeyIn(Title("Log_File_Question_Hold_Entries_Title"), "ctrl+a 3 Return"))
+                Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Settings_Log_File_Hold_Last_Entries").Value(Of Integer)() = 3))
+                Dim before = File.ReadAllLines(Path.Combine(run.AppData, "Real Moon Phases Wallpapers.log"))
+                Assert.True(ProgramRun.Click(Title("Btn_Clean_Log_File")))
+                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({vbCrLf, vbLf}, StringSplitOptions.None).Length = 4))
+                Assert.StartsWith(String.Join(vbLf, before.Skip(before.Length - 3)), run.LogText.Replace(vbCrLf, vbLf))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Ends the viewer the program opened for this file (found by its command line).</summary>
+    Private Shared Sub CloseViewerOf(pdf As String)
+        For Each procDir In Directory.GetDirectories("/proc")
+            Try
+                Dim pid As Integer
+                If Integer.TryParse(Path.GetFileName(procDir), pid) AndAlso File.ReadAllText(Path.Combine(procDir, "cmdline")).Contains(ChrW(0) & pdf) AndAlso File.ReadAllText(Path.Combine(procDir, "cmdline")).Contains("mupdf") Then
+                    Using viewer = Process.GetProcessById(pid)
+                        viewer.Kill()
+                        viewer.WaitForExit(10000)
+                    End Using
+                End If
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+
+End Class
