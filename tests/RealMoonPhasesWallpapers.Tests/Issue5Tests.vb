@@ -40,7 +40,7 @@ Public Class Issue5Tests
 
     ''' <summary>Clicks again until the result shows: clicks before the start-up ends are ignored.</summary>
     Private Shared Function ClickUntil(title As String, result As Func(Of Boolean)) As Boolean
-        Return ProgramRun.WaitFor(Function() ProgramRun.Click(title, 10) AndAlso ProgramRun.WaitFor(result, 3), 90)
+        Return ProgramRun.WaitFor(Function() ProgramRun.Click(title, seconds:=10) AndAlso ProgramRun.WaitFor(result, 3), 90)
     End Function
 
     <Fact>
@@ -54,7 +54,7 @@ Public Class Issue5Tests
                 Dim seen As New List(Of String)
                 For i = 1 To 4
                     Dim before = run.DesktopWallpaper
-                    Assert.True(ClickUntil("chstes Hintergrundbild$", Function() run.DesktopWallpaper <> before))
+                    Assert.True(ClickUntil("N.+chstes Hintergrundbild", Function() run.DesktopWallpaper <> before))
                     seen.Add(Path.GetFileName(run.DesktopWallpaper))
                 Next
                 Assert.All(seen, Sub(n) Assert.Matches("^(Forest|Night)\+Moon_\d{3}\+.*\.bmp$", n))
@@ -77,12 +77,12 @@ Public Class Issue5Tests
         Dim tasks = Path.Combine(run.Home, "tasks")
         Using app = run.Start()
             Try
-                Assert.True(ClickUntil("^Windows-Aufgabenplanung:$", Function() Directory.Exists(tasks) AndAlso Directory.GetFiles(tasks, "*.xml").Length = 1))
+                Assert.True(ClickUntil("Windows-Aufgabenplanung:", Function() Directory.Exists(tasks) AndAlso Directory.GetFiles(tasks, "*.xml").Length = 1))
                 Dim task = File.ReadAllText(Directory.GetFiles(tasks, "*.xml")(0))
                 Assert.Contains($"Name=""{German("TaskScheduler_Task_Name")}""", task)
                 Assert.Contains("Interval=""PT7M""", task)
                 Assert.Contains("Arguments=""/task""", task)
-                Assert.True(ClickUntil("^Keine automatische Aktualisierung$", Function() Directory.GetFiles(tasks, "*.xml").Length = 0))
+                Assert.True(ClickUntil("Keine automatische Aktualisierung", Function() Directory.GetFiles(tasks, "*.xml").Length = 0))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
