@@ -1,6 +1,7 @@
 Imports System.Drawing
 Imports System.Globalization
 Imports System.IO
+Imports Real_Moon_Phases_Wallpapers
 Imports Xunit
 Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
 
@@ -87,6 +88,59 @@ Public Class Issue5Tests
                 If Not app.HasExited Then app.Kill()
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AppTimerRun_CountsTheIntervalDown_AndSwitchesToTheNextImage()
+        Dim run = Prepared(New Dictionary(Of String, Object) From {
+            {"Timer_Use_Timer_Type", 1}, {"Timer_Use_App_Timer_Job", 0}, {"Timer_Update_App_Timer_Interval", 1},
+            {"Timer_Use_Interval_Timer", True}, {"Timer_Use_Interval_Timer_Job", 1},
+            {"Timer_Update_Interval_Timer_Interval", 3}, {"Compare_Interval_Timer_Counter", 1}})
+        Dim settings = Path.Combine(run.AppData, "settings.json")
+        Using app = run.Start()
+            Try
+                ' The start-up run of the app timer is the last of the interval: it switches the image.
+                Assert.True(ProgramRun.WaitFor(Function() Path.GetFileName(run.DesktopWallpaper).StartsWith("Forest+Moon_"), 90))
+                Assert.Contains(String.Format(German("Log_File_Create_Background_Image_Change_Timer"), German("Log_File_Created_Wallpaper_Change_Next"), "Forest.png"), run.LogText)
+                Assert.True(ProgramRun.WaitFor(Function() File.ReadAllText(settings).Contains("""Compare_Interval_Timer_Counter"": 3"), 10))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The interval counter runs only while the timer's own job is "moon only" (0); the run that
+    ''' brings it to zero takes the interval job (one below the direction codes) and reloads it.
+    ''' </summary>
+    <Fact>
+    Public Sub IntervalCounter_CountsOnlyMoonOnlyRuns_AndReloadsWhenDue()
+        Dim saved = App_Json_Config_Manager.Current
+        Try
+            ' The constructor reads the main window's DPI, which the test host has not got.
+            Dim config = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(App_Json_Config_Manager.AppConfig)), App_Json_Config_Manager.AppConfig)
+            config.Timer_Use_Timer_Type = 1
+            config.Timer_Use_Interval_Timer = True
+            config.Timer_Use_Interval_Timer_Job = 2
+            config.Timer_Update_Interval_Timer_Interval = 3
+            config.Compare_Interval_Timer_Counter = 3
+            App_Json_Config_Manager.Current = config
+            Dim timer = Res.Log_File_Timer
+            Dim directions = Enumerable.Range(1, 4).Select(Function(i) WallpaperClassic.Check_Wallpaper_Change(timer)).ToArray()
+            Assert.Equal({0, 0, 3, 0}, directions)
+            Assert.Equal(2, config.Compare_Interval_Timer_Counter)
+            ' A timer job of its own (here "next") leaves the counter alone.
+            config.Timer_Use_App_Timer_Job = 2
+            Assert.Equal(2, WallpaperClassic.Check_Wallpaper_Change(timer))
+            Assert.Equal(2, config.Compare_Interval_Timer_Counter)
+            ' The task type counts with its own job.
+            config.Timer_Use_Timer_Type = 2
+            config.Timer_Use_Task_Timer_Job = 0
+            config.Compare_Interval_Timer_Counter = 1
+            Assert.Equal(3, WallpaperClassic.Check_Wallpaper_Change(Res.Log_File_Task))
+        Finally
+            App_Json_Config_Manager.Current = saved
+        End Try
     End Sub
 
 End Class
