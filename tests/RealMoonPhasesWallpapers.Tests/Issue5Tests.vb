@@ -72,6 +72,24 @@ Public Class Issue5Tests
         End Using
     End Sub
 
+    ''' <summary>No key reaches RegisterHotKey here, so the test posts WM_HOTKEY into the form's message loop.</summary>
+    <Fact>
+    Public Sub Hotkeys_NextAndDefault_ReachTheFormAsWmHotkey()
+        Dim run = Prepared()
+        Dim hotkey = CInt(NativeMethods.HOTKEYMESSAGE.WM_HOTKEY_MSG_ID)
+        Dim sent = Function(id As NativeMethods.HOTKEY_MESSAGE_HOTKEY_ID, pattern As String) ProgramRun.WaitFor(
+            Function() ProgramRun.PostMessage("^Real Moon Phases Wallpapers - V", hotkey, id) AndAlso
+                ProgramRun.WaitFor(Function() System.Text.RegularExpressions.Regex.IsMatch(Path.GetFileName(run.DesktopWallpaper), pattern), 3), 90)
+        Using app = run.Start()
+            Try
+                Assert.True(sent(NativeMethods.HOTKEY_MESSAGE_HOTKEY_ID.NextWallpaper, "^(Forest|Night)\+Moon_"))
+                Assert.True(sent(NativeMethods.HOTKEY_MESSAGE_HOTKEY_ID.DefaultWallpaper, "^Default_Moon_Background_Image\+Moon_"))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TaskTimer_RegistersTheTaskWithItsInterval_NoTimerRemovesIt()
         Dim run = Prepared(New Dictionary(Of String, Object) From {{"Timer_Update_Task_Timer_Interval", 7}})

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports System.Threading
 
 ''' <summary>
@@ -66,6 +67,62 @@ Public Class ProgramRun
     ''' </summary>
     Public Shared Function Click(title As String, Optional seconds As Integer = 60) As Boolean
         Return RunTool("xdotool", $"search --sync --onlyvisible --name ""{title}"" mousemove --window %1 5 5 click 1", seconds)
+    End Function
+
+    ''' <summary>
+    ''' Posts a window message to the form whose title matches the pattern, through its own message
+    ''' loop: Mono's X11 driver reads a ClientMessage of type _SWF_PostMessageAtom as a posted message
+    ''' (hwnd, message, wParam, lParam); the form's handle is the only child of its titled X window.
+    ''' </summary>
+    Public Shared Function PostMessage(title As String, message As Integer, wParam As Integer) As Boolean
+        Dim search As New ProcessStartInfo("xdotool", $"search --onlyvisible --name ""{title}""") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim found As String
+        Using p = Process.Start(search)
+            found = p.StandardOutput.ReadToEnd().Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault()
+            p.WaitForExit()
+        End Using
+        If found Is Nothing Then Return False
+        Dim display = XOpenDisplay(IntPtr.Zero)
+        Try
+            Dim root, parent, children As IntPtr, count As Integer
+            If XQueryTree(display, New IntPtr(Long.Parse(found)), root, parent, children, count) = 0 OrElse count < 1 Then Return False
+            Dim client = Marshal.ReadIntPtr(children)
+            XFree(children)
+            Dim e As New XClientMessageEvent With {.type = 33, .window = client, .message_type = XInternAtom(display, "_SWF_PostMessageAtom", False),
+                .format = 32, .hwnd = client, .message = New IntPtr(message), .wParam = New IntPtr(wParam)}
+            Dim sent = XSendEvent(display, client, False, IntPtr.Zero, e) <> 0
+            XFlush(display)
+            Return sent
+        Finally
+            XCloseDisplay(display)
+        End Try
+    End Function
+
+    <StructLayout(LayoutKind.Sequential, Size:=192)>
+    Private Structure XClientMessageEvent
+        Public type As Integer
+        Public serial As IntPtr
+        Public send_event As Integer
+        Public display As IntPtr
+        Public window As IntPtr
+        Public message_type As IntPtr
+        Public format As Integer
+        Public hwnd, message, wParam, lParam, unused As IntPtr
+    End Structure
+
+    <DllImport("libX11.so.6")> Private Shared Function XOpenDisplay(name As IntPtr) As IntPtr
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XCloseDisplay(display As IntPtr) As Integer
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XInternAtom(display As IntPtr, name As String, onlyIfExists As Boolean) As IntPtr
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XQueryTree(display As IntPtr, window As IntPtr, ByRef root As IntPtr, ByRef parent As IntPtr, ByRef children As IntPtr, ByRef count As Integer) As Integer
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XFree(data As IntPtr) As Integer
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XSendEvent(display As IntPtr, window As IntPtr, propagate As Boolean, mask As IntPtr, ByRef e As XClientMessageEvent) As Integer
+    End Function
+    <DllImport("libX11.so.6")> Private Shared Function XFlush(display As IntPtr) As Integer
     End Function
 
     Public Shared Function WindowShows(title As String, Optional seconds As Integer = 60) As Boolean
