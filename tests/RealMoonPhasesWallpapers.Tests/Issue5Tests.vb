@@ -108,19 +108,42 @@ Public Class Issue5Tests
         End Using
     End Sub
 
+    ''' <summary>A saved number of the running program, or NaN while the file is being replaced.</summary>
+    Private Shared Function Setting(run As ProgramRun, name As String) As Double
+        Try
+            Return If(Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(run.AppData, "settings.json"))).Value(Of Double?)(name), Double.NaN)
+        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is Newtonsoft.Json.JsonException
+            Return Double.NaN
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub LocationButtons_SaveTheCoordinatesSigned()
+        Dim run = Prepared()
+        Using app = run.Start()
+            Try
+                ' Mono names the X window "Süd" with the ü as four bytes.
+                Assert.True(ClickUntil("^S....d$", Function() Setting(run, "Common_User_Latitude") = -47.65))
+                Assert.True(ClickUntil("^West$", Function() Setting(run, "Common_User_Longitude") = -9.48))
+                Assert.True(ClickUntil("^Nord$", Function() Setting(run, "Common_User_Latitude") = 47.65))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AppTimerRun_CountsTheIntervalDown_AndSwitchesToTheNextImage()
         Dim run = Prepared(New Dictionary(Of String, Object) From {
             {"Timer_Use_Timer_Type", 1}, {"Timer_Use_App_Timer_Job", 0}, {"Timer_Update_App_Timer_Interval", 1},
             {"Timer_Use_Interval_Timer", True}, {"Timer_Use_Interval_Timer_Job", 1},
             {"Timer_Update_Interval_Timer_Interval", 3}, {"Compare_Interval_Timer_Counter", 1}})
-        Dim settings = Path.Combine(run.AppData, "settings.json")
         Using app = run.Start()
             Try
                 ' The start-up run of the app timer is the last of the interval: it switches the image.
                 Assert.True(ProgramRun.WaitFor(Function() Path.GetFileName(run.DesktopWallpaper).StartsWith("Forest+Moon_"), 90))
                 Assert.Contains(String.Format(German("Log_File_Create_Background_Image_Change_Timer"), German("Log_File_Created_Wallpaper_Change_Next"), "Forest.png"), run.LogText)
-                Assert.True(ProgramRun.WaitFor(Function() File.ReadAllText(settings).Contains("""Compare_Interval_Timer_Counter"": 3"), 10))
+                Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Compare_Interval_Timer_Counter") = 3, 10))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
