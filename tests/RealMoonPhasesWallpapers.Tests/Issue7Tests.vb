@@ -37,9 +37,11 @@ Public Class Issue7Tests
         Return run
     End Function
 
-    ''' <summary>Started: the first log line is written once the window takes input.</summary>
+    ''' <summary>Started: the first log line is written, and the start-up that follows it, which ignores clicks, is over.</summary>
     Private Shared Function Started(run As ProgramRun) As Boolean
-        Return ProgramRun.WaitFor(Function() run.LogText.Contains(German("Log_File_App") & ": "))
+        If Not ProgramRun.WaitFor(Function() run.LogText.Contains(German("Log_File_App") & ": ")) Then Return False
+        Threading.Thread.Sleep(3000)
+        Return True
     End Function
 
     Private Shared Function Setting(run As ProgramRun, name As String) As JToken

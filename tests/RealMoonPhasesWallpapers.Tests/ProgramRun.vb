@@ -68,7 +68,8 @@ Public Class ProgramRun
     ''' Clicks (button 1 left, 3 right) into the window whose title is given, once it shows.
     ''' </summary>
     Public Shared Function Click(title As String, Optional button As Integer = 1, Optional seconds As Integer = 60) As Boolean
-        Return RunTool("xdotool", $"search --sync --onlyvisible --name ""^{title}$"" mousemove --window %1 5 5 click {button}", seconds)
+        ' Retried: a window that Mono replaces between the search and the click fails the call.
+        Return WaitFor(Function() RunTool("xdotool", $"search --sync --onlyvisible --name ""^{title}$"" mousemove --window %1 5 5 click {button}", seconds), seconds)
     End Function
 
     ''' <summary>
