@@ -223,7 +223,7 @@ Module CreateMoonWallpaper
         End If
         Dim moonAge As Double
         If NativeMethods.MainInstance.Chb_Moon_Age.Checked Then
-            moonAge = Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Age.Value)
+            moonAge = Convert.ToDouble(NativeMethods.MainInstance.NuD_Moon_Age.Value)
         Else
             moonAge = MoonInfo.Get_Moon_Information().AgeTotalDays
         End If

@@ -1414,7 +1414,7 @@ Module NativeMethods
                 Control_Number = 21
             Case "HSc_Fast_Setting"
                 Control_Number = 22
-            Case "Chb_Select_Background_Image"
+            Case "Chb_Integrate_Background_Image"
                 Control_Number = 23
 
         End Select
@@ -1484,7 +1484,7 @@ Module NativeMethods
             Case 22
                 Control_Name = "HSc_Fast_Setting"
             Case 23
-                Control_Name = "Chb_Select_Background_Image"
+                Control_Name = "Chb_Integrate_Background_Image"
 
         End Select
         Return Control_Name
@@ -1584,7 +1584,7 @@ Module NativeMethods
             Case 14
                 Control_Value = Get_Control_Value_From_Name("Chb_Moon_Rotation")
             Case 23
-                Control_Value = Get_Control_Value_From_Name("Chb_Select_Background_Image") 'checked
+                Control_Value = Get_Control_Value_From_Name("Chb_Integrate_Background_Image") 'checked
 
         End Select
         Return Control_Value

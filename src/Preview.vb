@@ -847,7 +847,7 @@ Public Module Preview
         NativeMethods.MainInstance.NuD_Moon_Location_X.Value = 0
         NativeMethods.MainInstance.NuD_Moon_Location_Y.Value = 0
         NativeMethods.MainInstance.HScroll_Preview_Moon_Location.Value = 0
-        NativeMethods.MainInstance.HScroll_Preview_Moon_Location.Value = 0                  ' Hier dann auch wieder das eigentliche Change-Ereignis zurücksetzen.
+        NativeMethods.MainInstance.VScroll_Preview_Moon_Location.Value = 0                  ' Hier dann auch wieder das eigentliche Change-Ereignis zurücksetzen.
 
         NativeMethods.InternalUpdate = False            ' Wieder auf false, damit das Change-Ereignis wieder ausgelöst wird.
 

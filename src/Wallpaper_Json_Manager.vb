@@ -218,8 +218,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
             MainInstance.NuD_Moon_Size.Minimum = 50
             MainInstance.NuD_Moon_Size.Maximum = minDimension
             MainInstance.NuD_Moon_Size.Value = Current_Preview.Moon_Image_Moon_Size
-            ' Hue accepts 0 to 256, one more than the brightness and shadow checks allow.
-            If Current_Preview.Moon_Image_Moon_Hue < 0 OrElse Current_Preview.Moon_Image_Moon_Hue > 256 Then
+            If Current_Preview.Moon_Image_Moon_Hue < 0 OrElse Current_Preview.Moon_Image_Moon_Hue > 255 Then
                 Current_Preview.Moon_Image_Moon_Hue = 128
             End If
             MainInstance.NuD_Moon_Hue.Value = Current_Preview.Moon_Image_Moon_Hue
@@ -233,7 +232,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
 
             MainInstance.Chb_Moon_Rotation.Checked = Current_Preview.Use_Manual_Moon_Rotation
             ' Out-of-range rotation falls back to 0, not to the class default of 23.
-            If Current_Preview.Manual_Moon_Image_Moon_Rotation < 0 OrElse Current_Preview.Manual_Moon_Image_Moon_Rotation > 360 Then
+            If Current_Preview.Manual_Moon_Image_Moon_Rotation < 0 OrElse Current_Preview.Manual_Moon_Image_Moon_Rotation > 359 Then
                 Current_Preview.Manual_Moon_Image_Moon_Rotation = 0
             End If
             MainInstance.NuD_Moon_Rotation.Value = Current_Preview.Manual_Moon_Image_Moon_Rotation
@@ -326,7 +325,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
             MainInstance.NuD_Moon_Size.Minimum = 50
             MainInstance.NuD_Moon_Size.Maximum = minDimension
             MainInstance.NuD_Moon_Size.Value = App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Size
-            If App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Hue < 0 OrElse App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Hue > 256 Then
+            If App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Hue < 0 OrElse App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Hue > 255 Then
                 App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Hue = 128
             End If
             MainInstance.NuD_Moon_Hue.Value = App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Hue
@@ -338,7 +337,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
             MainInstance.NuD_Moon_Age.Value = App_Json_Config_Manager.Current.Default_Moon_Image_Manual_Moon_Age
 
             MainInstance.Chb_Moon_Rotation.Checked = App_Json_Config_Manager.Current.Default_Moon_Image_Use_Manual_Moon_Rotation
-            If App_Json_Config_Manager.Current.Default_Moon_Image_Manual_Moon_Rotation < 0 OrElse App_Json_Config_Manager.Current.Default_Moon_Image_Manual_Moon_Rotation > 360 Then
+            If App_Json_Config_Manager.Current.Default_Moon_Image_Manual_Moon_Rotation < 0 OrElse App_Json_Config_Manager.Current.Default_Moon_Image_Manual_Moon_Rotation > 359 Then
                 App_Json_Config_Manager.Current.Default_Moon_Image_Manual_Moon_Rotation = 0
             End If
             MainInstance.NuD_Moon_Rotation.Value = App_Json_Config_Manager.Current.Default_Moon_Image_Manual_Moon_Rotation
