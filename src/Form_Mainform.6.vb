@@ -274,9 +274,8 @@ Partial Public Class Form_Mainform
         Dim Log_Text As String = System.DateTime.Now & " - " & My.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Log_File_Open_Image_In_External_App, Current.Current_Preview_Image_Source_Path, System.IO.Path.GetFileName(ImageEditor))
         LogZeile = vbCrLf & Log_Text
         Append_Application_LogZeile()
-        ' Both the program and the argument are quoted so paths containing spaces reach the editor
-        ' intact.
-        Dim Psi As New ProcessStartInfo With {.FileName = """" & ImageEditor & """", .Arguments = """" & Image_Path & """", .UseShellExecute = True}
+        ' The argument is quoted so paths containing spaces reach the editor intact.
+        Dim Psi As New ProcessStartInfo With {.FileName = ImageEditor, .Arguments = """" & Image_Path & """", .UseShellExecute = True}
         Process.Start(Psi)
     End Sub
 
