@@ -61,6 +61,20 @@ Public Class ProgramRun
         Return WindowShows(title, seconds) AndAlso RunTool("xdotool", "key " & key, seconds)
     End Function
 
+    ''' <summary>
+    ''' Runs xdotool with the given arguments, as a user's mouse and keyboard would act.
+    ''' </summary>
+    Public Shared Function Xdo(arguments As String, Optional seconds As Integer = 60) As Boolean
+        Return RunTool("xdotool", arguments, seconds)
+    End Function
+
+    ''' <summary>
+    ''' Clicks at x, y inside the window whose title is given, once it shows.
+    ''' </summary>
+    Public Shared Function ClickIn(title As String, x As Integer, y As Integer, Optional button As Integer = 1) As Boolean
+        Return Xdo($"search --sync --onlyvisible --name ""^{title}$"" mousemove --window %1 {x} {y} click {button}")
+    End Function
+
     Public Shared Function WindowShows(title As String, Optional seconds As Integer = 60) As Boolean
         Return RunTool("xdotool", $"search --sync --onlyvisible --name ""^{title}$""", seconds)
     End Function

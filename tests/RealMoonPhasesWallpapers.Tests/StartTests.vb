@@ -4,6 +4,7 @@ Imports System.IO
 Imports Xunit
 Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
 
+<Collection("Desktop")>
 Public Class StartTests
 
     Private Shared Function German(name As String) As String
