@@ -241,6 +241,7 @@ Partial Public Class Form_Mainform
                         System.IO.File.Delete(Image_path)
                     End If
                 Catch ex As Exception
+                    msgbo = New Form_MessageBox
                     msgbo.Initialisiere(String.Format(My.Resources.Error_File_Can_Not_Be_Written_Info, Image_path, ex.Message), My.Resources.Error_File_Can_Not_Be_Written_Title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, 0, False)
                     msgbo.Dispose()
                     Exit Sub
@@ -250,6 +251,7 @@ Partial Public Class Form_Mainform
                         System.IO.File.Delete(Xml_path)
                     End If
                 Catch ex As Exception
+                    msgbo = New Form_MessageBox
                     msgbo.Initialisiere(String.Format(My.Resources.Error_File_Can_Not_Be_Written_Info, Xml_path, ex.Message), My.Resources.Error_File_Can_Not_Be_Written_Title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, 0, False)
                     msgbo.Dispose()
                 End Try
@@ -258,6 +260,7 @@ Partial Public Class Form_Mainform
                         System.IO.File.Delete(bak_path)
                     End If
                 Catch ex As Exception
+                    msgbo = New Form_MessageBox
                     msgbo.Initialisiere(String.Format(My.Resources.Error_File_Can_Not_Be_Written_Info, bak_path, ex.Message), My.Resources.Error_File_Can_Not_Be_Written_Title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, 0, False)
                     msgbo.Dispose()
                 End Try
@@ -275,9 +278,8 @@ Partial Public Class Form_Mainform
         Dim Log_Text As String = System.DateTime.Now & " - " & My.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Log_File_Open_Image_In_External_App, Current.Current_Preview_Image_Source_Path, System.IO.Path.GetFileName(ImageEditor))
         LogZeile = vbCrLf & Log_Text
         Append_Application_LogZeile()
-        ' Both the program and the argument are quoted so paths containing spaces reach the editor
-        ' intact.
-        Dim Psi As New ProcessStartInfo With {.FileName = """" & ImageEditor & """", .Arguments = """" & Image_Path & """", .UseShellExecute = True}
+        ' The argument is quoted so paths containing spaces reach the editor intact.
+        Dim Psi As New ProcessStartInfo With {.FileName = ImageEditor, .Arguments = """" & Image_Path & """", .UseShellExecute = True}
         Process.Start(Psi)
     End Sub
 

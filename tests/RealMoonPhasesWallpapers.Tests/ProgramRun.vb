@@ -68,8 +68,22 @@ Public Class ProgramRun
     ''' Clicks (button 1 left, 3 right) into the window whose title is given, once it shows.
     ''' </summary>
     Public Shared Function Click(title As String, Optional button As Integer = 1, Optional seconds As Integer = 60) As Boolean
+        Return ClickIn(title, 5, 5, button, seconds)
+    End Function
+
+    ''' <summary>
+    ''' Clicks at x, y inside the window whose title is given, once it shows.
+    ''' </summary>
+    Public Shared Function ClickIn(title As String, x As Integer, y As Integer, Optional button As Integer = 1, Optional seconds As Integer = 60) As Boolean
         ' Retried: a window that Mono replaces between the search and the click fails the call.
-        Return WaitFor(Function() RunTool("xdotool", $"search --sync --onlyvisible --name ""^{title}$"" mousemove --window %1 5 5 click {button}", seconds), seconds)
+        Return WaitFor(Function() Xdo($"search --sync --onlyvisible --name ""^{title}$"" mousemove --window %1 {x} {y} click {button}", seconds), seconds)
+    End Function
+
+    ''' <summary>
+    ''' Runs xdotool with the given arguments, as a user's mouse and keyboard would act.
+    ''' </summary>
+    Public Shared Function Xdo(arguments As String, Optional seconds As Integer = 60) As Boolean
+        Return RunTool("xdotool", arguments, seconds)
     End Function
 
     ''' <summary>
