@@ -138,4 +138,84 @@ Public Class Issue6Tests
         End Try
     End Sub
 
+    ' Places of the default-moon toggle, the moon-shadow and width boxes, the change-all buttons
+    ' and the preview; a context-menu entry lies 160 right of the click, 12 (first) / 70 (third) down.
+    Private Const PanDefaultMoon As Integer = 211, PanY As Integer = 53
+    Private Const PreviewX As Integer = 700, PreviewY As Integer = 400
+
+    Private Shared Function Settings(run As ProgramRun) As Newtonsoft.Json.Linq.JObject
+        Return Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(run.AppData, "settings.json")))
+    End Function
+
+    <Fact>
+    Public Sub DefaultMoonImage_ContextMenuTakesTheImageAsDefault_TheToggleShowsIt()
+        Dim run As New ProgramRun()
+        Dim app = OpenImagePage(run, "Alpha")
+        Try
+            ShowImagePage()
+            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
+            Assert.True(Click(PreviewX, PreviewY, 3))
+            Assert.True(Click(PreviewX + 160, PreviewY + 12))
+            Assert.True(ProgramRun.WindowShows("Als Standard-Mondhintergrund .*bernehmen"))
+            Assert.True(ProgramRun.Click("Ja"))
+            Dim image = Path.Combine(run.Archive, "Alpha.png")
+            Assert.True(ProgramRun.WaitFor(Function() CStr(Settings(run)("Default_Moon_Image_Background_Image_Path")) = image, 10))
+            ' The toggle shows the default moon wallpaper, the fast setting on its brightness.
+            Assert.True(Click(PanDefaultMoon, PanY))
+            Assert.True(ProgramRun.WaitFor(Function() ProgramRun.WindowShows("Hintergrundbild - Helligkeit:", 2), 20))
+        Finally
+            Quit(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WallpaperWidth_AndThePreviewColour_AreSaved()
+        Dim run As New ProgramRun()
+        Dim app = OpenImagePage(run, "Alpha")
+        Try
+            ShowImagePage()
+            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
+            Assert.True(Click(400, 90))
+            Assert.True(ProgramRun.Xdo("key ctrl+a type 800"))
+            Assert.True(ProgramRun.Xdo("key Tab"))
+            Assert.True(ProgramRun.WaitFor(Function() CInt(Settings(run)("Common_Wallpaper_Image_Size_Width")) = 800, 10))
+            Assert.True(Click(PreviewX, PreviewY, 3))
+            Assert.True(Click(PreviewX + 160, PreviewY + 70))
+            ' The colour dialog: the red base colour (left of and above its OK button), then OK.
+            Assert.True(ProgramRun.ClickIn("OK", 10, -217))
+            Assert.True(ProgramRun.Click("OK"))
+            Assert.True(ProgramRun.WaitFor(Function() CStr(Settings(run)("GUI_Color_Regular_GUI_Background_Preview")) = "Red", 10))
+        Finally
+            Quit(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ChangeAll_AddsTheOffsetWithBackups_DiscardRestoresThem()
+        Dim run As New ProgramRun()
+        Dim app = OpenImagePage(run, "Alpha", "Beta")
+        Dim shadow = Function(name As String) CInt(Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(run.Archive, name & ".json")))("Moon_Image_Moon_Shadow"))
+        Try
+            ShowImagePage()
+            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
+            ' Enter the moon-shadow box, then Btn_Change_All with an offset of 10.
+            Assert.True(Click(700, 121))
+            Assert.True(Click(1047, 222))
+            Assert.True(ProgramRun.WindowShows("Versatz f.*r alle Bilder"))
+            Assert.True(ProgramRun.Xdo("key ctrl+a type 10"))
+            Assert.True(ProgramRun.Xdo("key Return"))
+            Assert.True(ProgramRun.Click("Ja"))
+            Assert.True(ProgramRun.WaitFor(Function() shadow("Alpha") = 138 AndAlso shadow("Beta") = 138, 10))
+            Assert.True(File.Exists(Path.Combine(run.Archive, "Beta.bak")))
+            Assert.True(ProgramRun.Click("OK"))
+            Thread.Sleep(1500)
+            ' Btn_Discard_Change_All copies every .bak back.
+            Assert.True(Click(1081, 222))
+            Assert.True(ProgramRun.Click("Ja"))
+            Assert.True(ProgramRun.WaitFor(Function() shadow("Alpha") = 128 AndAlso shadow("Beta") = 128, 10))
+        Finally
+            Quit(app)
+        End Try
+    End Sub
+
 End Class
