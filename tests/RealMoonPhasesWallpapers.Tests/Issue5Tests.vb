@@ -11,10 +11,6 @@ Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
 <Collection("Desktop")>
 Public Class Issue5Tests
 
-    Private Shared Function German(name As String) As String
-        Return Res.ResourceManager.GetString(name, New CultureInfo("de"))
-    End Function
-
     ''' <summary>Three archive images and settings without a timer; Sea is switched off.</summary>
     Private Shared Function Prepared(Optional extra As Dictionary(Of String, Object) = Nothing) As ProgramRun
         Dim run As New ProgramRun()
@@ -60,7 +56,7 @@ Public Class Issue5Tests
                 Next
                 Assert.All(seen, Sub(n) Assert.Matches("^(Forest|Night)\+Moon_\d{3}\+.*\.bmp$", n))
                 Assert.Equal(Path.Combine(run.AppData, "Temp"), Path.GetDirectoryName(run.DesktopWallpaper))
-                Assert.Contains(String.Format(German("Log_File_Create_Background_Image_Change_Manual"), German("Log_File_Created_Wallpaper_Change_Next"), "Night.png"), run.LogText)
+                Assert.Contains(String.Format(ProgramRun.German("Log_File_Create_Background_Image_Change_Manual"), ProgramRun.German("Log_File_Created_Wallpaper_Change_Next"), "Night.png"), run.LogText)
                 ' The first visit of an image writes its settings beside it.
                 Assert.True(File.Exists(Path.Combine(run.Archive, "Forest.json")))
                 Assert.True(File.Exists(Path.Combine(run.Archive, "Night.json")))
@@ -98,7 +94,7 @@ Public Class Issue5Tests
             Try
                 Assert.True(ClickUntil("Windows-Aufgabenplanung:", Function() Directory.Exists(tasks) AndAlso Directory.GetFiles(tasks, "*.xml").Length = 1))
                 Dim task = File.ReadAllText(Directory.GetFiles(tasks, "*.xml")(0))
-                Assert.Contains($"Name=""{German("TaskScheduler_Task_Name")}""", task)
+                Assert.Contains($"Name=""{ProgramRun.German("TaskScheduler_Task_Name")}""", task)
                 Assert.Contains("Interval=""PT7M""", task)
                 Assert.Contains("Arguments=""/task""", task)
                 Assert.True(ClickUntil("Keine automatische Aktualisierung", Function() Directory.GetFiles(tasks, "*.xml").Length = 0))
@@ -142,7 +138,7 @@ Public Class Issue5Tests
             Try
                 ' The start-up run of the app timer is the last of the interval: it switches the image.
                 Assert.True(ProgramRun.WaitFor(Function() Path.GetFileName(run.DesktopWallpaper).StartsWith("Forest+Moon_"), 90))
-                Assert.Contains(String.Format(German("Log_File_Create_Background_Image_Change_Timer"), German("Log_File_Created_Wallpaper_Change_Next"), "Forest.png"), run.LogText)
+                Assert.Contains(String.Format(ProgramRun.German("Log_File_Create_Background_Image_Change_Timer"), ProgramRun.German("Log_File_Created_Wallpaper_Change_Next"), "Forest.png"), run.LogText)
                 Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Compare_Interval_Timer_Counter") = 3, 10))
             Finally
                 If Not app.HasExited Then app.Kill()

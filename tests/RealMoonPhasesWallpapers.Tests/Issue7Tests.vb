@@ -13,13 +13,9 @@ Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
 <Collection("Desktop")>
 Public Class Issue7Tests
 
-    Private Shared Function German(name As String) As String
-        Return Res.ResourceManager.GetString(name, New CultureInfo("de"))
-    End Function
-
     ''' <summary>A German text as a window title pattern (xdotool matches bytes, so umlauts match any).</summary>
     Private Shared Function Title(name As String) As String
-        Dim text = German(name).Replace(".", "\.").Replace("(", "\(").Replace(")", "\)")
+        Dim text = ProgramRun.German(name).Replace(".", "\.").Replace("(", "\(").Replace(")", "\)")
         Return String.Concat(text.Select(Function(c) If(AscW(c) > 127, ".+", c.ToString())))
     End Function
 
@@ -39,7 +35,7 @@ Public Class Issue7Tests
 
     ''' <summary>Started: the first log line is written, and the start-up that follows it, which ignores clicks, is over.</summary>
     Private Shared Function Started(run As ProgramRun) As Boolean
-        If Not ProgramRun.WaitFor(Function() run.LogText.Contains(German("Log_File_App") & ": ")) Then Return False
+        If Not ProgramRun.WaitFor(Function() run.LogText.Contains(ProgramRun.German("Log_File_App") & ": ")) Then Return False
         Threading.Thread.Sleep(3000)
         Return True
     End Function
@@ -74,7 +70,7 @@ Public Class Issue7Tests
                 File.WriteAllText(Path.Combine(run.AppData, "Temp", "left.bmp"), "")
                 Assert.True(ProgramRun.Click(Title("Btn_Close_Application")))
                 Assert.True(app.WaitForExit(30000))
-                Assert.EndsWith(German("Log_File_App_Closed"), run.LogText.TrimEnd())
+                Assert.EndsWith(ProgramRun.German("Log_File_App_Closed"), run.LogText.TrimEnd())
                 Assert.False(File.Exists(Path.Combine(run.AppData, "Temp", "left.bmp")))
                 Assert.Equal(3, Setting(run, "GUI_Active_Page").Value(Of Integer)())
             Finally
@@ -92,7 +88,7 @@ Public Class Issue7Tests
                 ' Clamped to the last page, Help: the manual opens in the desktop's PDF viewer.
                 Assert.True(ProgramRun.Click(Title("PDF_Manual_Name") & " .*"))
                 Assert.True(ProgramRun.WindowShows(Title("PDF_Manual_Name") & "\.pdf.*"))
-                CloseViewerOf(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, German("PDF_Manual_Name") & ".pdf"))
+                CloseViewerOf(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ProgramRun.German("PDF_Manual_Name") & ".pdf"))
 
                 ' Restart as normal user: the launcher starts the program again once this one ended.
                 ' The first click after the viewer closed may only bring the window back to the front.
@@ -101,10 +97,10 @@ Public Class Issue7Tests
                 Assert.True(ProgramRun.WindowShows(Title("Restart_Required_Title")))
                 Assert.True(ProgramRun.Click(Title("Btn_Yes")))
                 Assert.True(app.WaitForExit(30000))
-                Dim startLine = German("Log_File_Start_As_User").Split("("c)(0)
+                Dim startLine = ProgramRun.German("Log_File_Start_As_User").Split("("c)(0)
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({startLine}, StringSplitOptions.None).Length = 3))
                 Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click(Title("Btn_Close_Application")) AndAlso
-                    ProgramRun.WaitFor(Function() run.LogText.TrimEnd().EndsWith(German("Log_File_App_Closed")), 2)))
+                    ProgramRun.WaitFor(Function() run.LogText.TrimEnd().EndsWith(ProgramRun.German("Log_File_App_Closed")), 2)))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try

@@ -30,6 +30,11 @@ Public Class ProgramRun
         Next
     End Sub
 
+    ''' <summary>The program's text in its default language, German, as the tests read logs and titles.</summary>
+    Public Shared Function German(name As String) As String
+        Return Real_Moon_Phases_Wallpapers.My.Resources.Resources.ResourceManager.GetString(name, New Globalization.CultureInfo("de"))
+    End Function
+
     Public ReadOnly Property LogText As String
         Get
             Dim logFile = Path.Combine(AppData, "Real Moon Phases Wallpapers.log")

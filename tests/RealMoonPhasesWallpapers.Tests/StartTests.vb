@@ -7,10 +7,6 @@ Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
 <Collection("Desktop")>
 Public Class StartTests
 
-    Private Shared Function German(name As String) As String
-        Return Res.ResourceManager.GetString(name, New CultureInfo("de"))
-    End Function
-
     <Fact>
     Public Sub FirstStart_ShowsWindow_WritesSettings_AndSendsASecondStartBack()
         Dim run As New ProgramRun()
@@ -19,7 +15,7 @@ Public Class StartTests
                 ' No settings yet: the program says it uses the defaults.
                 Assert.True(ProgramRun.PressKeyIn(".*Information$", "Return"))
                 Assert.True(ProgramRun.WindowShows("Real Moon Phases Wallpapers - V1\.0\.0"))
-                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(German("Log_File_App") & ": ")))
+                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(ProgramRun.German("Log_File_App") & ": ")))
                 Assert.True(File.Exists(Path.Combine(run.AppData, "settings.json")))
                 Assert.True(Directory.Exists(Path.Combine(run.AppData, "Temp")))
                 Assert.True(Directory.Exists(run.Archive))
@@ -28,7 +24,7 @@ Public Class StartTests
                     Assert.True(ProgramRun.PressKeyIn(".*Information$", "Return"))
                     Assert.True(second.WaitForExit(60000))
                 End Using
-                Assert.Contains(German("Log_File_App_Restored"), run.LogText)
+                Assert.Contains(ProgramRun.German("Log_File_App_Restored"), run.LogText)
                 ' The first one runs on through its every-second checks.
                 Assert.False(app.WaitForExit(3000))
             Finally
@@ -62,8 +58,8 @@ Public Class StartTests
         Assert.Equal(Path.Combine(run.AppData, "Temp"), Path.GetDirectoryName(wallpaper))
         Assert.Matches("^(Night|Sea)\+Moon_\d{3}.*\.bmp$", Path.GetFileName(wallpaper))
         Assert.True(File.Exists(wallpaper))
-        Assert.Contains(German("Log_File_Task") & ": " & German("Log_File_App_Started_By_Task"), run.LogText)
-        Assert.Contains(German("Log_File_Task") & ": " & German("Log_File_App_Closed"), run.LogText)
+        Assert.Contains(ProgramRun.German("Log_File_Task") & ": " & ProgramRun.German("Log_File_App_Started_By_Task"), run.LogText)
+        Assert.Contains(ProgramRun.German("Log_File_Task") & ": " & ProgramRun.German("Log_File_App_Closed"), run.LogText)
     End Sub
 
 End Class
