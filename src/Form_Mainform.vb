@@ -140,6 +140,9 @@ Partial Public Class Form_Mainform
 
     Private Sub Form_Mainform_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim LogZeile As String = ""
+        ' Mono raises Load again when ShowInTaskbar recreates the handle (into the tray and back);
+        ' Windows raises it once.
+        If completedLoadAndShown Then Exit Sub
         ' When this returns True, nothing in this handler runs, including the handler and tooltip
         ' setup further down.
         If Not Task_Start.Pruefe_TaskStart() Then
@@ -320,7 +323,7 @@ Partial Public Class Form_Mainform
         End If
     End Sub
 
-    Private Sub StateChanged_Form_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
+    Friend Sub StateChanged_Form_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
         ' WindowState auf Minimized: Hauptfenster nicht nicht Mondbilder neu generieren
         If isloaded AndAlso isMainformResizing = False Then
             ' Hide form on minimy and show it again when maximized

@@ -851,6 +851,14 @@ Module NativeMethods
             MainInstance.BringToFront()
             MainInstance.Activate()
             MainInstance.WindowState = lastWindowState
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                ' Mono stacks the children in creation order once ShowInTaskbar has recreated the
+                ' handle (the GUI panel lay above the pages), and it keeps a minimized window's size,
+                ' so no SizeChanged follows the restore as on Windows.
+                MainInstance.SPC_Mainform.SendToBack()
+                MainInstance.SPC_Mainform.BringToFront()
+                MainInstance.StateChanged_Form_SizeChanged(MainInstance, EventArgs.Empty)
+            End If
 
             If App_Json_Config_Manager.Current.GUI_Active_Page = 2 Then
                 LogFile.ScrollLogToBottom()
