@@ -68,6 +68,25 @@ Public Class Issue5Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TrayMenu_ChangesTheWallpaper_AndATrayClickRepeatsTheChoice()
+        Dim run = Prepared(New Dictionary(Of String, Object) From {{"Settings_Start_App_Minimized", True}})
+        Using desktop As New ProgramRun.TrayDesktop(), app = run.Start()
+            Try
+                ' "Next wallpaper", below "open", "user manual", a separator and "previous wallpaper".
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.TrayDesktop.MenuEntry(894) AndAlso
+                    ProgramRun.WaitFor(Function() run.DesktopWallpaper <> "", 5), 90))
+                Dim first = Path.GetFileName(run.DesktopWallpaper)
+                Assert.Matches("^(Forest|Night)\+Moon_", first)
+                ' A single click repeats the last menu choice: the other image.
+                Assert.True(ProgramRun.TrayDesktop.ClickIcon(1))
+                Assert.True(ProgramRun.WaitFor(Function() Path.GetFileName(run.DesktopWallpaper) Like "*+Moon_*" AndAlso Path.GetFileName(run.DesktopWallpaper) <> first, 20))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>No key reaches RegisterHotKey here, so the test posts WM_HOTKEY into the form's message loop.</summary>
     <Fact>
     Public Sub Hotkeys_NextAndDefault_ReachTheFormAsWmHotkey()

@@ -44,6 +44,33 @@ Public Class Issue7Tests
         Return JObject.Parse(File.ReadAllText(Path.Combine(run.AppData, "settings.json")))(name)
     End Function
 
+    ''' <summary>The window's X posts WM_CLOSE; with minimize-at-X it goes into the tray, and one click on the icon brings it back usable.</summary>
+    <Fact>
+    Public Sub MinimizeAtX_GoesIntoTheTray_ASingleTrayClickRestoresAUsableWindow()
+        Dim run = Prepared(0)
+        Dim settingsFile = Path.Combine(run.AppData, "settings.json")
+        Dim settings = JObject.Parse(File.ReadAllText(settingsFile))
+        settings("Settings_Minimize_At_X") = True
+        settings("Settings_Open_From_Tray_With_Single_Click") = True
+        File.WriteAllText(settingsFile, settings.ToString())
+        Dim window = "Real Moon Phases Wallpapers - V1\.0\.0"
+        Using desktop As New ProgramRun.TrayDesktop(), app = run.Start()
+            Try
+                Assert.True(Started(run))
+                Assert.True(ProgramRun.PostMessage("^" & window, &H10, 0))
+                Assert.True(ProgramRun.WaitFor(Function() Not ProgramRun.WindowShows(window, 1), 20))
+                Assert.False(app.HasExited)
+                ' Clicked again while the icon is still on its way into the tray.
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.TrayDesktop.ClickIcon(1) AndAlso ProgramRun.WindowShows(window, 5), 30))
+                ' The pages lie above the start-up panel again: a page label takes the click once the restore is done.
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.ClickIn(window, 40, 65, seconds:=5) AndAlso
+                    ProgramRun.WaitFor(Function() Setting(run, "GUI_Active_Page").Value(Of Integer)() = 1, 3), 30))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SettingsPage_OptionAndAutostartModes_AreSavedAndApplied_CloseLogsAndSaves()
         Dim run = Prepared(3)

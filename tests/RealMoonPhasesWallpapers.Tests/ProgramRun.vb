@@ -170,6 +170,37 @@ Public Class ProgramRun
         Return condition()
     End Function
 
+    ''' <summary>
+    ''' A window manager and a tray on the test display (openbox, and trayer at the bottom right of the
+    ''' 1600x1000 screen), as a desktop has them; ended by Dispose.
+    ''' </summary>
+    Public Class TrayDesktop
+        Implements IDisposable
+
+        Private ReadOnly shell As Process() = {Process.Start("openbox"),
+            Process.Start("trayer", "--edge bottom --align right --widthtype pixel --width 200 --height 32")}
+
+        ''' <summary>Clicks the program's icon, the only one in the tray, at its right end; the pointer
+        ''' comes from elsewhere, as a hand's does (Mono takes no click on an icon the pointer never entered).</summary>
+        Public Shared Function ClickIcon(button As Integer) As Boolean
+            Return Xdo($"mousemove 1500 900 sleep 0.3 mousemove 1587 981 click {button}")
+        End Function
+
+        ''' <summary>Opens the icon's menu, which opens above it, and clicks the entry at height y.</summary>
+        Public Shared Function MenuEntry(y As Integer) As Boolean
+            If Not ClickIcon(3) Then Return False
+            Thread.Sleep(2000)
+            Return Xdo($"mousemove 1382 {y} click 1")
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            For Each p In shell
+                p.Kill()
+                p.Dispose()
+            Next
+        End Sub
+    End Class
+
     Public Shared Function RepoRoot() As String
         Dim dir = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         While Not Directory.Exists(Path.Combine(dir.FullName, "stubs"))
