@@ -174,13 +174,11 @@ Public Class Issue6Tests
         Dim app = OpenImagePage(run, "Alpha")
         Try
             ShowImagePage()
-            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
-            Assert.True(Click(400, 90))
-            Assert.True(ProgramRun.Xdo("key ctrl+a type 800"))
-            Assert.True(ProgramRun.Xdo("key Tab"))
-            Assert.True(ProgramRun.WaitFor(Function() CInt(Settings(run)("Common_Wallpaper_Image_Size_Width")) = 800, 10))
-            Assert.True(Click(PreviewX, PreviewY, 3))
-            Assert.True(Click(PreviewX + 160, PreviewY + 70))
+            ' Typed again until the start-up's preview work is done and keys reach the page.
+            Assert.True(ProgramRun.WaitFor(Function() Click(400, 90) AndAlso ProgramRun.Xdo("key ctrl+a type 800") AndAlso ProgramRun.Xdo("key Tab") AndAlso
+                ProgramRun.WaitFor(Function() CInt(Settings(run)("Common_Wallpaper_Image_Size_Width")) = 800, 5), 90))
+            Assert.True(ProgramRun.WaitFor(Function() Click(PreviewX, PreviewY, 3) AndAlso Click(PreviewX + 160, PreviewY + 70) AndAlso
+                ProgramRun.WindowShows("OK", 5), 60))
             ' The colour dialog: the red base colour (left of and above its OK button), then OK.
             Assert.True(ProgramRun.ClickIn("OK", 10, -217))
             Assert.True(ProgramRun.Click("OK"))
@@ -197,11 +195,10 @@ Public Class Issue6Tests
         Dim shadow = Function(name As String) CInt(Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(run.Archive, name & ".json")))("Moon_Image_Moon_Shadow"))
         Try
             ShowImagePage()
-            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
-            ' Enter the moon-shadow box, then Btn_Change_All with an offset of 10.
-            Assert.True(Click(700, 121))
-            Assert.True(Click(1047, 222))
-            Assert.True(ProgramRun.WindowShows("Versatz f.*r alle Bilder"))
+            ' Enter the moon-shadow box, then Btn_Change_All with an offset of 10; again until the
+            ' start-up's preview work is done and clicks reach the page.
+            Assert.True(ProgramRun.WaitFor(Function() Click(700, 121) AndAlso Click(1047, 222) AndAlso
+                ProgramRun.WindowShows("Versatz f.*r alle Bilder", 5), 90))
             Assert.True(ProgramRun.Xdo("key ctrl+a type 10"))
             Assert.True(ProgramRun.Xdo("key Return"))
             Assert.True(ProgramRun.Click("Ja"))
