@@ -105,6 +105,20 @@ Public Class Issue5Tests
         End Using
     End Sub
 
+    Private Const Main = "Real Moon Phases Wallpapers - V.*"
+
+    ''' <summary>Selects and copies the text of the box at x, y of the main window, as a user would, and reads the clipboard.</summary>
+    Private Shared Function CopiedText(x As Integer, y As Integer) As String
+        Dim text = ""
+        If ProgramRun.ClickIn(Main, x, y) AndAlso ProgramRun.Xdo("key ctrl+a ctrl+c") Then
+            Dim reader As New Threading.Thread(Sub() text = Windows.Forms.Clipboard.GetText())
+            reader.SetApartmentState(Threading.ApartmentState.STA)
+            reader.Start()
+            reader.Join()
+        End If
+        Return text
+    End Function
+
     <Fact>
     Public Sub TaskTimer_RegistersTheTaskWithItsInterval_NoTimerRemovesIt()
         Dim run = Prepared(New Dictionary(Of String, Object) From {{"Timer_Update_Task_Timer_Interval", 7}})
@@ -116,6 +130,10 @@ Public Class Issue5Tests
                 Assert.Contains($"Name=""{ProgramRun.German("TaskScheduler_Task_Name")}""", task)
                 Assert.Contains("Interval=""PT7M""", task)
                 Assert.Contains("Arguments=""/task""", task)
+                ' The page shows the next run, at most one interval away; its up arrow rewrites the task.
+                Assert.Matches("^N.chste Aktualisierung in 00:0[0-6]:\d\d$", CopiedText(850, 335))
+                Assert.True(ProgramRun.ClickIn(Main, 648, 330))
+                Assert.True(ProgramRun.WaitFor(Function() File.ReadAllText(Directory.GetFiles(tasks, "*.xml")(0)).Contains("Interval=""PT8M"""), 10))
                 Assert.True(ClickUntil("Keine automatische Aktualisierung", Function() Directory.GetFiles(tasks, "*.xml").Length = 0))
             Finally
                 If Not app.HasExited Then app.Kill()
