@@ -217,4 +217,19 @@ Public Class Issue5Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PreviewButton_SetsTheShownImageWithItsMoonAsWallpaper()
+        Dim run = Prepared()
+        Using app = run.Start()
+            Try
+                ' The preview opens on the first image of the archive, Forest.
+                Assert.True(ClickUntil("Vorschau", Function() ProgramRun.WindowShows(ProgramRun.German("Btn_Set_As_Wallpaper"), 1)))
+                Assert.True(ClickUntil(ProgramRun.German("Btn_Set_As_Wallpaper"), Function() Path.GetFileName(run.DesktopWallpaper) Like "Forest+Moon_*.bmp"))
+                Assert.Contains(String.Format(ProgramRun.German("Log_File_Set_Wallpaper_From_Preview"), Path.GetFileName(run.DesktopWallpaper)), run.LogText)
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
 End Class
