@@ -232,4 +232,30 @@ Public Class Issue5Tests
         End Using
     End Sub
 
+    ''' <summary>Opens the main window's menu "Hintergrundbild" and clicks its entry at height y; true once the question shows.</summary>
+    Private Shared Function WallpaperMenu(y As Integer) As Boolean
+        Return ProgramRun.WaitFor(Function() ProgramRun.Xdo($"search --sync --onlyvisible --name ""^{Main}$"" mousemove --window %1 170 12 click 1 sleep 1 mousemove --window %1 227 {y} click 1", 10) AndAlso
+            ProgramRun.WindowShows("Ja", 3), 90)
+    End Function
+
+    <Fact>
+    Public Sub WallpaperMenu_SavesTheWindowsWallpaper_AndRestoresItAfterAChange()
+        Dim run = Prepared()
+        ' Windows keeps the path of its wallpaper in the registry; here it is the unused Sea.
+        Dim windows = Path.Combine(run.Archive, "Sea.png")
+        File.WriteAllText(Path.Combine(run.Home, ".mono", "registry", "CurrentUser", "software", "microsoft", "windows", "currentversion", "explorer", "wallpapers", "values.xml"),
+            New XElement("values", New XElement("value", New XAttribute("name", "CurrentWallpaperPath"), New XAttribute("type", "string"), windows)).ToString())
+        Using app = run.Start()
+            Try
+                Assert.True(WallpaperMenu(37) AndAlso ProgramRun.Click("Ja"))
+                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(String.Format(ProgramRun.German("Backup_Wallpaper_Info"), windows)), 10))
+                Assert.True(ClickUntil("N.+chstes Hintergrundbild", Function() Path.GetFileName(run.DesktopWallpaper) Like "Forest+Moon_*"))
+                Assert.True(WallpaperMenu(60) AndAlso ProgramRun.Click("Ja"))
+                Assert.True(ProgramRun.WaitFor(Function() run.DesktopWallpaper = windows, 10))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
 End Class
