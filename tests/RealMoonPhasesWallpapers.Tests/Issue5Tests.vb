@@ -105,6 +105,20 @@ Public Class Issue5Tests
         End Using
     End Sub
 
+    Private Const Main = "Real Moon Phases Wallpapers - V.*"
+
+    ''' <summary>Selects and copies the text of the box at x, y of the main window, as a user would, and reads the clipboard.</summary>
+    Private Shared Function CopiedText(x As Integer, y As Integer) As String
+        Dim text = ""
+        If ProgramRun.ClickIn(Main, x, y) AndAlso ProgramRun.Xdo("key ctrl+a ctrl+c") Then
+            Dim reader As New Threading.Thread(Sub() text = Windows.Forms.Clipboard.GetText())
+            reader.SetApartmentState(Threading.ApartmentState.STA)
+            reader.Start()
+            reader.Join()
+        End If
+        Return text
+    End Function
+
     <Fact>
     Public Sub TaskTimer_RegistersTheTaskWithItsInterval_NoTimerRemovesIt()
         Dim run = Prepared(New Dictionary(Of String, Object) From {{"Timer_Update_Task_Timer_Interval", 7}})
@@ -116,6 +130,10 @@ Public Class Issue5Tests
                 Assert.Contains($"Name=""{ProgramRun.German("TaskScheduler_Task_Name")}""", task)
                 Assert.Contains("Interval=""PT7M""", task)
                 Assert.Contains("Arguments=""/task""", task)
+                ' The page shows the next run, at most one interval away; its up arrow rewrites the task.
+                Assert.Matches("^N.chste Aktualisierung in 00:0[0-6]:\d\d$", CopiedText(850, 335))
+                Assert.True(ProgramRun.ClickIn(Main, 648, 330))
+                Assert.True(ProgramRun.WaitFor(Function() File.ReadAllText(Directory.GetFiles(tasks, "*.xml")(0)).Contains("Interval=""PT8M"""), 10))
                 Assert.True(ClickUntil("Keine automatische Aktualisierung", Function() Directory.GetFiles(tasks, "*.xml").Length = 0))
             Finally
                 If Not app.HasExited Then app.Kill()
@@ -197,6 +215,47 @@ Public Class Issue5Tests
         Finally
             App_Json_Config_Manager.Current = saved
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub PreviewButton_SetsTheShownImageWithItsMoonAsWallpaper()
+        Dim run = Prepared()
+        Using app = run.Start()
+            Try
+                ' The preview opens on the first image of the archive, Forest.
+                Assert.True(ClickUntil("Vorschau", Function() ProgramRun.WindowShows(ProgramRun.German("Btn_Set_As_Wallpaper"), 1)))
+                Assert.True(ClickUntil(ProgramRun.German("Btn_Set_As_Wallpaper"), Function() Path.GetFileName(run.DesktopWallpaper) Like "Forest+Moon_*.bmp"))
+                Assert.Contains(String.Format(ProgramRun.German("Log_File_Set_Wallpaper_From_Preview"), Path.GetFileName(run.DesktopWallpaper)), run.LogText)
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Opens the main window's menu "Hintergrundbild" and clicks its entry at height y; true once the question shows.</summary>
+    Private Shared Function WallpaperMenu(y As Integer) As Boolean
+        Return ProgramRun.WaitFor(Function() ProgramRun.Xdo($"search --sync --onlyvisible --name ""^{Main}$"" mousemove --window %1 170 12 click 1 sleep 1 mousemove --window %1 227 {y} click 1", 10) AndAlso
+            ProgramRun.WindowShows("Ja", 3), 90)
+    End Function
+
+    <Fact>
+    Public Sub WallpaperMenu_SavesTheWindowsWallpaper_AndRestoresItAfterAChange()
+        Dim run = Prepared()
+        ' Windows keeps the path of its wallpaper in the registry; here it is the unused Sea.
+        Dim windows = Path.Combine(run.Archive, "Sea.png")
+        File.WriteAllText(Path.Combine(run.Home, ".mono", "registry", "CurrentUser", "software", "microsoft", "windows", "currentversion", "explorer", "wallpapers", "values.xml"),
+            New XElement("values", New XElement("value", New XAttribute("name", "CurrentWallpaperPath"), New XAttribute("type", "string"), windows)).ToString())
+        Using app = run.Start()
+            Try
+                Assert.True(WallpaperMenu(37) AndAlso ProgramRun.Click("Ja"))
+                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(String.Format(ProgramRun.German("Backup_Wallpaper_Info"), windows)), 10))
+                Assert.True(ClickUntil("N.+chstes Hintergrundbild", Function() Path.GetFileName(run.DesktopWallpaper) Like "Forest+Moon_*"))
+                Assert.True(WallpaperMenu(60) AndAlso ProgramRun.Click("Ja"))
+                Assert.True(ProgramRun.WaitFor(Function() run.DesktopWallpaper = windows, 10))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
     End Sub
 
 End Class
