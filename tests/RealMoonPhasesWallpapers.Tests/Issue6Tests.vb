@@ -218,4 +218,27 @@ Public Class Issue6Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CleanJson_RemovesTheOldMoonAgeKeyFromEveryImageJson()
+        Dim run As New ProgramRun()
+        Dim app = OpenImagePage(run, "Alpha", "Beta")
+        Dim json = Function(name As String) Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(run.Archive, name & ".json")))
+        Try
+            Assert.True(ProgramRun.WindowShows(Main))
+            Thread.Sleep(5000) ' the start-up's work done
+            For Each name In {"Alpha", "Beta"}
+                File.WriteAllText(Path.Combine(run.Archive, name & ".json"), "{""Manual_Moon_Image_Moon_Age"": 3.5, ""Moon_Image_Moon_Age"": 3.5}")
+            Next
+            ' Button4 on the Application page, the page shown at the start.
+            Assert.True(ProgramRun.Click("JSON bereinigen"))
+            Thread.Sleep(1500)
+            For Each name In {"Alpha", "Beta"}
+                Assert.Null(json(name)("Moon_Image_Moon_Age"))
+                Assert.Equal(3.5, CDbl(json(name)("Manual_Moon_Image_Moon_Age")))
+            Next
+        Finally
+            Quit(app)
+        End Try
+    End Sub
+
 End Class
