@@ -372,6 +372,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
             MainInstance.Update_VScroll_Preview_Moon_Location_Tooltip()
             InternalUpdate = False
         End If
+        MainInstance.Update_Buttons_Preview(False)
         Preview.isLoaded = True
         Asked_Save_Image = False
     End Sub

@@ -241,4 +241,24 @@ Public Class Issue6Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ManualAgeBox_ShowsWhileChecked_TheDefaultMoonToggleLoadsItsOwnState()
+        Dim run As New ProgramRun()
+        Dim app = OpenImagePage(run, "Alpha")
+        ' The manual age box (the image's stored age 14.765294) in place of the read-only one.
+        Dim ageBox = Function() ProgramRun.WindowShows("14[.,]77", 2)
+        Try
+            ShowImagePage()
+            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
+            Assert.False(ageBox())
+            Assert.True(Click(640, 153)) ' Chb_Moon_Age
+            Assert.True(ProgramRun.WaitFor(ageBox, 10))
+            ' The default moon wallpaper's settings use no manual age: the box goes again.
+            Assert.True(Click(PanDefaultMoon, PanY))
+            Assert.True(ProgramRun.WaitFor(Function() Not ageBox(), 20))
+        Finally
+            Quit(app)
+        End Try
+    End Sub
+
 End Class
