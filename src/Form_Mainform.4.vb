@@ -133,9 +133,9 @@ Partial Public Class Form_Mainform
 
     Private Sub Btn_Flip_Background_Image_Horizontal_Click(sender As Object, e As EventArgs) Handles Btn_Flip_Background_Image_Horizontal.Click
         Current_Control = CType(sender, Control)
-        If IO.File.Exists(App_Json_Config_Manager.Current.Current_Wallpaper_Image_Source_Path) Then
+        If IO.File.Exists(App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path) Then
             ' Toggles the flip, so a second press restores the original orientation. This only
-            ' works when the current wallpaper source file exists.
+            ' works when the previewed image's file exists.
             Preview_Flip_Background_Horizontal = Not Preview_Flip_Background_Horizontal
             Check_Preview_Changed()
             RenderPreview(False)
@@ -144,7 +144,7 @@ Partial Public Class Form_Mainform
 
     Private Sub Btn_Flip_Background_Image_Vertical_Click(sender As Object, e As EventArgs) Handles Btn_Flip_Background_Image_Vertical.Click
         Current_Control = CType(sender, Control)
-        If IO.File.Exists(App_Json_Config_Manager.Current.Current_Wallpaper_Image_Source_Path) Then
+        If IO.File.Exists(App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path) Then
             Preview_Flip_Background_Vertical = Not Preview_Flip_Background_Vertical
             Check_Preview_Changed()
             RenderPreview(False)

@@ -23,7 +23,9 @@ Public Class Issue6Tests
         Directory.CreateDirectory(run.Archive)
         Directory.CreateDirectory(run.AppData)
         For Each name In names
-            Using bmp As New Bitmap(3840, 2160)
+            Using bmp As New Bitmap(3840, 2160), g = Graphics.FromImage(bmp)
+                g.Clear(Color.Blue)
+                g.FillRectangle(Brushes.Red, 0, 0, 1920, 2160) ' left half red, so a flip shows
                 bmp.Save(Path.Combine(run.Archive, name & ".png"), Imaging.ImageFormat.Png)
             End Using
             File.WriteAllText(Path.Combine(run.Archive, name & ".json"), "{""Moon_Image_Moon_Shadow"": 128}")
@@ -256,6 +258,32 @@ Public Class Issue6Tests
             ' The default moon wallpaper's settings use no manual age: the box goes again.
             Assert.True(Click(PanDefaultMoon, PanY))
             Assert.True(ProgramRun.WaitFor(Function() Not ageBox(), 20))
+        Finally
+            Quit(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FlipBackground_AfterDeletingTheWallpapersImage_FlipsTheNextImage()
+        Dim run As New ProgramRun()
+        Dim app = OpenImagePage(run, "Alpha", "Beta")
+        Try
+            ShowImagePage()
+            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
+            ' Alpha becomes the wallpaper, then is deleted; Beta is shown.
+            Assert.True(ProgramRun.Click("Als Hintergrundbild festlegen"))
+            Thread.Sleep(3000)
+            Assert.True(Click(1305, ButtonsY))
+            Assert.True(ProgramRun.Click("Ja"))
+            Assert.True(ProgramRun.WindowShows("Dieses Bild verwenden \(1 von 1\)"))
+            ' Horizontal flip of the background, then Beta as wallpaper: its left edge is blue.
+            Assert.True(Click(918, 90))
+            Assert.True(ProgramRun.Click("Als Hintergrundbild festlegen"))
+            Assert.True(ProgramRun.WaitFor(Function() run.DesktopWallpaper.Contains("Beta+Moon_"), 20))
+            Thread.Sleep(1000)
+            Using bmp As New Bitmap(New MemoryStream(File.ReadAllBytes(run.DesktopWallpaper.Trim())))
+                Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(10, 600).ToArgb())
+            End Using
         Finally
             Quit(app)
         End Try
