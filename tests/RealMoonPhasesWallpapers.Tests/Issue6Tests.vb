@@ -23,7 +23,9 @@ Public Class Issue6Tests
         Directory.CreateDirectory(run.Archive)
         Directory.CreateDirectory(run.AppData)
         For Each name In names
-            Using bmp As New Bitmap(3840, 2160)
+            Using bmp As New Bitmap(3840, 2160), g = Graphics.FromImage(bmp)
+                g.Clear(Color.Blue)
+                g.FillRectangle(Brushes.Red, 0, 0, 1920, 2160) ' left half red, so a flip shows
                 bmp.Save(Path.Combine(run.Archive, name & ".png"), Imaging.ImageFormat.Png)
             End Using
             File.WriteAllText(Path.Combine(run.Archive, name & ".json"), "{""Moon_Image_Moon_Shadow"": 128}")
@@ -210,6 +212,75 @@ Public Class Issue6Tests
             Assert.True(Click(1081, 222))
             Assert.True(ProgramRun.Click("Ja"))
             Assert.True(ProgramRun.WaitFor(Function() shadow("Alpha") = 128 AndAlso shadow("Beta") = 128, 10))
+        Finally
+            Quit(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CleanJson_RemovesTheOldMoonAgeKeyFromEveryImageJson()
+        Dim run As New ProgramRun()
+        Dim app = OpenImagePage(run, "Alpha", "Beta")
+        Dim json = Function(name As String) Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(run.Archive, name & ".json")))
+        Try
+            Assert.True(ProgramRun.WindowShows(Main))
+            Thread.Sleep(5000) ' the start-up's work done
+            For Each name In {"Alpha", "Beta"}
+                File.WriteAllText(Path.Combine(run.Archive, name & ".json"), "{""Manual_Moon_Image_Moon_Age"": 3.5, ""Moon_Image_Moon_Age"": 3.5}")
+            Next
+            ' Button4 on the Application page, the page shown at the start.
+            Assert.True(ProgramRun.Click("JSON bereinigen"))
+            Thread.Sleep(1500)
+            For Each name In {"Alpha", "Beta"}
+                Assert.Null(json(name)("Moon_Image_Moon_Age"))
+                Assert.Equal(3.5, CDbl(json(name)("Manual_Moon_Image_Moon_Age")))
+            Next
+        Finally
+            Quit(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ManualAgeBox_ShowsWhileChecked_TheDefaultMoonToggleLoadsItsOwnState()
+        Dim run As New ProgramRun()
+        Dim app = OpenImagePage(run, "Alpha")
+        ' The manual age box (the image's stored age 14.765294) in place of the read-only one.
+        Dim ageBox = Function() ProgramRun.WindowShows("14[.,]77", 2)
+        Try
+            ShowImagePage()
+            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
+            Assert.False(ageBox())
+            Assert.True(Click(640, 153)) ' Chb_Moon_Age
+            Assert.True(ProgramRun.WaitFor(ageBox, 10))
+            ' The default moon wallpaper's settings use no manual age: the box goes again.
+            Assert.True(Click(PanDefaultMoon, PanY))
+            Assert.True(ProgramRun.WaitFor(Function() Not ageBox(), 20))
+        Finally
+            Quit(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FlipBackground_AfterDeletingTheWallpapersImage_FlipsTheNextImage()
+        Dim run As New ProgramRun()
+        Dim app = OpenImagePage(run, "Alpha", "Beta")
+        Try
+            ShowImagePage()
+            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
+            ' Alpha becomes the wallpaper, then is deleted; Beta is shown.
+            Assert.True(ProgramRun.Click("Als Hintergrundbild festlegen"))
+            Thread.Sleep(3000)
+            Assert.True(Click(1305, ButtonsY))
+            Assert.True(ProgramRun.Click("Ja"))
+            Assert.True(ProgramRun.WindowShows("Dieses Bild verwenden \(1 von 1\)"))
+            ' Horizontal flip of the background, then Beta as wallpaper: its left edge is blue.
+            Assert.True(Click(918, 90))
+            Assert.True(ProgramRun.Click("Als Hintergrundbild festlegen"))
+            Assert.True(ProgramRun.WaitFor(Function() run.DesktopWallpaper.Contains("Beta+Moon_"), 20))
+            Thread.Sleep(1000)
+            Using bmp As New Bitmap(New MemoryStream(File.ReadAllBytes(run.DesktopWallpaper.Trim())))
+                Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(10, 600).ToArgb())
+            End Using
         Finally
             Quit(app)
         End Try
