@@ -153,7 +153,7 @@ Partial Public Class Form_Mainform
 
     Private Sub Btn_Flip_Moon_Image_Horizontal_Click(sender As Object, e As EventArgs) Handles Btn_Flip_Moon_Image_Horizontal.Click
         Current_Control = CType(sender, Control)
-        If IO.File.Exists(App_Json_Config_Manager.Current.Current_Wallpaper_Image_Source_Path) Then
+        If IO.File.Exists(App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path) Then
             ' Both controls are set while InternalUpdate is True so their ValueChanged handlers
             ' stay idle. The preview is then checked and rendered once below.
             InternalUpdate = True
@@ -170,7 +170,7 @@ Partial Public Class Form_Mainform
 
     Private Sub Btn_Flip_Moon_Image_Vertical_Click(sender As Object, e As EventArgs) Handles Btn_Flip_Moon_Image_Vertical.Click
         Current_Control = CType(sender, Control)
-        If IO.File.Exists(App_Json_Config_Manager.Current.Current_Wallpaper_Image_Source_Path) Then
+        If IO.File.Exists(App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path) Then
             InternalUpdate = True
             ' Mirrors the moon across the wallpaper height. Example: height 1080 and Y 200 give
             ' 880. The result must fit the ranges of both NuD_Moon_Location_Y and the scrollbar.

@@ -600,7 +600,10 @@ Public Module Preview
             ' Combobox üben
             .DataSource = Nothing
             ' DataSource is cleared just above and set again below, so the list is read anew even
-            ' when WallpaperImagesList is the same instance.
+            ' when WallpaperImagesList is the same instance. Mono would keep that list's
+            ' CurrencyManager with its old position (past the end after a delete): a new
+            ' BindingContext gives a new one.
+            .BindingContext = New BindingContext()
             .DisplayMember = "FileName"
             .ValueMember = "FullPath"
             .DataSource = NativeMethods.WallpaperImagesList

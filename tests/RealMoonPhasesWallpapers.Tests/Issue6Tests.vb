@@ -155,10 +155,9 @@ Public Class Issue6Tests
         Dim app = OpenImagePage(run, "Alpha")
         Try
             ShowImagePage()
-            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
-            Assert.True(Click(PreviewX, PreviewY, 3))
-            Assert.True(Click(PreviewX + 160, PreviewY + 12))
-            Assert.True(ProgramRun.WindowShows("Als Standard-Mondhintergrund .*bernehmen"))
+            ' Again until the start-up's preview work is done and clicks reach the page.
+            Assert.True(ProgramRun.WaitFor(Function() Click(PreviewX, PreviewY, 3) AndAlso Click(PreviewX + 160, PreviewY + 12) AndAlso
+                ProgramRun.WindowShows("Als Standard-Mondhintergrund .*bernehmen", 5), 90))
             Assert.True(ProgramRun.Click("Ja"))
             Dim image = Path.Combine(run.Archive, "Alpha.png")
             Assert.True(ProgramRun.WaitFor(Function() CStr(Settings(run)("Default_Moon_Image_Background_Image_Path")) = image, 10))
@@ -223,14 +222,15 @@ Public Class Issue6Tests
         Dim app = OpenImagePage(run, "Alpha", "Beta")
         Dim json = Function(name As String) Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(run.Archive, name & ".json")))
         Try
-            Assert.True(ProgramRun.WindowShows(Main))
-            Thread.Sleep(5000) ' the start-up's work done
-            For Each name In {"Alpha", "Beta"}
-                File.WriteAllText(Path.Combine(run.Archive, name & ".json"), "{""Manual_Moon_Image_Moon_Age"": 3.5, ""Moon_Image_Moon_Age"": 3.5}")
-            Next
-            ' Button4 on the Application page, the page shown at the start.
-            Assert.True(ProgramRun.Click("JSON bereinigen"))
-            Thread.Sleep(1500)
+            ' Button4 on the Application page, the page shown at the start; again until the
+            ' start-up's work is done and the click is taken.
+            Assert.True(ProgramRun.WaitFor(Function()
+                                               For Each name In {"Alpha", "Beta"}
+                                                   File.WriteAllText(Path.Combine(run.Archive, name & ".json"), "{""Manual_Moon_Image_Moon_Age"": 3.5, ""Moon_Image_Moon_Age"": 3.5}")
+                                               Next
+                                               Return ProgramRun.Click("JSON bereinigen", seconds:=5) AndAlso
+                                                   ProgramRun.WaitFor(Function() Not File.ReadAllText(Path.Combine(run.Archive, "Beta.json")).Contains("""Moon_Image_Moon_Age"""), 3)
+                                           End Function, 90))
             For Each name In {"Alpha", "Beta"}
                 Assert.Null(json(name)("Moon_Image_Moon_Age"))
                 Assert.Equal(3.5, CDbl(json(name)("Manual_Moon_Image_Moon_Age")))
@@ -248,10 +248,9 @@ Public Class Issue6Tests
         Dim ageBox = Function() ProgramRun.WindowShows("14[.,]77", 2)
         Try
             ShowImagePage()
-            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
             Assert.False(ageBox())
-            Assert.True(Click(640, 153)) ' Chb_Moon_Age
-            Assert.True(ProgramRun.WaitFor(ageBox, 10))
+            ' Chb_Moon_Age, again until the start-up's preview work is done and clicks reach the page.
+            Assert.True(ProgramRun.WaitFor(Function() Click(640, 153) AndAlso ProgramRun.WaitFor(ageBox, 5), 90))
             ' The default moon wallpaper's settings use no manual age: the box goes again.
             Assert.True(Click(PanDefaultMoon, PanY))
             Assert.True(ProgramRun.WaitFor(Function() Not ageBox(), 20))
@@ -261,22 +260,22 @@ Public Class Issue6Tests
     End Sub
 
     <Fact>
-    Public Sub FlipBackground_AfterDeletingTheWallpapersImage_FlipsTheNextImage()
+    Public Sub FlipBackground_AfterDeletingTheWallpapersImage_TheLastOne_FlipsTheOneLeft()
         Dim run As New ProgramRun()
         Dim app = OpenImagePage(run, "Alpha", "Beta")
         Try
             ShowImagePage()
-            Thread.Sleep(5000) ' the start-up's preview work done, clicks and keys reach the page
-            ' Alpha becomes the wallpaper, then is deleted; Beta is shown.
-            Assert.True(ProgramRun.Click("Als Hintergrundbild festlegen"))
-            Thread.Sleep(3000)
+            ' Beta, the last image, becomes the wallpaper, then is deleted; Alpha is shown.
+            Assert.True(ProgramRun.WaitFor(Function() Click(BtnNext, ButtonsY) AndAlso ProgramRun.WindowShows("Dieses Bild verwenden \(2 von 2\)", 3), 90))
+            Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click("Als Hintergrundbild festlegen", seconds:=5) AndAlso
+                ProgramRun.WaitFor(Function() run.DesktopWallpaper.Contains("Beta+Moon_"), 5), 60))
             Assert.True(Click(1305, ButtonsY))
             Assert.True(ProgramRun.Click("Ja"))
             Assert.True(ProgramRun.WindowShows("Dieses Bild verwenden \(1 von 1\)"))
-            ' Horizontal flip of the background, then Beta as wallpaper: its left edge is blue.
+            ' Horizontal flip of the background, then Alpha as wallpaper: its left edge is blue.
             Assert.True(Click(918, 90))
             Assert.True(ProgramRun.Click("Als Hintergrundbild festlegen"))
-            Assert.True(ProgramRun.WaitFor(Function() run.DesktopWallpaper.Contains("Beta+Moon_"), 20))
+            Assert.True(ProgramRun.WaitFor(Function() run.DesktopWallpaper.Contains("Alpha+Moon_"), 20))
             Thread.Sleep(1000)
             Using bmp As New Bitmap(New MemoryStream(File.ReadAllBytes(run.DesktopWallpaper.Trim())))
                 Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(10, 600).ToArgb())
