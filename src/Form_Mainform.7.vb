@@ -190,12 +190,11 @@ Partial Public Class Form_Mainform
                 .SelectedPath = App_Json_Config_Manager.Current.Common_Working_Folder,
                 .Description = My.Resources.ResourceManager.GetString("Select_Working_Folder", System.Threading.Thread.CurrentThread.CurrentUICulture)}
         If folder.ShowDialog(NativeMethods.MainInstance) = DialogResult.OK Then
-            ' The text box shows the chosen path even when the move check below returns Cancel and
-            ' the setting keeps the old folder.
-            Txb_Common_Working_Folder.Text = folder.SelectedPath
+            ' The text box shows the chosen path only when the setting takes it, not after Cancel.
             Dim result = NativeMethods.Check_Move_Folders_And_Files(App_Json_Config_Manager.Current.Common_Working_Folder, folder.SelectedPath)
 
             If result <> DialogResult.Cancel Then
+                Txb_Common_Working_Folder.Text = folder.SelectedPath
                 App_Json_Config_Manager.Current.Common_Working_Folder = folder.SelectedPath
                 App_Json_Config_Manager.Save("Select_Working_Folder - Handler")
             End If

@@ -1079,9 +1079,9 @@ Module NativeMethods
             Throw New DirectoryNotFoundException(String.Format(My.Resources.Error_Source_Folder_Not_Found, sourceDir))
         End If
 
-        ' A plain prefix test, so it also rejects a sibling that shares the prefix, such as
-        ' "C:\Img" to "C:\Images".
-        If targetDir.StartsWith(sourceDir, StringComparison.OrdinalIgnoreCase) Then
+        ' The prefix test ends at a separator, so a sibling that shares the prefix, such as
+        ' "C:\Img" to "C:\Images", is no target inside the source.
+        If (targetDir & IO.Path.DirectorySeparatorChar).StartsWith(sourceDir.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar, StringComparison.OrdinalIgnoreCase) Then
             MainInstance.Show_Panel_Disable_GUI("")
             Throw New IOException(My.Resources.Error_Target_Folder_May_Not_In_Source_Folder)
         End If

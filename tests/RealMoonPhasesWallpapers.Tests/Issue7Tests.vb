@@ -128,6 +128,46 @@ Public Class Issue7Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ArchiveFolder_NewFolderWithMove_TakesImagesAndJson_IsSavedAndReloaded()
+        ' The archive lies in the home folder; the new folder beside it starts with its name.
+        Dim run = Prepared(0)
+        Dim archive = Path.Combine(run.Home, "Archiv"), chosen = archive & "2"
+        Dim settings = JObject.Parse(File.ReadAllText(Path.Combine(run.AppData, "settings.json")))
+        settings("Common_Wallpaper_Images_Archive") = archive
+        File.WriteAllText(Path.Combine(run.AppData, "settings.json"), settings.ToString())
+        Directory.CreateDirectory(archive)
+        For Each name In {"Alpha", "Beta"}
+            Using bmp As New Drawing.Bitmap(64, 48)
+                bmp.Save(Path.Combine(archive, name & ".png"), Drawing.Imaging.ImageFormat.Png)
+            End Using
+            File.WriteAllText(Path.Combine(archive, name & ".json"), "{}")
+        Next
+        Using app = run.Start()
+            Try
+                Assert.True(Started(run))
+                Assert.True(ProgramRun.ClickIn("Real Moon Phases Wallpapers - V1\.0\.0", 957, 45))
+                ' Mono's tree dialog: a new folder in the home folder (second row), named, then
+                ' selected by keys as the last row above My Computer and My Network.
+                Assert.True(ProgramRun.ClickIn("Browse For Folder", 118, 85))
+                Assert.True(ProgramRun.Click("Make New Folder"))
+                Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "A r c h i v 2 Return"))
+                Assert.True(ProgramRun.WaitFor(Function() Directory.Exists(chosen)))
+                File.Copy(Path.Combine(archive, "Alpha.png"), Path.Combine(chosen, "Gamma.png"))
+                Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "End Up Up"))
+                Assert.True(ProgramRun.Click("OK"))
+                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+
+                Assert.True(ProgramRun.WaitFor(Function() Not Directory.Exists(archive)))
+                Assert.Equal({"Alpha.json", "Alpha.png", "Beta.json", "Beta.png", "Gamma.png"}, Directory.GetFiles(chosen).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
+                Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Common_Wallpaper_Images_Archive").Value(Of String)() = chosen))
+                Assert.True(ProgramRun.WindowShows(String.Format(Title("Lab_Current_Wallpaper_Folder"), 3) & ":"))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>Ends the viewer the program opened for this file (found by its command line).</summary>
     Private Shared Sub CloseViewerOf(pdf As String)
         For Each procDir In Directory.GetDirectories("/proc")
