@@ -259,8 +259,9 @@ Module LogFile
                                                    End Function)
 
                 ' When this is awaited from the UI thread, the continuation resumes there, so the
-                ' text box is set on its own thread.
+                ' text box is set on its own thread. The refresh then shows the entries and size.
                 MainInstance.Txb_Log.Text = Text
+                Update_Log_In_Textbox()
                 MainInstance.BeginInvoke(New MethodInvoker(Sub()
                                                                MainInstance.Txb_Log.SelectionStart = MainInstance.Txb_Log.TextLength
                                                                MainInstance.Txb_Log.ScrollToCaret()

@@ -20,7 +20,7 @@ Public Class Issue7Tests
     End Function
 
     ''' <summary>Settings as a user left them: page labels instead of the menu bar, on the given page.</summary>
-    Private Shared Function Prepared(page As Integer, Optional holdEntries As Integer = 2000) As ProgramRun
+    Private Shared Function Prepared(page As Integer, Optional holdEntries As Integer = 2000, Optional warnKb As Integer = 5000) As ProgramRun
         Dim run As New ProgramRun()
         Directory.CreateDirectory(run.Archive)
         Directory.CreateDirectory(run.AppData)
@@ -29,7 +29,8 @@ Public Class Issue7Tests
             .Common_Wallpaper_Images_Archive = run.Archive,
             .Settings_Show_Menu_Bar = False,
             .GUI_Active_Page = page,
-            .Settings_Log_File_Hold_Last_Entries = holdEntries}))
+            .Settings_Log_File_Hold_Last_Entries = holdEntries,
+            .Settings_Log_Warn_File_Size = warnKb}))
         Return run
     End Function
 
@@ -122,6 +123,36 @@ Public Class Issue7Tests
                 Assert.True(ProgramRun.Click(Title("Btn_Yes")))
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({vbCrLf, vbLf}, StringSplitOptions.None).Length = 4))
                 Assert.StartsWith(String.Join(vbLf, before.Skip(before.Length - 3)), run.LogText.Replace(vbCrLf, vbLf))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogPage_AtStart_CountsTheLoadedEntries()
+        Dim run = Prepared(2)
+        File.WriteAllLines(Path.Combine(run.AppData, "Real Moon Phases Wallpapers.log"), Enumerable.Range(1, 20).Select(Function(i) "old " & i))
+        Using app = run.Start()
+            Try
+                Assert.True(ProgramRun.WindowShows(String.Format(Title("Lab_Log_File_Contains_Entries"), "[2-9][0-9]", "[0-9]+")))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogLargerThanTheWarningSize_Warns_YesKeepsTheLastEntries()
+        Dim run = Prepared(2, 3, 1)
+        File.WriteAllLines(Path.Combine(run.AppData, "Real Moon Phases Wallpapers.log"), Enumerable.Range(1, 200).Select(Function(i) "old " & i))
+        Using app = run.Start()
+            Try
+                ' 200 lines over 1 KB: the question to keep the last 3 entries shows at start.
+                Assert.True(ProgramRun.WindowShows(String.Format(Title("Program_Information_Title"), "Real Moon Phases Wallpapers")))
+                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({vbLf}, StringSplitOptions.None).Length < 10))
+                Assert.True(ProgramRun.WindowShows(Title("Lab_Log_File_NoWarning") & ":"))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
