@@ -199,6 +199,39 @@ Public Class Issue7Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub WindowResizedAndMoved_ComesBackThereAfterClosing()
+        Dim run = Prepared(0)
+        Using wm = Process.Start(New ProcessStartInfo("openbox") With {.UseShellExecute = False}), app = run.Start()
+            Try
+                Assert.True(Started(run))
+                Assert.True(ProgramRun.Xdo("search --sync --onlyvisible --name ""^Real Moon Phases Wallpapers - V1\.0\.0$"" windowsize %1 1300 720 windowmove %1 70 50"))
+                Dim saved = Function(name As String) Setting(run, "Application_Window_Settings")(name).Value(Of Integer)()
+                Assert.True(ProgramRun.WaitFor(Function() saved("ClientWidth") = 1300 AndAlso saved("ClientHeight") = 720 AndAlso saved("LocationX") = 70 AndAlso saved("LocationY") = 50))
+                Dim placed = Geometry()
+                Assert.Contains("Geometry: 1300x720", placed)
+                Assert.True(ProgramRun.Click(Title("Btn_Close_Application")))
+                Assert.True(app.WaitForExit(30000))
+                Using again = run.Start()
+                    Assert.True(ProgramRun.WaitFor(Function() Geometry() = placed))
+                    again.Kill()
+                End Using
+            Finally
+                If Not app.HasExited Then app.Kill()
+                wm.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The main window's place and size on the screen, as xdotool tells them.</summary>
+    Private Shared Function Geometry() As String
+        Using p = Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --name ""^Real Moon Phases Wallpapers - V1\.0\.0$"" getwindowgeometry %1") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim lines = p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            p.WaitForExit()
+            Return String.Join(" ", lines.Skip(1))
+        End Using
+    End Function
+
     ''' <summary>Ends the viewer the program opened for this file (found by its command line).</summary>
     Private Shared Sub CloseViewerOf(pdf As String)
         For Each procDir In Directory.GetDirectories("/proc")
