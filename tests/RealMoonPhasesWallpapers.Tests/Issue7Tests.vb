@@ -135,6 +135,7 @@ Public Class Issue7Tests
         File.WriteAllLines(Path.Combine(run.AppData, "Real Moon Phases Wallpapers.log"), Enumerable.Range(1, 20).Select(Function(i) "old " & i))
         Using app = run.Start()
             Try
+                Assert.True(Started(run))
                 Assert.True(ProgramRun.WindowShows(String.Format(Title("Lab_Log_File_Contains_Entries"), "[2-9][0-9]", "[0-9]+")))
             Finally
                 If Not app.HasExited Then app.Kill()
@@ -148,6 +149,7 @@ Public Class Issue7Tests
         File.WriteAllLines(Path.Combine(run.AppData, "Real Moon Phases Wallpapers.log"), Enumerable.Range(1, 200).Select(Function(i) "old " & i))
         Using app = run.Start()
             Try
+                Assert.True(Started(run))
                 ' 200 lines over 1 KB: the question to keep the last 3 entries shows at start.
                 Assert.True(ProgramRun.WindowShows(String.Format(Title("Program_Information_Title"), "Real Moon Phases Wallpapers")))
                 Assert.True(ProgramRun.Click(Title("Btn_Yes")))
@@ -179,14 +181,13 @@ Public Class Issue7Tests
                 Assert.True(Started(run))
                 Assert.True(ProgramRun.ClickIn("Real Moon Phases Wallpapers - V1\.0\.0", 957, 45))
                 ' Mono's tree dialog: a new folder in the home folder (second row), named, then
-                ' selected by keys as the last row above My Computer and My Network.
+                ' selected by keys as the last row above My Computer and My Network, taken with Return.
                 Assert.True(ProgramRun.ClickIn("Browse For Folder", 118, 85))
                 Assert.True(ProgramRun.Click("Make New Folder"))
                 Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "A r c h i v 2 Return"))
                 Assert.True(ProgramRun.WaitFor(Function() Directory.Exists(chosen)))
                 File.Copy(Path.Combine(archive, "Alpha.png"), Path.Combine(chosen, "Gamma.png"))
-                Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "End Up Up"))
-                Assert.True(ProgramRun.Click("OK"))
+                Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "End Up Up Return"))
                 Assert.True(ProgramRun.Click(Title("Btn_Yes")))
 
                 Assert.True(ProgramRun.WaitFor(Function() Not Directory.Exists(archive)))
@@ -213,8 +214,11 @@ Public Class Issue7Tests
                 Assert.True(ProgramRun.Click(Title("Btn_Close_Application")))
                 Assert.True(app.WaitForExit(30000))
                 Using again = run.Start()
-                    Assert.True(ProgramRun.WaitFor(Function() Geometry() = placed))
-                    again.Kill()
+                    Try
+                        Assert.True(ProgramRun.WaitFor(Function() Geometry() = placed))
+                    Finally
+                        again.Kill()
+                    End Try
                 End Using
             Finally
                 If Not app.HasExited Then app.Kill()
