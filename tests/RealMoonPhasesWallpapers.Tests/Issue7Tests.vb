@@ -20,7 +20,7 @@ Public Class Issue7Tests
     End Function
 
     ''' <summary>Settings as a user left them: page labels instead of the menu bar, on the given page.</summary>
-    Private Shared Function Prepared(page As Integer, Optional holdEntries As Integer = 2000) As ProgramRun
+    Private Shared Function Prepared(page As Integer, Optional holdEntries As Integer = 2000, Optional warnKb As Integer = 5000) As ProgramRun
         Dim run As New ProgramRun()
         Directory.CreateDirectory(run.Archive)
         Directory.CreateDirectory(run.AppData)
@@ -29,7 +29,8 @@ Public Class Issue7Tests
             .Common_Wallpaper_Images_Archive = run.Archive,
             .Settings_Show_Menu_Bar = False,
             .GUI_Active_Page = page,
-            .Settings_Log_File_Hold_Last_Entries = holdEntries}))
+            .Settings_Log_File_Hold_Last_Entries = holdEntries,
+            .Settings_Log_Warn_File_Size = warnKb}))
         Return run
     End Function
 
@@ -154,6 +155,113 @@ Public Class Issue7Tests
             End Try
         End Using
     End Sub
+
+    <Fact>
+    Public Sub LogPage_AtStart_CountsTheLoadedEntries()
+        Dim run = Prepared(2)
+        File.WriteAllLines(Path.Combine(run.AppData, "Real Moon Phases Wallpapers.log"), Enumerable.Range(1, 20).Select(Function(i) "old " & i))
+        Using app = run.Start()
+            Try
+                Assert.True(Started(run))
+                Assert.True(ProgramRun.WindowShows(String.Format(Title("Lab_Log_File_Contains_Entries"), "[2-9][0-9]", "[0-9]+")))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogLargerThanTheWarningSize_Warns_YesKeepsTheLastEntries()
+        Dim run = Prepared(2, 3, 1)
+        File.WriteAllLines(Path.Combine(run.AppData, "Real Moon Phases Wallpapers.log"), Enumerable.Range(1, 200).Select(Function(i) "old " & i))
+        Using app = run.Start()
+            Try
+                Assert.True(Started(run))
+                ' 200 lines over 1 KB: the question to keep the last 3 entries shows at start.
+                Assert.True(ProgramRun.WindowShows(String.Format(Title("Program_Information_Title"), "Real Moon Phases Wallpapers")))
+                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({vbLf}, StringSplitOptions.None).Length < 10))
+                Assert.True(ProgramRun.WindowShows(Title("Lab_Log_File_NoWarning") & ":"))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ArchiveFolder_NewFolderWithMove_TakesImagesAndJson_IsSavedAndReloaded()
+        ' The archive lies in the home folder; the new folder beside it starts with its name.
+        Dim run = Prepared(0)
+        Dim archive = Path.Combine(run.Home, "Archiv"), chosen = archive & "2"
+        Dim settings = JObject.Parse(File.ReadAllText(Path.Combine(run.AppData, "settings.json")))
+        settings("Common_Wallpaper_Images_Archive") = archive
+        File.WriteAllText(Path.Combine(run.AppData, "settings.json"), settings.ToString())
+        Directory.CreateDirectory(archive)
+        For Each name In {"Alpha", "Beta"}
+            Using bmp As New Drawing.Bitmap(64, 48)
+                bmp.Save(Path.Combine(archive, name & ".png"), Drawing.Imaging.ImageFormat.Png)
+            End Using
+            File.WriteAllText(Path.Combine(archive, name & ".json"), "{}")
+        Next
+        Using app = run.Start()
+            Try
+                Assert.True(Started(run))
+                Assert.True(ProgramRun.ClickIn("Real Moon Phases Wallpapers - V1\.0\.0", 957, 45))
+                ' Mono's tree dialog: a new folder in the home folder (second row), named, then
+                ' selected by keys as the last row above My Computer and My Network, taken with Return.
+                Assert.True(ProgramRun.ClickIn("Browse For Folder", 118, 85))
+                Assert.True(ProgramRun.Click("Make New Folder"))
+                Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "A r c h i v 2 Return"))
+                Assert.True(ProgramRun.WaitFor(Function() Directory.Exists(chosen)))
+                File.Copy(Path.Combine(archive, "Alpha.png"), Path.Combine(chosen, "Gamma.png"))
+                Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "End Up Up Return"))
+                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+
+                Assert.True(ProgramRun.WaitFor(Function() Not Directory.Exists(archive)))
+                Assert.Equal({"Alpha.json", "Alpha.png", "Beta.json", "Beta.png", "Gamma.png"}, Directory.GetFiles(chosen).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
+                Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Common_Wallpaper_Images_Archive").Value(Of String)() = chosen))
+                Assert.True(ProgramRun.WindowShows(String.Format(Title("Lab_Current_Wallpaper_Folder"), 3) & ":"))
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WindowResizedAndMoved_ComesBackThereAfterClosing()
+        Dim run = Prepared(0)
+        Using wm = Process.Start(New ProcessStartInfo("openbox") With {.UseShellExecute = False}), app = run.Start()
+            Try
+                Assert.True(Started(run))
+                Assert.True(ProgramRun.Xdo("search --sync --onlyvisible --name ""^Real Moon Phases Wallpapers - V1\.0\.0$"" windowsize %1 1300 720 windowmove %1 70 50"))
+                Dim saved = Function(name As String) Setting(run, "Application_Window_Settings")(name).Value(Of Integer)()
+                Assert.True(ProgramRun.WaitFor(Function() saved("ClientWidth") = 1300 AndAlso saved("ClientHeight") = 720 AndAlso saved("LocationX") = 70 AndAlso saved("LocationY") = 50))
+                Dim placed = Geometry()
+                Assert.Contains("Geometry: 1300x720", placed)
+                Assert.True(ProgramRun.Click(Title("Btn_Close_Application")))
+                Assert.True(app.WaitForExit(30000))
+                Using again = run.Start()
+                    Try
+                        Assert.True(ProgramRun.WaitFor(Function() Geometry() = placed))
+                    Finally
+                        again.Kill()
+                    End Try
+                End Using
+            Finally
+                If Not app.HasExited Then app.Kill()
+                wm.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The main window's place and size on the screen, as xdotool tells them.</summary>
+    Private Shared Function Geometry() As String
+        Using p = Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --name ""^Real Moon Phases Wallpapers - V1\.0\.0$"" getwindowgeometry %1") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim lines = p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            p.WaitForExit()
+            Return String.Join(" ", lines.Skip(1))
+        End Using
+    End Function
 
     ''' <summary>Ends the viewer the program opened for this file (found by its command line).</summary>
     Private Shared Sub CloseViewerOf(pdf As String)
