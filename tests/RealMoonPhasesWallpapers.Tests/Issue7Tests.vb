@@ -127,6 +127,8 @@ Public Class Issue7Tests
                 Assert.True(app.WaitForExit(30000))
                 Dim startLine = ProgramRun.German("Log_File_Start_As_User").Split("("c)(0)
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({startLine}, StringSplitOptions.None).Length = 3))
+                ' Closed only after its start-up: closed while it still loads the log, it stays with an error box.
+                Threading.Thread.Sleep(3000)
                 Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click(Title("Btn_Close_Application")) AndAlso
                     ProgramRun.WaitFor(Function() run.LogText.TrimEnd().EndsWith(ProgramRun.German("Log_File_App_Closed")), 2)))
             Finally
