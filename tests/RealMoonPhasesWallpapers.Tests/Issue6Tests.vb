@@ -241,9 +241,10 @@ Public Class Issue6Tests
     End Sub
 
     <Fact>
-    Public Sub ManualAgeBox_ShowsWhileChecked_TheDefaultMoonToggleLoadsItsOwnState()
+    Public Sub ManualAgeBox_ShowsWhileChecked_UnlicensedTheChangeIsNotSaved_TheDefaultMoonToggleLoadsItsOwnState()
         Dim run As New ProgramRun()
         Dim app = OpenImagePage(run, "Alpha")
+        Dim json = Path.Combine(run.Archive, "Alpha.json")
         ' The manual age box (the image's stored age 14.765294) in place of the read-only one.
         Dim ageBox = Function() ProgramRun.WindowShows("14[.,]77", 2)
         Try
@@ -251,9 +252,15 @@ Public Class Issue6Tests
             Assert.False(ageBox())
             ' Chb_Moon_Age, again until the start-up's preview work is done and clicks reach the page.
             Assert.True(ProgramRun.WaitFor(Function() Click(640, 153) AndAlso ProgramRun.WaitFor(ageBox, 5), 90))
-            ' The default moon wallpaper's settings use no manual age: the box goes again.
+            Dim stored = File.ReadAllText(json)
+            ' "Änderungen speichern" is enabled by the change; unlicensed it writes nothing.
+            Assert.True(Click(948, 221))
+            ' Leaving the changed image: the full-version OK box, then the default moon wallpaper,
+            ' whose settings use no manual age: the box goes again.
             Assert.True(Click(PanDefaultMoon, PanY))
+            Assert.True(ProgramRun.PressKeyIn("Vorschau ge.+ndert", "Return"))
             Assert.True(ProgramRun.WaitFor(Function() Not ageBox(), 20))
+            Assert.Equal(stored, File.ReadAllText(json))
         Finally
             Quit(app)
         End Try
@@ -272,6 +279,9 @@ Public Class Issue6Tests
             Assert.True(Click(1305, ButtonsY))
             Assert.True(ProgramRun.Click("Ja"))
             Assert.True(ProgramRun.WindowShows("Dieses Bild verwenden \(1 von 1\)"))
+            ' The archive watcher may still reload the list for the deletion; after an unsaved flip
+            ' it would first ask (the full-version box), so the flip waits for it.
+            Thread.Sleep(3000)
             ' Horizontal flip of the background, then Alpha as wallpaper: its left edge is blue.
             Assert.True(Click(918, 90))
             Assert.True(ProgramRun.Click("Als Hintergrundbild festlegen"))
