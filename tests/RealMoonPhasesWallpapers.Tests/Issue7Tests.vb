@@ -251,7 +251,8 @@ Public Class Issue7Tests
                 End Using
             Finally
                 If Not app.HasExited Then app.Kill()
-                wm.Kill()
+                If Not wm.HasExited Then wm.Kill()
+                wm.WaitForExit()
             End Try
         End Using
     End Sub

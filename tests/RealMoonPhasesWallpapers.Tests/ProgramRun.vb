@@ -194,8 +194,10 @@ Public Class ProgramRun
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            ' Waited for, so the next test's openbox and trayer find no running window manager or tray.
             For Each p In shell
-                p.Kill()
+                If Not p.HasExited Then p.Kill()
+                p.WaitForExit()
                 p.Dispose()
             Next
         End Sub
