@@ -51,7 +51,7 @@ Public Class Issue5Tests
                 Dim seen As New List(Of String)
                 For i = 1 To 4
                     Dim before = run.DesktopWallpaper
-                    Assert.True(ClickUntil("N.+chstes Hintergrundbild", Function() run.DesktopWallpaper <> before))
+                    Assert.True(ClickUntil(ProgramRun.Title("Cob_Intervall_Wallpaper_Next"), Function() run.DesktopWallpaper <> before))
                     seen.Add(Path.GetFileName(run.DesktopWallpaper))
                 Next
                 Assert.All(seen, Sub(n) Assert.Matches("^(Forest|Night)\+Moon_\d{3}\+.*\.bmp$", n))
@@ -249,7 +249,7 @@ Public Class Issue5Tests
             Try
                 Assert.True(WallpaperMenu(37) AndAlso ProgramRun.Click("Ja"))
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(String.Format(ProgramRun.German("Backup_Wallpaper_Info"), windows)), 10))
-                Assert.True(ClickUntil("N.+chstes Hintergrundbild", Function() Path.GetFileName(run.DesktopWallpaper) Like "Forest+Moon_*"))
+                Assert.True(ClickUntil(ProgramRun.Title("Cob_Intervall_Wallpaper_Next"), Function() Path.GetFileName(run.DesktopWallpaper) Like "Forest+Moon_*"))
                 Assert.True(WallpaperMenu(60) AndAlso ProgramRun.Click("Ja"))
                 Assert.True(ProgramRun.WaitFor(Function() run.DesktopWallpaper = windows, 10))
             Finally

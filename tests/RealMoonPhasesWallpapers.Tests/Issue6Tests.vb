@@ -157,7 +157,7 @@ Public Class Issue6Tests
             ShowImagePage()
             ' Again until the start-up's preview work is done and clicks reach the page.
             Assert.True(ProgramRun.WaitFor(Function() Click(PreviewX, PreviewY, 3) AndAlso Click(PreviewX + 160, PreviewY + 12) AndAlso
-                ProgramRun.WindowShows("Als Standard-Mondhintergrund .*bernehmen", 5), 90))
+                ProgramRun.WindowShows(ProgramRun.Title("Question_Wallpaper_As_Default_Moon_Image_Title"), 5), 90))
             Assert.True(ProgramRun.Click("Ja"))
             Dim image = Path.Combine(run.Archive, "Alpha.png")
             Assert.True(ProgramRun.WaitFor(Function() CStr(Settings(run)("Default_Moon_Image_Background_Image_Path")) = image, 10))
@@ -199,7 +199,7 @@ Public Class Issue6Tests
             ' Enter the moon-shadow box, then Btn_Change_All with an offset of 10; again until the
             ' start-up's preview work is done and clicks reach the page.
             Assert.True(ProgramRun.WaitFor(Function() Click(700, 121) AndAlso Click(1047, 222) AndAlso
-                ProgramRun.WindowShows("Versatz f.*r alle Bilder", 5), 90))
+                ProgramRun.WindowShows(ProgramRun.Title("Question_Use_Offset_Title"), 5), 90))
             Assert.True(ProgramRun.Xdo("key ctrl+a type 10"))
             Assert.True(ProgramRun.Xdo("key Return"))
             Assert.True(ProgramRun.Click("Ja"))
@@ -258,7 +258,7 @@ Public Class Issue6Tests
             ' Leaving the changed image: the full-version OK box, then the default moon wallpaper,
             ' whose settings use no manual age: the box goes again.
             Assert.True(Click(PanDefaultMoon, PanY))
-            Assert.True(ProgramRun.PressKeyIn("Vorschau ge.+ndert", "Return"))
+            Assert.True(ProgramRun.PressKeyIn(ProgramRun.Title("Question_Preview_Changed_Title"), "Return"))
             Assert.True(ProgramRun.WaitFor(Function() Not ageBox(), 20))
             Assert.Equal(stored, File.ReadAllText(json))
         Finally

@@ -13,12 +13,6 @@ Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
 <Collection("Desktop")>
 Public Class Issue7Tests
 
-    ''' <summary>A German text as a window title pattern (xdotool matches bytes, so umlauts match any).</summary>
-    Private Shared Function Title(name As String) As String
-        Dim text = ProgramRun.German(name).Replace(".", "\.").Replace("(", "\(").Replace(")", "\)")
-        Return String.Concat(text.Select(Function(c) If(AscW(c) > 127, ".+", c.ToString())))
-    End Function
-
     ''' <summary>Settings as a user left them: page labels instead of the menu bar, on the given page.</summary>
     Private Shared Function Prepared(page As Integer, Optional holdEntries As Integer = 2000, Optional warnKb As Integer = 5000) As ProgramRun
         Dim run As New ProgramRun()
@@ -81,22 +75,22 @@ Public Class Issue7Tests
             Try
                 Assert.True(Started(run))
                 ' The settings page, shown last, comes back.
-                Assert.True(ProgramRun.Click(Title("Mnu_Program_StartMinimized")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Mnu_Program_StartMinimized")))
                 Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Settings_Start_App_Minimized").Value(Of Boolean)()))
 
                 ' All users: through the Autostart Entry helper.
-                Assert.True(ProgramRun.Click(Title("Mnu_Program_Settings_Autostart_All_Users")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Mnu_Program_Settings_Autostart_All_Users")))
                 Assert.True(ProgramRun.WaitFor(Function() File.Exists(allUsers)))
                 Assert.Contains("TargetPath=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Real Moon Phases Wallpapers.exe"), File.ReadAllText(allUsers))
                 ' Current user: its own shortcut, the all-users one goes.
-                Assert.True(ProgramRun.Click(Title("Mnu_Program_Settings_Autostart_Current_User")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Mnu_Program_Settings_Autostart_Current_User")))
                 Assert.True(ProgramRun.WaitFor(Function() File.Exists(currentUser) AndAlso Not File.Exists(allUsers)))
                 ' Unchecked again: off, both gone.
-                Assert.True(ProgramRun.Click(Title("Mnu_Program_Settings_Autostart_Current_User")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Mnu_Program_Settings_Autostart_Current_User")))
                 Assert.True(ProgramRun.WaitFor(Function() Not File.Exists(currentUser) AndAlso Setting(run, "Settings_Autostart").Value(Of Integer)() = 0))
 
                 File.WriteAllText(Path.Combine(run.AppData, "Temp", "left.bmp"), "")
-                Assert.True(ProgramRun.Click(Title("Btn_Close_Application")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Close_Application")))
                 Assert.True(app.WaitForExit(30000))
                 Assert.EndsWith(ProgramRun.German("Log_File_App_Closed"), run.LogText.TrimEnd())
                 Assert.False(File.Exists(Path.Combine(run.AppData, "Temp", "left.bmp")))
@@ -114,22 +108,22 @@ Public Class Issue7Tests
             Try
                 Assert.True(Started(run))
                 ' Clamped to the last page, Help: the manual opens in the desktop's PDF viewer.
-                Assert.True(ProgramRun.Click(Title("PDF_Manual_Name") & " .*"))
-                Assert.True(ProgramRun.WindowShows(Title("PDF_Manual_Name") & "\.pdf.*"))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("PDF_Manual_Name") & " .*"))
+                Assert.True(ProgramRun.WindowShows(ProgramRun.Title("PDF_Manual_Name") & "\.pdf.*"))
                 CloseViewerOf(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ProgramRun.German("PDF_Manual_Name") & ".pdf"))
 
                 ' Restart as normal user: the launcher starts the program again once this one ended.
                 ' The first click after the viewer closed may only bring the window back to the front.
-                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click(Title("Tab_Page_Program")) AndAlso ProgramRun.WindowShows(Title("Mnu_Program_Settings_Start_As_Administrator"), 2)))
-                Assert.True(ProgramRun.Click(Title("Mnu_Program_Settings_Start_As_Administrator")))
-                Assert.True(ProgramRun.WindowShows(Title("Restart_Required_Title")))
-                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click(ProgramRun.Title("Tab_Page_Program")) AndAlso ProgramRun.WindowShows(ProgramRun.Title("Mnu_Program_Settings_Start_As_Administrator"), 2)))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Mnu_Program_Settings_Start_As_Administrator")))
+                Assert.True(ProgramRun.WindowShows(ProgramRun.Title("Restart_Required_Title")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Yes")))
                 Assert.True(app.WaitForExit(30000))
                 Dim startLine = ProgramRun.German("Log_File_Start_As_User").Split("("c)(0)
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({startLine}, StringSplitOptions.None).Length = 3))
                 ' Closed only after its start-up: closed while it still loads the log, it stays with an error box.
                 Threading.Thread.Sleep(3000)
-                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click(Title("Btn_Close_Application")) AndAlso
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click(ProgramRun.Title("Btn_Close_Application")) AndAlso
                     ProgramRun.WaitFor(Function() run.LogText.TrimEnd().EndsWith(ProgramRun.German("Log_File_App_Closed")), 2)))
             Finally
                 If Not app.HasExited Then app.Kill()
@@ -144,12 +138,12 @@ Public Class Issue7Tests
         Using app = run.Start()
             Try
                 Assert.True(Started(run))
-                Assert.True(ProgramRun.Click(Title("Btn_Clean_Log_File"), 3))
-                Assert.True(ProgramRun.PressKeyIn(Title("Log_File_Question_Hold_Entries_Title"), "ctrl+a 3 Return"))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Clean_Log_File"), 3))
+                Assert.True(ProgramRun.PressKeyIn(ProgramRun.Title("Log_File_Question_Hold_Entries_Title"), "ctrl+a 3 Return"))
                 Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Settings_Log_File_Hold_Last_Entries").Value(Of Integer)() = 3))
                 Dim before = File.ReadAllLines(Path.Combine(run.AppData, "Real Moon Phases Wallpapers.log"))
-                Assert.True(ProgramRun.Click(Title("Btn_Clean_Log_File")))
-                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Clean_Log_File")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Yes")))
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({vbCrLf, vbLf}, StringSplitOptions.None).Length = 4))
                 Assert.StartsWith(String.Join(vbLf, before.Skip(before.Length - 3)), run.LogText.Replace(vbCrLf, vbLf))
             Finally
@@ -165,7 +159,7 @@ Public Class Issue7Tests
         Using app = run.Start()
             Try
                 Assert.True(Started(run))
-                Assert.True(ProgramRun.WindowShows(String.Format(Title("Lab_Log_File_Contains_Entries"), "[2-9][0-9]", "[0-9]+")))
+                Assert.True(ProgramRun.WindowShows(String.Format(ProgramRun.Title("Lab_Log_File_Contains_Entries"), "[2-9][0-9]", "[0-9]+")))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
@@ -180,10 +174,10 @@ Public Class Issue7Tests
             Try
                 Assert.True(Started(run))
                 ' 200 lines over 1 KB: the question to keep the last 3 entries shows at start.
-                Assert.True(ProgramRun.WindowShows(String.Format(Title("Program_Information_Title"), "Real Moon Phases Wallpapers")))
-                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+                Assert.True(ProgramRun.WindowShows(String.Format(ProgramRun.Title("Program_Information_Title"), "Real Moon Phases Wallpapers")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Yes")))
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({vbLf}, StringSplitOptions.None).Length < 10))
-                Assert.True(ProgramRun.WindowShows(Title("Lab_Log_File_NoWarning") & ":"))
+                Assert.True(ProgramRun.WindowShows(ProgramRun.Title("Lab_Log_File_NoWarning") & ":"))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
@@ -217,12 +211,12 @@ Public Class Issue7Tests
                 Assert.True(ProgramRun.WaitFor(Function() Directory.Exists(chosen)))
                 File.Copy(Path.Combine(archive, "Alpha.png"), Path.Combine(chosen, "Gamma.png"))
                 Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "End Up Up Return"))
-                Assert.True(ProgramRun.Click(Title("Btn_Yes")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Yes")))
 
                 Assert.True(ProgramRun.WaitFor(Function() Not Directory.Exists(archive)))
                 Assert.Equal({"Alpha.json", "Alpha.png", "Beta.json", "Beta.png", "Gamma.png"}, Directory.GetFiles(chosen).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
                 Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Common_Wallpaper_Images_Archive").Value(Of String)() = chosen))
-                Assert.True(ProgramRun.WindowShows(String.Format(Title("Lab_Current_Wallpaper_Folder"), 3) & ":"))
+                Assert.True(ProgramRun.WindowShows(String.Format(ProgramRun.Title("Lab_Current_Wallpaper_Folder"), 3) & ":"))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
@@ -240,7 +234,7 @@ Public Class Issue7Tests
                 Assert.True(ProgramRun.WaitFor(Function() saved("ClientWidth") = 1300 AndAlso saved("ClientHeight") = 720 AndAlso saved("LocationX") = 70 AndAlso saved("LocationY") = 50))
                 Dim placed = Geometry()
                 Assert.Contains("Geometry: 1300x720", placed)
-                Assert.True(ProgramRun.Click(Title("Btn_Close_Application")))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Close_Application")))
                 Assert.True(app.WaitForExit(30000))
                 Using again = run.Start()
                     Try

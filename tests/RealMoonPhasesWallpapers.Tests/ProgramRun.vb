@@ -35,6 +35,12 @@ Public Class ProgramRun
         Return Real_Moon_Phases_Wallpapers.My.Resources.Resources.ResourceManager.GetString(name, New Globalization.CultureInfo("de"))
     End Function
 
+    ''' <summary>A German text as a window title pattern (xdotool matches bytes, so umlauts match any).</summary>
+    Public Shared Function Title(name As String) As String
+        Dim text = German(name).Replace(".", "\.").Replace("(", "\(").Replace(")", "\)")
+        Return String.Concat(text.Select(Function(c) If(AscW(c) > 127, ".+", c.ToString())))
+    End Function
+
     Public ReadOnly Property LogText As String
         Get
             Dim logFile = Path.Combine(AppData, "Real Moon Phases Wallpapers.log")
