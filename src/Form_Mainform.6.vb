@@ -69,6 +69,7 @@ Partial Public Class Form_Mainform
 
         If Current_Preview IsNot Nothing Then
             If WallpaperImagesList.Count <> 0 Then
+                If Limiter = -1 Then
                     If Preview_Shows_Default_Moon_Wallpaper Then                                                                                            ' Vorschau zeigt default Moon Wallpaper
                         Dim DefaultImageChanged As Boolean = False
                         ' Index 0 is the manual-selection entry added in Fill_Cobs_Timers. If the
@@ -96,6 +97,9 @@ Partial Public Class Form_Mainform
                             Preview_Image_Has_Been_Changed = True
                         End If
                     End If
+                End If
+                ' Runs whenever a preview and images exist, even when Limiter is not -1 and the
+                ' comparison was skipped.
                 Update_Buttons_Preview(False)
             End If
         End If

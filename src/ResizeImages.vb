@@ -89,8 +89,8 @@ Public Class ResizeImages
 
                                 ' Now create Bitmap object with dimensions of resized images (maximum allowed or original dimensions as specified before)
                                 Using bitmap As New Bitmap(newWidth, newHeight)
-                                    ' This sets the resolution of the resized image equal to the original image
-                                    bitmap.SetResolution(original.HorizontalResolution, original.VerticalResolution)
+                                    ' This sets the resolution of the resized image equal to the original image, if it stores one
+                                    If original.HorizontalResolution > 0 Then bitmap.SetResolution(original.HorizontalResolution, original.VerticalResolution)
 
                                     ' Create a Graphics object from the new Bitmap object. A Graphics object galso has the properties “HorizontalResolution” and “VerticalResolution” which can be compared with the original image.
                                     Using graph As Graphics = Graphics.FromImage(bitmap)

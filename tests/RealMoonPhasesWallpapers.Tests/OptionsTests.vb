@@ -11,7 +11,7 @@ Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
 ''' found by their text).
 ''' </summary>
 <Collection("Desktop")>
-Public Class Issue7Tests
+Public Class OptionsTests
 
     ''' <summary>Settings as a user left them: page labels instead of the menu bar, on the given page.</summary>
     Private Shared Function Prepared(page As Integer, Optional holdEntries As Integer = 2000, Optional warnKb As Integer = 5000) As ProgramRun

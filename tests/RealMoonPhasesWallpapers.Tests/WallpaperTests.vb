@@ -6,10 +6,10 @@ Imports Xunit
 Imports Res = Real_Moon_Phases_Wallpapers.My.Resources.Resources
 
 ''' <summary>
-''' Issue 5: the wallpaper jobs, run in the program as a user starts it.
+''' The wallpaper jobs, run in the program as a user starts it.
 ''' </summary>
 <Collection("Desktop")>
-Public Class Issue5Tests
+Public Class WallpaperTests
 
     ''' <summary>Three archive images and settings without a timer; Sea is switched off.</summary>
     Private Shared Function Prepared(Optional extra As Dictionary(Of String, Object) = Nothing) As ProgramRun

@@ -8,7 +8,7 @@ Imports Xunit
 ''' places of its controls in the main window, keys into its dialogs.
 ''' </summary>
 <Collection("Desktop")>
-Public Class Issue6Tests
+Public Class ImagePageTests
 
     Private Const Main As String = "Real Moon Phases Wallpapers - V1\.0\.0"
     ' Places inside the main window (Xvfb 1600x1000, DPI 96).
@@ -26,9 +26,11 @@ Public Class Issue6Tests
             Using bmp As New Bitmap(3840, 2160), g = Graphics.FromImage(bmp)
                 g.Clear(Color.Blue)
                 g.FillRectangle(Brushes.Red, 0, 0, 1920, 2160) ' left half red, so a flip shows
-                bmp.Save(Path.Combine(run.Archive, name & ".png"), Imaging.ImageFormat.Png)
+                ' A name ending in .jpg is saved as JPEG, which stores no resolution here.
+                Dim jpeg = name.EndsWith(".jpg")
+                bmp.Save(Path.Combine(run.Archive, If(jpeg, name, name & ".png")), If(jpeg, Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Png))
             End Using
-            File.WriteAllText(Path.Combine(run.Archive, name & ".json"), "{""Moon_Image_Moon_Shadow"": 128}")
+            File.WriteAllText(Path.Combine(run.Archive, Path.GetFileNameWithoutExtension(name) & ".json"), "{""Moon_Image_Moon_Shadow"": 128}")
         Next
         File.WriteAllText(Path.Combine(run.AppData, "settings.json"), Newtonsoft.Json.JsonConvert.SerializeObject(New With {
             .Common_Working_Folder = Path.GetDirectoryName(run.Archive),
@@ -122,7 +124,7 @@ Public Class Issue6Tests
     <Fact>
     Public Sub ResizeAllImages_ShrinksToTheWallpaperSize_KeepingTheAspectRatio()
         Dim run As New ProgramRun()
-        Dim app = OpenImagePage(run, "Alpha")
+        Dim app = OpenImagePage(run, "Alpha", "Forest.jpg")
         Try
             ShowImagePage()
             ' Menu Werkzeuge, its only entry.
@@ -133,6 +135,9 @@ Public Class Issue6Tests
             Assert.True(ProgramRun.PressKeyIn("Bilder verkleinern", "Return"))
             Using bmp As New Bitmap(New MemoryStream(File.ReadAllBytes(Path.Combine(run.Archive, "Alpha.png"))))
                 ' 3840x2160 into 1920x1200: the width limits, 1920x1080.
+                Assert.Equal(New Size(1920, 1080), bmp.Size)
+            End Using
+            Using bmp As New Bitmap(New MemoryStream(File.ReadAllBytes(Path.Combine(run.Archive, "Forest.jpg"))))
                 Assert.Equal(New Size(1920, 1080), bmp.Size)
             End Using
         Finally
@@ -241,7 +246,7 @@ Public Class Issue6Tests
     End Sub
 
     <Fact>
-    Public Sub ManualAgeBox_ShowsWhileChecked_UnlicensedTheChangeIsNotSaved_TheDefaultMoonToggleLoadsItsOwnState()
+    Public Sub ManualAgeBox_ShowsWhileChecked_UnlicensedTheChangeIsNotTaken_TheDefaultMoonToggleLoadsItsOwnState()
         Dim run As New ProgramRun()
         Dim app = OpenImagePage(run, "Alpha")
         Dim json = Path.Combine(run.Archive, "Alpha.json")
@@ -253,13 +258,14 @@ Public Class Issue6Tests
             ' Chb_Moon_Age, again until the start-up's preview work is done and clicks reach the page.
             Assert.True(ProgramRun.WaitFor(Function() Click(640, 153) AndAlso ProgramRun.WaitFor(ageBox, 5), 90))
             Dim stored = File.ReadAllText(json)
-            ' "Änderungen speichern" is enabled by the change; unlicensed it writes nothing.
+            ' Unlicensed the change is not taken: "Änderungen speichern" stays disabled.
             Assert.True(Click(948, 221))
-            ' Leaving the changed image: the full-version OK box, then the default moon wallpaper,
-            ' whose settings use no manual age: the box goes again.
+            Assert.DoesNotContain(ProgramRun.German("Log_File_Save_Changes"), run.LogText)
+            ' Leaving the image asks nothing; the default moon wallpaper's settings use no manual
+            ' age: the box goes again.
             Assert.True(Click(PanDefaultMoon, PanY))
-            Assert.True(ProgramRun.PressKeyIn(ProgramRun.Title("Question_Preview_Changed_Title"), "Return"))
             Assert.True(ProgramRun.WaitFor(Function() Not ageBox(), 20))
+            Assert.False(ProgramRun.WindowShows(ProgramRun.Title("Question_Preview_Changed_Title"), 2))
             Assert.Equal(stored, File.ReadAllText(json))
         Finally
             Quit(app)
@@ -279,8 +285,8 @@ Public Class Issue6Tests
             Assert.True(Click(1305, ButtonsY))
             Assert.True(ProgramRun.Click("Ja"))
             Assert.True(ProgramRun.WindowShows("Dieses Bild verwenden \(1 von 1\)"))
-            ' The archive watcher may still reload the list for the deletion; after an unsaved flip
-            ' it would first ask (the full-version box), so the flip waits for it.
+            ' The archive watcher may still reload the list for the deletion, which resets the
+            ' preview to the stored values, so the flip waits for it.
             Thread.Sleep(3000)
             ' Horizontal flip of the background, then Alpha as wallpaper: its left edge is blue.
             Assert.True(Click(918, 90))
