@@ -25,7 +25,13 @@
  *                                levels) whose _NET_WM_NAME or WM_NAME equals the window name and,
  *                                if a class is given, whose WM_CLASS matches it. Returns the X
  *                                window id, or 0 when none matches or no display can be opened.
- *   SendMessage (+A/W)           does nothing, returns 0.
+ *   SendMessage (+A/W)           WM_COPYDATA (a second start waking the first) is posted into
+ *                                the message loop of the window FindWindow returned: Mono's X11
+ *                                driver reads a ClientMessage of type _SWF_PostMessageAtom as a
+ *                                posted message (hwnd, message, wParam, lParam), and the form's
+ *                                handle is the only child of its titled X window. The data are
+ *                                not carried and there is no wait for the answer. Other messages
+ *                                do nothing. Returns 0.
  *   SetWindowText (+A/W)         does nothing, returns 1.
  *   DestroyIcon                  returns 1 (Mono's icons are not native handles to free).
  *   GetAsyncKeyState             returns 0: no key is ever reported down.
@@ -397,13 +403,38 @@ EXPORT HANDLE_T FindWindowW(const char *, const char *) __attribute__((alias("Fi
 /* The rest                                                                                    */
 /* ------------------------------------------------------------------------------------------ */
 
-/* WM_COPYDATA to another instance and WM_SETREDRAW: no messages are carried, the result is 0. */
+#define WM_COPYDATA 0x004Au
+
+/* WM_COPYDATA to another instance is posted to the form inside the titled window hWnd, without
+   its data; WM_SETREDRAW and the rest are not carried. The result is 0. */
 EXPORT HANDLE_T SendMessage(HANDLE_T hWnd, UINT msg, HANDLE_T wParam, HANDLE_T lParam)
 {
-    (void)hWnd;
-    (void)msg;
-    (void)wParam;
+    Window root_ret, parent_ret, *children = NULL;
+    unsigned int n = 0;
+    int (*old_handler)(Display *, XErrorEvent *);
+    Display *d;
+
     (void)lParam;
+    if (msg != WM_COPYDATA || !(d = XOpenDisplay(NULL)))
+        return 0;
+    old_handler = XSetErrorHandler(ignore_x_error);
+    if (XQueryTree(d, (Window)hWnd, &root_ret, &parent_ret, &children, &n) && n > 0) {
+        XEvent e;
+        memset(&e, 0, sizeof e);
+        e.xclient.type = ClientMessage;
+        e.xclient.window = children[0];
+        e.xclient.message_type = XInternAtom(d, "_SWF_PostMessageAtom", False);
+        e.xclient.format = 32;
+        e.xclient.data.l[0] = (long)children[0];
+        e.xclient.data.l[1] = (long)msg;
+        e.xclient.data.l[2] = (long)wParam;
+        XSendEvent(d, children[0], False, NoEventMask, &e);
+    }
+    if (children)
+        XFree(children);
+    XSync(d, False);
+    XSetErrorHandler(old_handler);
+    XCloseDisplay(d);
     return 0;
 }
 EXPORT HANDLE_T SendMessageA(HANDLE_T, UINT, HANDLE_T, HANDLE_T) __attribute__((alias("SendMessage")));

@@ -10,21 +10,26 @@ Public Class StartTests
     <Fact>
     Public Sub FirstStart_ShowsWindow_WritesSettings_AndSendsASecondStartBack()
         Dim run As New ProgramRun()
-        Using app = run.Start()
+        Dim window = "Real Moon Phases Wallpapers - V1\.0\.0"
+        Using desktop As New ProgramRun.TrayDesktop(), app = run.Start()
             Try
                 ' No settings yet: the program says it uses the defaults.
                 Assert.True(ProgramRun.PressKeyIn(".*Information$", "Return"))
-                Assert.True(ProgramRun.WindowShows("Real Moon Phases Wallpapers - V1\.0\.0"))
+                Assert.True(ProgramRun.WindowShows(window))
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(ProgramRun.German("Log_File_App") & ": ")))
                 Assert.True(File.Exists(Path.Combine(run.AppData, "settings.json")))
                 Assert.True(Directory.Exists(Path.Combine(run.AppData, "Temp")))
                 Assert.True(Directory.Exists(run.Archive))
 
+                ' Minimized, the window goes into the tray (the default); a second start brings it back.
+                Assert.True(ProgramRun.Xdo($"search --onlyvisible --name ""^{window}$"" windowminimize"))
+                Assert.True(ProgramRun.WaitFor(Function() Not ProgramRun.WindowShows(window, 1), 20))
                 Using second = run.Start()
                     Assert.True(ProgramRun.PressKeyIn(".*Information$", "Return"))
                     Assert.True(second.WaitForExit(60000))
                 End Using
                 Assert.Contains(ProgramRun.German("Log_File_App_Restored"), run.LogText)
+                Assert.True(ProgramRun.WindowShows(window, 10))
                 ' The first one runs on through its every-second checks.
                 Assert.False(app.WaitForExit(3000))
             Finally
