@@ -191,7 +191,7 @@ Partial Public Class Form_Mainform
     End If
   End Sub
 
-  Private Sub Update_Timer_Panels()
+  Friend Sub Update_Timer_Panels()
     If WallpaperImagesList.Count = 0 Then
       ' With no images, the timer type is forced to 0 in memory only; it is not saved here. The
       ' app timer is stopped so it cannot fire with an empty list.

@@ -184,26 +184,30 @@ Partial Public Class Form_Mainform
     End Sub
 
     Public Sub Select_Working_Folder()
-        ' Lets pending UI messages run before the modal dialog opens.
-        Application.DoEvents()
-        Dim folder = New FolderBrowserDialog() With {
-                .SelectedPath = App_Json_Config_Manager.Current.Common_Working_Folder,
-                .Description = My.Resources.ResourceManager.GetString("Select_Working_Folder", System.Threading.Thread.CurrentThread.CurrentUICulture)}
-        If folder.ShowDialog(NativeMethods.MainInstance) = DialogResult.OK Then
-            ' The text box shows the chosen path only when the setting takes it, not after Cancel.
-            Dim result = NativeMethods.Check_Move_Folders_And_Files(App_Json_Config_Manager.Current.Common_Working_Folder, folder.SelectedPath)
+        Try
+            ' Lets pending UI messages run before the modal dialog opens.
+            Application.DoEvents()
+            Dim folder = New FolderBrowserDialog() With {
+                    .SelectedPath = App_Json_Config_Manager.Current.Common_Working_Folder,
+                    .Description = My.Resources.ResourceManager.GetString("Select_Working_Folder", System.Threading.Thread.CurrentThread.CurrentUICulture)}
+            If folder.ShowDialog(NativeMethods.MainInstance) = DialogResult.OK Then
+                ' The text box shows the chosen path only when the setting takes it, not after Cancel.
+                Dim result = NativeMethods.Check_Move_Folders_And_Files(App_Json_Config_Manager.Current.Common_Working_Folder, folder.SelectedPath)
 
-            If result <> DialogResult.Cancel Then
-                Txb_Common_Working_Folder.Text = folder.SelectedPath
-                App_Json_Config_Manager.Current.Common_Working_Folder = folder.SelectedPath
-                App_Json_Config_Manager.Save("Select_Working_Folder - Handler")
+                If result <> DialogResult.Cancel Then
+                    Txb_Common_Working_Folder.Text = folder.SelectedPath
+                    App_Json_Config_Manager.Current.Common_Working_Folder = folder.SelectedPath
+                    App_Json_Config_Manager.Save("Select_Working_Folder - Handler")
+                End If
+
+                ' Runs after every OK, whether or not the folder setting changed.
+                Init_App_Timer()
+
             End If
-
-            ' Runs after every OK, whether or not the folder setting changed.
-            Init_App_Timer()
-
-        End If
-        folder.Dispose()
+            folder.Dispose()
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString)
+        End Try
     End Sub
 
     ''' <summary>

@@ -442,14 +442,17 @@ Module NativeMethods
 
         ' Gives the user a chance to save pending preview edits before the list is rebuilt and the
         ' selection may move.
-        MainInstance.Verify_Preview_Changes_And_Ask_For_Saving(MainInstance.Cob_Wallpaper_List_Preview.SelectedValue.ToString, True)
+        MainInstance.Verify_Preview_Changes_And_Ask_For_Saving(MainInstance.Cob_Wallpaper_List_Preview.SelectedValue?.ToString, True)
 
         LogZeile = CStr(Date.Now) & " - " & My.Resources.Log_File_FileWatcher & ": " & My.Resources.Log_File_Refresh_WallpaperList
         LogZeile = vbCrLf & LogZeile
         Append_Application_LogZeile()
 
+        Dim Was_Empty As Boolean = WallpaperImagesList.Count = 0
         Update_Preview_Cob_Images_List()
         Select_Cob_Wallpaper_List_Preview()
+        ' The wallpaper buttons and timer panels follow a list that became empty or no longer is.
+        If (WallpaperImagesList.Count = 0) <> Was_Empty Then MainInstance.Update_Timer_Panels()
 
         'Check Preview Change
         If String.Equals(Path.GetFileNameWithoutExtension(_Wallpaper_Folder_lastChangedFile), Path.GetFileNameWithoutExtension(App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path), StringComparison.OrdinalIgnoreCase) Then

@@ -185,7 +185,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub ArchiveFolder_NewFolderWithMove_TakesImagesAndJson_IsSavedAndReloaded()
+    Public Sub ArchiveFolder_NewFolderWithMove_TakesImagesAndJson_IsSavedAndReloaded_AWorkingFolderInsideIsRefused()
         ' The archive lies in the home folder; the new folder beside it starts with its name.
         Dim run = Prepared(0)
         Dim archive = Path.Combine(run.Home, "Archiv"), chosen = archive & "2"
@@ -217,6 +217,45 @@ Public Class OptionsTests
                 Assert.Equal({"Alpha.json", "Alpha.png", "Beta.json", "Beta.png", "Gamma.png"}, Directory.GetFiles(chosen).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
                 Assert.True(ProgramRun.WaitFor(Function() Setting(run, "Common_Wallpaper_Images_Archive").Value(Of String)() = chosen))
                 Assert.True(ProgramRun.WindowShows(String.Format(ProgramRun.Title("Lab_Current_Wallpaper_Folder"), 3) & ":"))
+
+                ' A working folder inside the current one: the move is refused with its message,
+                ' and the program goes on with the old folder.
+                Dim working = Setting(run, "Common_Working_Folder").Value(Of String)()
+                Assert.True(ProgramRun.ClickIn("Real Moon Phases Wallpapers - V1\.0\.0", 957, 95))
+                ' A new folder in it, selected as the last row above My Computer and My Network.
+                Assert.True(ProgramRun.Click("Make New Folder"))
+                Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "N e u Return"))
+                Assert.True(ProgramRun.WaitFor(Function() Directory.Exists(Path.Combine(working, "Neu"))))
+                Assert.True(ProgramRun.PressKeyIn("Browse For Folder", "End Up Up Return"))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Yes")))
+                Assert.True(ProgramRun.Click("OK"))
+                Assert.False(app.WaitForExit(3000))
+                Assert.True(ProgramRun.WindowShows("Real Moon Phases Wallpapers - V1\.0\.0", 5))
+                Assert.Equal(working, Setting(run, "Common_Working_Folder").Value(Of String)())
+            Finally
+                If Not app.HasExited Then app.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EmptyArchive_AnImageCopiedIn_IsListed_AndNextMakesItTheWallpaper()
+        Dim run = Prepared(0)
+        Dim image = Path.Combine(run.Home, "Nacht.png")
+        Using bmp As New Drawing.Bitmap(64, 48)
+            bmp.Save(image, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Using app = run.Start()
+            Try
+                Assert.True(Started(run))
+                Assert.True(ProgramRun.WindowShows(String.Format(ProgramRun.Title("Lab_Current_Wallpaper_Folder"), 0) & ":"))
+                File.Copy(image, Path.Combine(run.Archive, "Nacht.png"))
+                Assert.True(ProgramRun.WindowShows(String.Format(ProgramRun.Title("Lab_Current_Wallpaper_Folder"), 1) & ":"))
+                Assert.Contains(ProgramRun.German("Log_File_Refresh_WallpaperList"), run.LogText)
+                ' The new image is now the preview's, so its change asks to reload it.
+                Assert.True(ProgramRun.PressKeyIn(ProgramRun.Title("Question_Reload_Preview_Image_Title"), "Return"))
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Cob_Intervall_Wallpaper_Next")))
+                Assert.True(ProgramRun.WaitFor(Function() run.DesktopWallpaper.Contains("Nacht+Moon_"), 30))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
