@@ -20,8 +20,16 @@ Partial Public Class Form_Mainform
         ' Set application state stored at App_Json_Config_Manager
         If Current.Settings_Start_App_Minimized Then
             ' Setze Fenster auf minimiert (start_minimized)
-            Me.WindowState = FormWindowState.Minimized
-            ApplyTrayVisibility(True)
+            If Environment.OSVersion.Platform = PlatformID.Unix AndAlso Current.Settings_Minimize_IntoTray Then
+                ' Under Mono the window that minimizing or ShowInTaskbar leaves with the window manager
+                ' comes back as an empty frame when Application.Run activates the form after Shown.
+                ' Only hidden, the window is withdrawn and stays away until the tray restores it.
+                Icn_Mondbild_InfoBereichSymbol.Visible = True
+                Me.Visible = False
+            Else
+                Me.WindowState = FormWindowState.Minimized
+                ApplyTrayVisibility(True)
+            End If
         Else
             ' Versuche den gespeicherten WindowState zu lesen, sonst Fallback Normal
             Dim savedWindowState As Integer = Current.Application_Window_Settings.WindowState

@@ -334,6 +334,10 @@ Partial Public Class Form_Mainform
                 ' Only non-minimized states are stored here, so restoring never returns to
                 ' Minimized.
                 NativeMethods.lastWindowState = Me.WindowState
+                ' Mono still reads Minimized while a restore from the tray is under way, so the SizeChanged
+                ' of the restore's Visible = True hid the form again (a hidden form's menu bar lays out no
+                ' items); this size change follows once the window manager shows the window.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then Me.Visible = True
                 ' The constructor starts the form at Opacity 0, and the first non-minimized size
                 ' change makes it visible.
                 NativeMethods.MainInstance.Opacity = 1

@@ -836,7 +836,9 @@ Module NativeMethods
     End Sub
     Public Sub ToggleWindowState()
 
-        If MainInstance.WindowState = FormWindowState.Minimized Then
+        ' Mono reads a window hidden in the tray as Normal once the window manager minimized it (title
+        ' bar) or the start hid it unminimized, so there hidden counts as minimized.
+        If MainInstance.WindowState = FormWindowState.Minimized OrElse (Environment.OSVersion.Platform = PlatformID.Unix AndAlso Not MainInstance.Visible) Then
 
             ' The state saved before minimizing decides whether the window comes back Normal or
             ' Maximized. A stored Minimized is turned into Normal so that restoring always shows

@@ -39,27 +39,33 @@ Public Class OptionsTests
         Return JObject.Parse(File.ReadAllText(Path.Combine(run.AppData, "settings.json")))(name)
     End Function
 
-    ''' <summary>The window's X posts WM_CLOSE; with minimize-at-X it goes into the tray, and one click on the icon brings it back usable.</summary>
+    ''' <summary>The window's X posts WM_CLOSE; with minimize-at-X it goes into the tray, and one click on the icon brings it back usable, the second time too.</summary>
     <Fact>
-    Public Sub MinimizeAtX_GoesIntoTheTray_ASingleTrayClickRestoresAUsableWindow()
+    Public Sub MinimizeAtX_GoesIntoTheTray_EverySingleTrayClickRestoresAUsableWindow()
         Dim run = Prepared(0)
         Dim settingsFile = Path.Combine(run.AppData, "settings.json")
         Dim settings = JObject.Parse(File.ReadAllText(settingsFile))
         settings("Settings_Minimize_At_X") = True
         settings("Settings_Open_From_Tray_With_Single_Click") = True
+        settings("Settings_Show_Menu_Bar") = True
         File.WriteAllText(settingsFile, settings.ToString())
         Dim window = "Real Moon Phases Wallpapers - V1\.0\.0"
         Using desktop As New ProgramRun.TrayDesktop(), app = run.Start()
             Try
                 Assert.True(Started(run))
-                Assert.True(ProgramRun.PostMessage("^" & window, &H10, 0))
-                Assert.True(ProgramRun.WaitFor(Function() Not ProgramRun.WindowShows(window, 1), 20))
-                Assert.False(app.HasExited)
-                ' Clicked again while the icon is still on its way into the tray.
-                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.TrayDesktop.ClickIcon(1) AndAlso ProgramRun.WindowShows(window, 5), 30))
+                For restore = 1 To 2
+                    Assert.True(ProgramRun.PostMessage("^" & window, &H10, 0))
+                    Assert.True(ProgramRun.WaitFor(Function() Not ProgramRun.WindowShows(window, 1), 20))
+                    Assert.False(app.HasExited)
+                    ' Clicked again while the icon is still on its way into the tray.
+                    Assert.True(ProgramRun.WaitFor(Function() ProgramRun.TrayDesktop.ClickIcon(1) AndAlso ProgramRun.WindowShows(window, 5), 30))
+                Next
                 ' The pages lie above the start-up panel again: a page label takes the click once the restore is done.
-                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.ClickIn(window, 40, 65, seconds:=5) AndAlso
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.ClickIn(window, 40, 95, seconds:=5) AndAlso
                     ProgramRun.WaitFor(Function() Setting(run, "GUI_Active_Page").Value(Of Integer)() = 1, 3), 30))
+                ' The menu bar has its menus: "Hintergrundbild" drops down, and its first entry asks its question.
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Xdo($"search --sync --onlyvisible --name ""^{window}$"" mousemove --window %1 170 12 click 1 sleep 1 mousemove --window %1 227 37 click 1", 10) AndAlso
+                    ProgramRun.WindowShows("Ja", 3), 30))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
