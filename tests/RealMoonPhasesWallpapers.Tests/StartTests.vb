@@ -13,16 +13,17 @@ Public Class StartTests
         Dim window = "Real Moon Phases Wallpapers - V1\.0\.0"
         Using desktop As New ProgramRun.TrayDesktop(), app = run.Start()
             Try
-                ' No settings yet: the program says it uses the defaults.
-                Assert.True(ProgramRun.PressKeyIn(".*Information$", "Return"))
-                Assert.True(ProgramRun.WindowShows(window))
+                ' No settings yet: the program says it uses the defaults. Searched again while the
+                ' window manager and tray still start: xdotool fails on a window that goes meanwhile.
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.PressKeyIn(".*Information$", "Return")))
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.WindowShows(window)))
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(ProgramRun.German("Log_File_App") & ": ")))
-                Assert.True(File.Exists(Path.Combine(run.AppData, "settings.json")))
-                Assert.True(Directory.Exists(Path.Combine(run.AppData, "Temp")))
-                Assert.True(Directory.Exists(run.Archive))
+                ' Written while the start goes on after its first log line.
+                Assert.True(ProgramRun.WaitFor(Function() File.Exists(Path.Combine(run.AppData, "settings.json")) AndAlso
+                    Directory.Exists(Path.Combine(run.AppData, "Temp")) AndAlso Directory.Exists(run.Archive), 10))
 
                 ' Minimized, the window goes into the tray (the default); a second start brings it back.
-                Assert.True(ProgramRun.Xdo($"search --onlyvisible --name ""^{window}$"" windowminimize"))
+                Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Xdo($"search --onlyvisible --name ""^{window}$"" windowminimize")))
                 Assert.True(ProgramRun.WaitFor(Function() Not ProgramRun.WindowShows(window, 1), 20))
                 Using second = run.Start()
                     Assert.True(ProgramRun.PressKeyIn(".*Information$", "Return"))
