@@ -13,8 +13,8 @@ Public Class StartTests
         Dim window = "Real Moon Phases Wallpapers - V1\.0\.0"
         Using desktop As New ProgramRun.TrayDesktop(), app = run.Start()
             Try
-                ' No settings yet: the program says it uses the defaults. Searched again while the
-                ' window manager and tray still start: xdotool fails on a window that goes meanwhile.
+                ' No settings yet: the program says it uses the defaults. The searches are repeated:
+                ' one failed now and then at once while the window manager and tray were starting.
                 Assert.True(ProgramRun.WaitFor(Function() ProgramRun.PressKeyIn(".*Information$", "Return")))
                 Assert.True(ProgramRun.WaitFor(Function() ProgramRun.WindowShows(window)))
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(ProgramRun.German("Log_File_App") & ": ")))
