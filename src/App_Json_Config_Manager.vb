@@ -226,8 +226,8 @@ Public NotInheritable Class App_Json_Config_Manager
             If IO.File.Exists(NativeMethods.AppData_Json_Config_Path) Then
 
                 ' Only IOException is retried, up to 100 times with 100 ms pauses, which is
-                ' about 10 seconds. Any other exception leaves Load. A False result ends the
-                ' loop at once and falls through to the backup.
+                ' about 10 seconds. Any other exception leaves Load. A False result, malformed
+                ' JSON included, ends the loop at once and falls through to the backup.
                 For i As Integer = 1 To 100
                     Try
                         loaded = Load_Internal(NativeMethods.AppData_Json_Config_Path)
@@ -303,10 +303,14 @@ Public NotInheritable Class App_Json_Config_Manager
                 json = sr.ReadToEnd()
             End Using
         End Using
-        ' Kein Try/Catch, damit IOException hochgereicht wird
-        Dim cfg As AppConfig = JsonConvert.DeserializeObject(Of AppConfig)(json)
-        ' DeserializeObject returns Nothing for an empty file or the literal null. That counts
-        ' as a failed load rather than an exception, so Load goes on to the backup.
+        ' Only JsonException is caught, so IOException still reaches Load's retries.
+        Dim cfg As AppConfig = Nothing
+        Try
+            cfg = JsonConvert.DeserializeObject(Of AppConfig)(json)
+        Catch ex As JsonException
+        End Try
+        ' DeserializeObject returns Nothing for an empty file or the literal null, and malformed
+        ' JSON leaves cfg Nothing too. That counts as a failed load, so Load goes on to the backup.
         If cfg Is Nothing Then
 
             LogZeile = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_Config_Deserialize_Error, Settings_Path)
@@ -437,10 +441,10 @@ Public NotInheritable Class App_Json_Config_Manager
         NativeMethods.MainInstance.ClientSize = New Size(w, h)
 
         '' Position auf physische Pixel umrechnen
-        Dim x = CInt(Current.Application_Window_Settings.LocationX * scale)
-        Dim y = CInt(Current.Application_Window_Settings.LocationY * scale)
-        ' The position uses the same factor as the size, for example X 400 at scale 1.5
-        ' becomes 600.
+        ' The position is a point on the whole desktop, whatever the monitor's DPI, so it is
+        ' taken as saved; only the size is scaled.
+        Dim x = Current.Application_Window_Settings.LocationX
+        Dim y = Current.Application_Window_Settings.LocationY
         Dim candidate = New Point(x, y)
 
         ' Monitor-Rectangle für Kandidat-Punkt
@@ -467,16 +471,13 @@ Public NotInheritable Class App_Json_Config_Manager
     End Sub
 
     ''' <summary>
-    ''' Returns the unclamped work area of the monitor holding the saved position, scaled as in
-    ''' RestoreFromSettings. Current and its window settings must not be Nothing, and the stored
-    ''' Dpi must be above zero.
+    ''' Returns the unclamped work area of the monitor holding the saved position, taken as saved
+    ''' as in RestoreFromSettings. Current and its window settings must not be Nothing.
     ''' </summary>
     Public Shared Function Get_Workarea_From_WindowCoordinates() As System.Drawing.Rectangle
 
-        ' Skalierungsfaktor: aktueller DPI vs. DPI des Exit-Monitors
-        Dim scale = NativeMethods.MainInstance.DeviceDpi / Current.Application_Window_Settings.Dpi
-        Return Screen.FromPoint(New Point(CInt(Current.Application_Window_Settings.LocationX * scale),
-                    CInt(Current.Application_Window_Settings.LocationY * scale))
+        Return Screen.FromPoint(New Point(Current.Application_Window_Settings.LocationX,
+                    Current.Application_Window_Settings.LocationY)
         ).WorkingArea
 
     End Function

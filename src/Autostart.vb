@@ -7,7 +7,8 @@ Module Autostart
     ''' <summary>
     ''' schalter selects the mode: 1 creates the all-users entry and deletes the current-user one, 2
     ''' does the reverse, and 0 deletes both. Any other value changes nothing. Modes 1 and 2 leave
-    ''' at most one of the two shortcuts in place.
+    ''' at most one of the two shortcuts in place, unless the all-users one cannot be deleted
+    ''' without elevation. Mode 1 without its helper changes nothing.
     ''' </summary>
     Public Sub Set_Autostart(ByVal schalter As Integer)
 
@@ -43,6 +44,8 @@ Module Autostart
                     Dim myForm As New Form_MessageBox
                     myForm.Initialisiere($"File not found: {aep}", $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
                     myForm.Dispose()
+                    ' No all-users entry is made, so the current user's one is kept.
+                    Exit Sub
                 End If
 
             End If
@@ -69,7 +72,14 @@ Module Autostart
                 ' Remove if it exists.
                 shortcutStartupPath = StartupFolder(True) & "\" & Application.ProductName & ".lnk"
                 If File.Exists(shortcutStartupPath) Then
-                    File.Delete(shortcutStartupPath)
+                    ' Without elevation the all-users entry stays, and the user is told.
+                    Try
+                        File.Delete(shortcutStartupPath)
+                    Catch ex As UnauthorizedAccessException
+                        Dim myForm As New Form_MessageBox
+                        myForm.Initialisiere(ex.Message, $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+                        myForm.Dispose()
+                    End Try
                 End If
             Else
                 ' We should clean up all autostart-entries
@@ -77,7 +87,14 @@ Module Autostart
                     ' Get Startup for Admin Rights
                     shortcutStartupPath = StartupFolder(True) & "\" & Application.ProductName & ".lnk"
                     If File.Exists(shortcutStartupPath) Then
-                        File.Delete(shortcutStartupPath)
+                        ' Without elevation the all-users entry stays, and the user is told.
+                        Try
+                            File.Delete(shortcutStartupPath)
+                        Catch ex As UnauthorizedAccessException
+                            Dim myForm As New Form_MessageBox
+                            myForm.Initialisiere(ex.Message, $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+                            myForm.Dispose()
+                        End Try
                     End If
 
                     ' Startup Path for None Admin Rights.

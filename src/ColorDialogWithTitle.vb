@@ -39,8 +39,7 @@ Public Class ColorDialogWithTitle
     ''' Uses ComDlg32 callback to set the title
     ''' </summary>
     Protected Overrides Function HookProc(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wparam As IntPtr, ByVal lparam As IntPtr) As IntPtr
-        ' WM_INITDIALOG arrives once per ShowDialog. Because _titleSet stays True, a second show
-        ' keeps the default caption unless Title was changed in between.
+        ' WM_INITDIALOG arrives once per ShowDialog; RunDialog clears _titleSet before each show.
         If msg = WM_INITDIALOG AndAlso Not _titleSet Then
             SetWindowText(hWnd, _title)
             _titleSet = True
@@ -48,5 +47,11 @@ Public Class ColorDialogWithTitle
 
         ' The base hook must still run so ColorDialog can handle its own messages.
         Return MyBase.HookProc(hWnd, msg, wparam, lparam)
+    End Function
+
+    Protected Overrides Function RunDialog(hwndOwner As IntPtr) As Boolean
+        ' Each show applies the title again, also when the same instance is shown twice.
+        _titleSet = False
+        Return MyBase.RunDialog(hwndOwner)
     End Function
 End Class

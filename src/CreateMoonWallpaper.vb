@@ -184,7 +184,7 @@ Module CreateMoonWallpaper
 
     ''' <summary>
     ''' Builds a wallpaper from the current preview controls, saves it as a BMP in the temp folder
-    ''' and stores that path in the config. Returns False only when no bitmap could be created.
+    ''' and stores that path in the config. Returns False when no bitmap could be created or saved.
     ''' </summary>
     Public Function Create_Moon_Wallpaper_From_Preview_And_Save_To_Temp() As Boolean
         Dim backgroundImagePath As String = Nothing
@@ -203,7 +203,7 @@ Module CreateMoonWallpaper
             output_Path = Path.Combine(NativeMethods.AppData_Temp_Path, Path.GetFileNameWithoutExtension(App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path) & $"+Moon_{App_Json_Config_Manager.Current.Current_Moon_Image_File_Index:000}{DateTime.Now.Ticks.ToString()}.bmp")
         End If
         ' The settings are written before rendering, so they persist even if rendering fails.
-        Wallpaper_Json_Manager.Save_Values_To_Json(My.Resources.Log_File_Manual, NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedValue.ToString())
+        Wallpaper_Json_Manager.Save_Values_To_Json(My.Resources.Log_File_Manual, NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedValue?.ToString())
         Dim ImageSize As New Size(Convert.ToInt32(NativeMethods.MainInstance.NuD_Wallpaper_Width.Value), Convert.ToInt32(NativeMethods.MainInstance.NuD_Wallpaper_Height.Value))
         Dim backgroundBrightness255 As Integer = Convert.ToInt32(NativeMethods.MainInstance.NuD_Wallpaper_Brightness.Value)
         Dim backgroundShadow255 As Integer = Convert.ToInt32(NativeMethods.MainInstance.NuD_Wallpaper_Shadow.Value)
@@ -237,7 +237,11 @@ Module CreateMoonWallpaper
         End If
         Dim wallpaper As Bitmap = CreateMoonWallpaperAsBitmap(My.Resources.Log_File_App, backgroundImagePath, NativeMethods.Preview_Flip_Background_Horizontal, NativeMethods.Preview_Flip_Background_Vertical, ImageSize, backgroundBrightness255, backgroundShadow255, moonImage, moonLocation, moonSize, moonBrightness255, moonShadow255, CSng(moonRotation), moonHue255)
         If wallpaper IsNot Nothing Then
-            SaveImageToPath(wallpaper, output_Path)
+            ' A failed save keeps the stored path; SaveImageToPath disposes only after a save.
+            If Not SaveImageToPath(wallpaper, output_Path) Then
+                wallpaper.Dispose()
+                Return False
+            End If
             App_Json_Config_Manager.Current.Current_Wallpaper_Image_Path = output_Path
             NativeMethods.LogZeile = Date.Now & " - " & My.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Log_File_Save_Wallpaper_From_Preview, Path.GetFileName(output_Path))
             LogFile.Append_Application_LogZeile()

@@ -9,8 +9,9 @@ Public Module DarkMenuEngine
         _isDark = isDark
         _renderer = New DarkRenderer(isDark)
 
-        ToolStripManager.Renderer = _renderer
+        ' The mode first: setting it creates a stock renderer, which the dark one then replaces.
         ToolStripManager.RenderMode = ToolStripManagerRenderMode.Professional
+        ToolStripManager.Renderer = _renderer
 
         Attach(menu)
 
@@ -35,8 +36,8 @@ Public Module DarkMenuEngine
     ''' skipped.
     ''' </summary>
     Private Sub AttachItem(item As ToolStripMenuItem)
-        item.DropDown.Renderer = _renderer
         item.DropDown.RenderMode = ToolStripRenderMode.Professional
+        item.DropDown.Renderer = _renderer
         AddHandler item.DropDownOpening, AddressOf OnDropDownOpening
 
         For Each [sub] As ToolStripItem In item.DropDownItems
@@ -46,10 +47,11 @@ Public Module DarkMenuEngine
     End Sub
 
     Private Sub OnDropDownOpening(sender As Object, e As EventArgs)
-        Dim dropdown = TryCast(sender, ToolStripDropDownMenu)
+        ' The sender is the menu item whose drop-down opens.
+        Dim dropdown = TryCast(sender, ToolStripMenuItem)?.DropDown
         If dropdown IsNot Nothing Then
-            dropdown.Renderer = _renderer
             dropdown.RenderMode = ToolStripRenderMode.Professional
+            dropdown.Renderer = _renderer
         End If
     End Sub
 

@@ -78,9 +78,11 @@ Public Class DarkRenderer
                 NativeMethods.isDarkMode = True ' Force Dark Mode
             Case Else
                 ' Check Windows-Mode
-                Dim theme = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Themes\Personalize").GetValue("AppsUseLightTheme")
-                ' An AppsUseLightTheme value of 0 means dark; a missing value counts as light.
-                NativeMethods.isDarkMode = theme IsNot Nothing AndAlso CInt(theme) = 0
+                Using key = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Themes\Personalize")
+                    Dim theme = key.GetValue("AppsUseLightTheme")
+                    ' An AppsUseLightTheme value of 0 means dark; a missing value counts as light.
+                    NativeMethods.isDarkMode = theme IsNot Nothing AndAlso CInt(theme) = 0
+                End Using
         End Select
         ' The whole form is only recoloured when the mode changed, or when mustUpdate asks for it.
         If (mustUpdate = True) OrElse (oldMode <> NativeMethods.isDarkMode) Then

@@ -670,7 +670,7 @@ Partial Public Class Form_Mainform
         Dim logstring As String = Date.Now & " - " & My.Resources.Log_File_Manual & ": " & My.Resources.Log_File_Save_Changes
         LogZeile = vbCrLf & logstring
         LogFile.Append_Application_LogZeile()
-        Save_Values_To_Json(My.Resources.Log_File_Manual, mainInstance.Cob_Wallpaper_List_Preview.SelectedValue.ToString)
+        Save_Values_To_Json(My.Resources.Log_File_Manual, mainInstance.Cob_Wallpaper_List_Preview.SelectedValue?.ToString)
     End Sub
 
     Private Sub Btn_Update_Moon_Display_Click(sender As Object, e As EventArgs) Handles Btn_Update_Moon_Display.Click

@@ -75,7 +75,7 @@ Partial Public Class Form_Mainform
         Handles Mnu_Settings_Hide_Menu_Bar.Click
         Mnu_Settings_Hide_Menu_Bar.Checked = Not Mnu_Settings_Hide_Menu_Bar.Checked
         Chb_Settings_Show_Menu_Bar.Checked = Not Mnu_Settings_Hide_Menu_Bar.Checked
-        App_Json_Config_Manager.Current.Settings_Show_Menu_Bar = False
+        App_Json_Config_Manager.Current.Settings_Show_Menu_Bar = Not Mnu_Settings_Hide_Menu_Bar.Checked
         App_Json_Config_Manager.Save("Mnu_Program_Hide_Menu_Bar_Click")
         Call Update_Tab_Auswahl()
         ' The preview is rendered again only when page 1 is the active page. On other pages the
@@ -506,7 +506,7 @@ Partial Public Class Form_Mainform
     Private Sub Chb_Settings_Show_Menu_Bar_Click(sender As Object, e As EventArgs) Handles _
         Chb_Settings_Show_Menu_Bar.Click
         Mnu_Settings_Hide_Menu_Bar.Checked = Not Chb_Settings_Show_Menu_Bar.Checked ' Menüeinträge ebenso anpassen
-        App_Json_Config_Manager.Current.Settings_Show_Menu_Bar = True ' Konfiguration speichern
+        App_Json_Config_Manager.Current.Settings_Show_Menu_Bar = Chb_Settings_Show_Menu_Bar.Checked ' Konfiguration speichern
         App_Json_Config_Manager.Save("Chb_Program_Show_Menu_Bar_Click")
         Call Update_Tab_Auswahl()
         ' Same as in the menu handler: re-render only while page 1 is shown.

@@ -7,9 +7,9 @@ Partial Public Class Form_Mainform
 
     Private Sub Btn_Set_Preview_As_Wallpaper_Click(sender As Object, e As EventArgs) Handles Btn_Set_Preview_As_Wallpaper.Click
 
-        ' Needs a selected list entry; SelectedValue.ToString() throws NullReferenceException on
-        ' Nothing. The values are saved before the wallpaper is created.
-        Save_Values_To_Json(My.Resources.Resources.Log_File_Manual, MainInstance.Cob_Wallpaper_List_Preview.SelectedValue.ToString())
+        ' Without a selected list entry the path is Nothing; the default moon needs none, as it
+        ' saves into the app config. The values are saved before the wallpaper is created.
+        Save_Values_To_Json(My.Resources.Resources.Log_File_Manual, MainInstance.Cob_Wallpaper_List_Preview.SelectedValue?.ToString())
 
         Dim LogZeile As String = Nothing
 

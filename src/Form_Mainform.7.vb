@@ -74,10 +74,13 @@ Partial Public Class Form_Mainform
                 App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 0
             End If
 
-            r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_All_Off
-            NativeMethods.LogZeile = vbCrLf & r
-            Debug.Print(NativeMethods.LogZeile)
-            LogFile.Append_Application_LogZeile()
+            ' Logged only when the switch took place, not after a refused restart.
+            If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 0 Then
+                r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_All_Off
+                NativeMethods.LogZeile = vbCrLf & r
+                Debug.Print(NativeMethods.LogZeile)
+                LogFile.Append_Application_LogZeile()
+            End If
 
         ElseIf Me.Rab_Use_App_Timer.Checked = True Then
             If TaskScheduler.IsExistingMoonPhaseTask = True Then
@@ -101,10 +104,13 @@ Partial Public Class Form_Mainform
                 App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 1
             End If
 
-            r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_App_On
-            NativeMethods.LogZeile = vbCrLf & r
-            Debug.Print(NativeMethods.LogZeile)
-            LogFile.Append_Application_LogZeile()
+            ' Logged only when the switch took place, not after a refused restart.
+            If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 1 Then
+                r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_App_On
+                NativeMethods.LogZeile = vbCrLf & r
+                Debug.Print(NativeMethods.LogZeile)
+                LogFile.Append_Application_LogZeile()
+            End If
 
         ElseIf Me.Rab_Use_Task_Timer.Checked = True Then
             ' Entering task mode always needs administrator rights, even when the task already

@@ -58,11 +58,12 @@ Module LogFile
                         String.Format(My.Resources.Program_Information_Title, Program_Name),
                         MessageBoxButtons.YesNo, MessageBoxIcon.Information, 0, False)
                     .Dispose()
+                    ' Set before the clean, so the reset that the clean makes stands.
+                    Log_File_Entries_Has_Warned = True
                     If Answer = DialogResult.Yes Then
                         Clean_Log_File_Except_Last(False)
                     End If
                 End With
-                Log_File_Entries_Has_Warned = True
                 MainInstance.Update_Log_File_Warning_Info()
             End If
         End If
@@ -194,6 +195,8 @@ Module LogFile
         If Not String.IsNullOrEmpty(text) Then
             If MainInstance.Txb_Log.InvokeRequired Then
                 MainInstance.Txb_Log.Invoke(Sub() AppendTextSafe(text))
+                ' The invoked call also updates the labels below on the UI thread.
+                Return
             Else
                 MainInstance.Txb_Log.AppendText(text)
             End If

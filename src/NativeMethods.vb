@@ -623,10 +623,10 @@ Module NativeMethods
                 ' field, so it is set back to the temp path here after a custom sound had been
                 ' used.
                 If String.IsNullOrEmpty(App_Json_Config_Manager.Current.Hotkeys_Hotkey_PlaySound_Path) OrElse Not IO.File.Exists(App_Json_Config_Manager.Current.Hotkeys_Hotkey_PlaySound_Path) Then
+                    TempMP3File = Path.Combine(Path.GetTempPath(), "Real Moon Phases Wallpapers.mp3")
                     If Not IO.File.Exists(TempMP3File) Then
                         IO.File.WriteAllBytes(TempMP3File, My.Resources.ButtonRightClick)
                     End If
-                    TempMP3File = Path.Combine(Path.GetTempPath(), "Real Moon Phases Wallpapers.mp3")
                 Else
                     TempMP3File = App_Json_Config_Manager.Current.Hotkeys_Hotkey_PlaySound_Path
                 End If
@@ -1303,10 +1303,9 @@ Module NativeMethods
     End Function
     Public Sub RestartApplication(asAdmin As Boolean)
 
-        ' The tray icon is disposed first because Environment.Exit ends the process without the
-        ' form's own cleanup, which would leave a dead icon in the notification area. If the
-        ' launcher is missing, the application keeps running without its tray icon.
-        MainInstance.Icn_Mondbild_InfoBereichSymbol.Dispose()
+        ' The tray icon is disposed before Environment.Exit, which ends the process without the
+        ' form's own cleanup and would leave a dead icon in the notification area. If the
+        ' launcher is missing, the application keeps running with its tray icon.
         Dim exePath As String = Application.ExecutablePath
         Dim startInfo As New ProcessStartInfo With {.FileName = exePath}
         ' Saved before the launcher starts, so the flag is already on disk when the launcher runs.
@@ -1315,6 +1314,7 @@ Module NativeMethods
         '▶ Launcher starten :
         Dim launcherPath As String = IO.Path.Combine(Executable_Dir, "Real Moon Phases Wallpapers - Launcher.exe")
         If File.Exists(launcherPath) Then
+            MainInstance.Icn_Mondbild_InfoBereichSymbol.Dispose()
             Process.Start(launcherPath)
             ' Nothing after this line runs, and no FormClosing handlers are raised.
             Environment.Exit(0)

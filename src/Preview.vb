@@ -156,8 +156,8 @@ Public Module Preview
 
 
         ' This check also applies to the default moon branch, so without an archive folder no
-        ' wallpaper is created at all.
-        If Not System.IO.Directory.Exists(App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive) OrElse String.IsNullOrEmpty(NativeMethods.Temp_Current_Wallpaper_Image_Source_Path) Then
+        ' wallpaper is created at all. A missing source path is filled in below.
+        If Not System.IO.Directory.Exists(App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive) Then
             Return Nothing
         End If
 
@@ -197,6 +197,7 @@ Public Module Preview
                 LogFile.Append_Application_LogZeile()
                 Return image_path
             Else
+                mNewWallpaper.Dispose()
                 Return Nothing
             End If
         Else
@@ -500,6 +501,9 @@ Public Module Preview
 
             _cachedBackgroundPath = path
         Catch ex As Exception
+            ' The old bitmap is already disposed, so nothing stays cached.
+            _cachedBackground = Nothing
+            _cachedBackgroundPath = ""
         End Try
 
         Return _cachedBackground
@@ -704,7 +708,8 @@ Public Module Preview
                 NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = 0
             End If
         Else
-            NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = 0
+            ' An empty list has no index 0; -1 selects nothing.
+            NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = -1
             App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path = ""
             App_Json_Config_Manager.Save("Preview_Select_First_Wallpaper")
         End If
@@ -733,7 +738,8 @@ Public Module Preview
                 NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.Items.Count - 1
             End If
         Else
-            NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = 0
+            ' An empty list has no index 0; -1 selects nothing.
+            NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = -1
             App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path = ""
             App_Json_Config_Manager.Save("Preview_Select_Previous_Wallpaper")
         End If
@@ -758,7 +764,8 @@ Public Module Preview
                 NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = 0                           ' Zeigt den ersten an
             End If
         Else
-            NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = 0
+            ' An empty list has no index 0; -1 selects nothing.
+            NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = -1
             App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path = ""
             App_Json_Config_Manager.Save("Preview_Select_Next_Wallpaper")
         End If
@@ -783,7 +790,8 @@ Public Module Preview
                 NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.Items.Count - 1
             End If
         Else
-            NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = 0
+            ' An empty list has no index 0; -1 selects nothing.
+            NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedIndex = -1
             App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path = ""
             App_Json_Config_Manager.Save("Preview_Select_Last_Wallpaper")
         End If

@@ -132,7 +132,8 @@ Module TaskScheduler
             Dim currentInterval As Integer? = GetCurrentTaskInterval(taskName)
 
             ' Ist das Intervall anders, dann Task neu erstellen (neue Definition)
-            If currentInterval.Value <> newInterval Then
+            ' A task without a repetition interval (interval option off) has nothing to compare.
+            If currentInterval.HasValue AndAlso currentInterval.Value <> newInterval Then
                 ' Erstellung erfordert Administratorrechte
                 If (IsAdministrator()) Then
                     ' Only the interval changes. Triggers, principal and settings stay as

@@ -119,6 +119,8 @@ Module WallpaperClassic
                 logText = Date.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_And_Saved_Default_Wallpaper, App_Json_Config_Manager.Current.Default_Moon_Image_Copy_Path)
             Else
                 logText = Date.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_And_Saved_Default_Wallpaper_Error, App_Json_Config_Manager.Current.Default_Moon_Image_Copy_Path)
+                ' SaveImageToPath disposes the bitmap only after a successful save.
+                img.Dispose()
             End If
             LogZeile = logText
             Append_Application_LogZeile()
@@ -245,9 +247,8 @@ Module WallpaperClassic
                     Append_Application_LogZeile()
                 End If
             Else
-                ' This is set before the result is known, so it changes on failure too.
-                App_Json_Config_Manager.Current.Current_Wallpaper_Image_Path = App_Json_Config_Manager.Current.Common_Windows_Wallpaper_Backup_Path
                 If result Then
+                    App_Json_Config_Manager.Current.Current_Wallpaper_Image_Path = App_Json_Config_Manager.Current.Common_Windows_Wallpaper_Backup_Path
                     LogZeile = Date.Now & " - " & source & ": " & String.Format(My.Resources.Restore_Wallpaper_Info, App_Json_Config_Manager.Current.Common_Windows_Wallpaper_Backup_Path)
                     Append_Application_LogZeile()
                     App_Json_Config_Manager.Current.Current_Moon_Image_File_Index = -1
@@ -466,8 +467,9 @@ Module WallpaperClassic
             ' tried.
             Load_Wallpaper_Config(My.Resources.Log_File_App, candidate.FileName)
         Loop While Not Current_Wallpaper.Use_This_Wallpaper AndAlso tries < wallpaperImagesList.Count
-        ' After Count steps the walk is back at the start index, and the result is (Nothing, -1).
-        If tries >= wallpaperImagesList.Count Then Return (Nothing, -1)
+        ' After Count steps the walk is back at the start index; only when that image is not used
+        ' either is the result (Nothing, -1).
+        If Not Current_Wallpaper.Use_This_Wallpaper Then Return (Nothing, -1)
         Return (wallpaperImagesList(newIdx), newIdx)
     End Function
 
@@ -486,7 +488,7 @@ Module WallpaperClassic
             candidate = wallpaperImagesList(newIdx)
             Load_Wallpaper_Config(My.Resources.Log_File_App, candidate.FileName)
         Loop While Not Current_Wallpaper.Use_This_Wallpaper AndAlso tries < wallpaperImagesList.Count
-        If tries >= wallpaperImagesList.Count Then Return (Nothing, -1)
+        If Not Current_Wallpaper.Use_This_Wallpaper Then Return (Nothing, -1)
         Return (wallpaperImagesList(newIdx), newIdx)
     End Function
 
@@ -511,7 +513,7 @@ Module WallpaperClassic
             candidate = wallpaperImagesList(newIdx)
             Load_Wallpaper_Config(My.Resources.Log_File_App, candidate.FileName)
         Loop While Not Current_Wallpaper.Use_This_Wallpaper AndAlso tries < wallpaperImagesList.Count
-        If tries >= wallpaperImagesList.Count Then Return (Nothing, -1)
+        If Not Current_Wallpaper.Use_This_Wallpaper Then Return (Nothing, -1)
         Return (wallpaperImagesList(newIdx), newIdx)
     End Function
 

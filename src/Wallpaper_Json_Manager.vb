@@ -45,7 +45,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
 
     ''' <summary>
     ''' Fills Current_Preview from the JSON beside the archived image. On every path Current_Preview
-    ''' is replaced, except when a read succeeds with a file whose content deserializes to Nothing.
+    ''' is replaced; content that deserializes to Nothing gives the defaults.
     ''' </summary>
     Public Shared Sub Load_Preview_Config(source As String, Image_Name As String)
         ' Only the base name is kept: "photo.jpg" maps to "photo.json". Two images that differ
@@ -69,14 +69,15 @@ Public NotInheritable Class Wallpaper_Json_Manager
                 Save_Wallpaper_Config(source, Path.Combine(App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive, Path.GetFileName(Image_Name)), True)
             Else
                 ' Up to 50 reads, 100 ms apart, so about 5 seconds at most. Only IOException is
-                ' retried. A parse error goes straight to the outer Catch.
+                ' retried. A parse error goes straight to the outer Catch. The previous image's
+                ' settings are dropped first, so they are not taken for this image.
+                Current_Preview = Nothing
                 For versuch As Integer = 1 To 50
                     Try
                         ' Keys missing from the file keep the field defaults of WallpaperConfig,
-                        ' because Newtonsoft populates a freshly constructed object. If the
-                        ' content deserializes to Nothing, the method exits with Current_Preview
-                        ' Nothing, and Save_Values_To_Json checks for that.
-                        Current_Preview = JsonConvert.DeserializeObject(Of WallpaperConfig)(File.ReadAllText(configPath))
+                        ' because Newtonsoft populates a freshly constructed object. Content that
+                        ' deserializes to Nothing, such as an empty file, gives all defaults.
+                        Current_Preview = If(JsonConvert.DeserializeObject(Of WallpaperConfig)(File.ReadAllText(configPath)), New WallpaperConfig())
                         ' Erfolg, Methode verlassen
                         Exit Sub
                     Catch ex As IOException
@@ -85,8 +86,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
                     End Try
                 Next
 
-                ' Reached only after all 50 reads threw IOException. Current_Preview is not reset
-                ' before the loop, so it still holds whatever it held before this call.
+                ' Reached only after all 50 reads threw IOException, so Current_Preview is Nothing.
                 If Current_Preview Is Nothing Then
                     Current_Preview = New WallpaperConfig()
                     LogZeile = $"{Date.Now} - {source}: {String.Format(My.Resources.Log_File_Preview_Image_Settings_New_Default, Path.GetFileName(Image_Name))}"
@@ -134,9 +134,10 @@ Public NotInheritable Class Wallpaper_Json_Manager
                 ' Passing False makes Save_Wallpaper_Config serialize Current_Wallpaper.
                 Save_Wallpaper_Config(source, Path.Combine(App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive, Path.GetFileName(Image_Name)), False)
             Else
+                Current_Wallpaper = Nothing
                 For versuch As Integer = 1 To 50
                     Try
-                        Current_Wallpaper = JsonConvert.DeserializeObject(Of WallpaperConfig)(File.ReadAllText(configPath))
+                        Current_Wallpaper = If(JsonConvert.DeserializeObject(Of WallpaperConfig)(File.ReadAllText(configPath)), New WallpaperConfig())
                         ' Erfolg, Methode verlassen
                         Exit Sub
                     Catch ex As IOException
@@ -443,8 +444,8 @@ Public NotInheritable Class Wallpaper_Json_Manager
     End Function
 
     ''' <summary>
-    ''' Returns False only when the image file does not exist. Every other path returns True,
-    ''' including a skip by WarteAufLaufwerk and 50 failed write attempts.
+    ''' Returns False when the image file does not exist or the write fails, 50 failed attempts
+    ''' included, which is logged. A skip by WarteAufLaufwerk returns True.
     ''' </summary>
     Public Shared Function Save_Wallpaper_Config(source As String, imageFile_Path As String, savePreview As Boolean) As Boolean
         If Not File.Exists(imageFile_Path) Then
@@ -461,8 +462,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
             If Not WarteAufLaufwerk(configPath) Then
                 Return True
             End If
-            ' Up to 50 writes, 100 ms apart. If every attempt throws IOException, the loop ends
-            ' without a log line.
+            ' Up to 50 writes, 100 ms apart. The last IOException goes on to the log below.
             For versuch As Integer = 1 To 50
                 Try
                     If savePreview Then
@@ -472,14 +472,15 @@ Public NotInheritable Class Wallpaper_Json_Manager
                     End If
                     ' Erfolg, aus der Schleife rausgehen
                     Exit For
-                Catch ex As IOException
+                Catch ex As IOException When versuch < 50
                     ' Zugriff verweigert oder Datei ist in Benutzung, warte 100 ms
                     Threading.Thread.Sleep(100)
                 End Try
             Next
         Catch ex As Exception
-            LogZeile = $"{Date.Now} - {source}: {String.Format(My.Resources.Error_Saving_Wallpaper_Json, configPath & ".json", ex.Message)}"
+            LogZeile = $"{Date.Now} - {source}: {String.Format(My.Resources.Error_Saving_Wallpaper_Json, configPath, ex.Message)}"
             Append_Application_LogZeile()
+            Return False
         End Try
         Return True
     End Function
@@ -852,6 +853,7 @@ Public NotInheritable Class Wallpaper_Json_Manager
     Private Shared Sub Do_Discard_All(folderPath As String)
         Dim backupFiles As String() = Directory.GetFiles(folderPath, "*.bak", SearchOption.TopDirectoryOnly)
         Dim counter As Integer = 0
+        Dim restored As Integer = 0
         Dim Form_Message As New Form_MessageBox
         For Each backupFile As String In backupFiles
             Try
@@ -860,15 +862,16 @@ Public NotInheritable Class Wallpaper_Json_Manager
                 ' "photo.bak" restores "photo.json". The .bak files stay in place, so the restore
                 ' can be repeated.
                 Dim jsonFilePath As String = Path.Combine(Path.GetDirectoryName(backupFile), $"{Path.GetFileNameWithoutExtension(backupFile)}.json")
-                ' A failed copy is skipped silently, but it has already been counted in counter.
+                ' A failed copy is skipped silently; only restored files are counted for the summary.
                 File.Copy(backupFile, jsonFilePath, True) ' Überschreibe die vorhandene .json-Datei mit der .bak-Datei
+                restored += 1
             Catch ex As Exception
 
             End Try
             Application.DoEvents()
         Next
         Dim Form_MessageBox As New Form_MessageBox
-        Form_MessageBox.Initialisiere(String.Format(My.Resources.Info_Change_All, Str(counter)), String.Format(My.Resources.Program_Information_Title, Program_Title), MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+        Form_MessageBox.Initialisiere(String.Format(My.Resources.Info_Change_All, Str(restored)), String.Format(My.Resources.Program_Information_Title, Program_Title), MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
         Form_MessageBox.Dispose()
     End Sub
 

@@ -56,15 +56,19 @@ Public Class ImagePageTests
     End Function
 
     <Fact>
-    Public Sub Browse_CountsAtMostTen_AndNextShowsTheNextImage()
+    Public Sub Browse_CountsAtMostTen_AndNextShowsTheNextImage_AlsoPastAnEmptySettingsFile()
         Dim run As New ProgramRun()
         Dim app = OpenImagePage(run, Enumerable.Range(1, 12).Select(Function(i) $"Image{i:00}").ToArray())
         Try
             ShowImagePage()
             Assert.True(ProgramRun.WindowShows("Dieses Bild verwenden \(1 von 10\)"))
+            ' An empty settings file gives the defaults, and browsing goes on past it.
+            File.WriteAllText(Path.Combine(run.Archive, "Image02.json"), "")
             Assert.True(Click(BtnNext, ButtonsY))
             Assert.True(ProgramRun.WindowShows("Dieses Bild verwenden \(2 von 10\)"))
             Assert.Contains("In der Vorschau geladen: Image02.png", run.LogText)
+            Assert.True(Click(BtnNext, ButtonsY))
+            Assert.True(ProgramRun.WindowShows("Dieses Bild verwenden \(3 von 10\)"))
         Finally
             Quit(app)
         End Try
@@ -273,7 +277,7 @@ Public Class ImagePageTests
     End Sub
 
     <Fact>
-    Public Sub FlipBackground_AfterDeletingTheWallpapersImage_TheLastOne_FlipsTheOneLeft()
+    Public Sub FlipBackground_AfterDeletingTheWallpapersImage_TheLastOne_FlipsTheOneLeft_AFileLeftShowsItsError()
         Dim run As New ProgramRun()
         Dim app = OpenImagePage(run, "Alpha", "Beta")
         Try
@@ -282,9 +286,15 @@ Public Class ImagePageTests
             Assert.True(ProgramRun.WaitFor(Function() Click(BtnNext, ButtonsY) AndAlso ProgramRun.WindowShows("Dieses Bild verwenden \(2 von 2\)", 3), 90))
             Assert.True(ProgramRun.WaitFor(Function() ProgramRun.Click("Als Hintergrundbild festlegen", seconds:=5) AndAlso
                 ProgramRun.WaitFor(Function() run.DesktopWallpaper.Contains("Beta+Moon_"), 5), 60))
+            ' Its backup cannot be deleted (immutable, as a locked file): the error is shown, the rest goes.
+            Dim bak = Path.Combine(run.Archive, "Beta.bak")
+            File.WriteAllText(bak, "{}")
+            Assert.True(Process.Start("chattr", $"+i ""{bak}""").WaitForExit(10000))
             Assert.True(Click(1305, ButtonsY))
             Assert.True(ProgramRun.Click("Ja"))
+            Assert.True(ProgramRun.PressKeyIn(ProgramRun.Title("Error_File_Can_Not_Be_Written_Title"), "Return"))
             Assert.True(ProgramRun.WindowShows("Dieses Bild verwenden \(1 von 1\)"))
+            Assert.False(File.Exists(Path.Combine(run.Archive, "Beta.png")))
             ' The archive watcher may still reload the list for the deletion, which resets the
             ' preview to the stored values, so the flip waits for it.
             Thread.Sleep(3000)
@@ -298,6 +308,7 @@ Public Class ImagePageTests
             End Using
         Finally
             Quit(app)
+            Process.Start("chattr", $"-i ""{Path.Combine(run.Archive, "Beta.bak")}""").WaitForExit(10000)
         End Try
     End Sub
 

@@ -183,7 +183,9 @@ Public Class OptionsTests
                 Assert.True(ProgramRun.WindowShows(String.Format(ProgramRun.Title("Program_Information_Title"), "Real Moon Phases Wallpapers")))
                 Assert.True(ProgramRun.Click(ProgramRun.Title("Btn_Yes")))
                 Assert.True(ProgramRun.WaitFor(Function() run.LogText.Split({vbLf}, StringSplitOptions.None).Length < 10))
-                Assert.True(ProgramRun.WindowShows(ProgramRun.Title("Lab_Log_File_NoWarning") & ":"))
+                ' The clean resets the warning, so a log grown too large again warns again.
+                Assert.False(ProgramRun.WindowShows(ProgramRun.Title("Lab_Log_File_NoWarning") & ":", 3))
+                Assert.True(ProgramRun.WindowShows(ProgramRun.Title("Lab_Log_File_Warning")))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try
@@ -245,7 +247,7 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
-    Public Sub EmptyArchive_AnImageCopiedIn_IsListed_AndNextMakesItTheWallpaper()
+    Public Sub EmptyArchive_AnImageCopiedIn_IsListed_AndNextMakesItTheWallpaper_AlsoWhenItIsAlready()
         Dim run = Prepared(0)
         Dim image = Path.Combine(run.Home, "Nacht.png")
         Using bmp As New Drawing.Bitmap(64, 48)
@@ -262,6 +264,9 @@ Public Class OptionsTests
                 Assert.True(ProgramRun.PressKeyIn(ProgramRun.Title("Question_Reload_Preview_Image_Title"), "Return"))
                 Assert.True(ProgramRun.Click(ProgramRun.Title("Cob_Intervall_Wallpaper_Next")))
                 Assert.True(ProgramRun.WaitFor(Function() run.DesktopWallpaper.Contains("Nacht+Moon_"), 30))
+                ' Next again, with the one image the wallpaper already has: it is taken again, not refused.
+                Assert.True(ProgramRun.Click(ProgramRun.Title("Cob_Intervall_Wallpaper_Next")))
+                Assert.True(ProgramRun.WaitFor(Function() run.LogText.Contains(String.Format(ProgramRun.German("Log_File_Create_Background_Image_Change_Not_Necessary"), "Nacht.png")), 30))
             Finally
                 If Not app.HasExited Then app.Kill()
             End Try

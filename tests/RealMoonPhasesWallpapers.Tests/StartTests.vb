@@ -40,7 +40,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub TaskStart_RendersSetsAndLogsTheWallpaper_ThenCloses()
+    Public Sub TaskStart_FromTheSettingsBackup_RendersSetsAndLogsTheWallpaper_ThenCloses()
         Dim run As New ProgramRun()
         Directory.CreateDirectory(run.Archive)
         Directory.CreateDirectory(run.AppData)
@@ -50,11 +50,14 @@ Public Class StartTests
             End Using
         Next
         ' The folders as the first start sets them; the scheduled task with the job "next archive image".
-        File.WriteAllText(Path.Combine(run.AppData, "settings.json"), Newtonsoft.Json.JsonConvert.SerializeObject(New With {
+        ' They stand in the backup, as the settings file was cut off in the middle of a write.
+        Dim settings = Newtonsoft.Json.JsonConvert.SerializeObject(New With {
             .Common_Working_Folder = Path.GetDirectoryName(run.Archive),
             .Common_Wallpaper_Images_Archive = run.Archive,
             .Timer_Use_Timer_Type = 2,
-            .Timer_Use_Task_Timer_Job = 2}))
+            .Timer_Use_Task_Timer_Job = 2})
+        File.WriteAllText(Path.Combine(run.AppData, "settings.bak"), settings)
+        File.WriteAllText(Path.Combine(run.AppData, "settings.json"), settings.Substring(0, settings.Length \ 2))
 
         Using task = run.Start("/task")
             Assert.True(task.WaitForExit(120000))
