@@ -72,14 +72,7 @@ Module Autostart
                 ' Remove if it exists.
                 shortcutStartupPath = StartupFolder(True) & "\" & Application.ProductName & ".lnk"
                 If File.Exists(shortcutStartupPath) Then
-                    ' Without elevation the all-users entry stays, and the user is told.
-                    Try
-                        File.Delete(shortcutStartupPath)
-                    Catch ex As UnauthorizedAccessException
-                        Dim myForm As New Form_MessageBox
-                        myForm.Initialisiere(ex.Message, $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
-                        myForm.Dispose()
-                    End Try
+                    DeleteAllUsersEntry(shortcutStartupPath)
                 End If
             Else
                 ' We should clean up all autostart-entries
@@ -87,14 +80,7 @@ Module Autostart
                     ' Get Startup for Admin Rights
                     shortcutStartupPath = StartupFolder(True) & "\" & Application.ProductName & ".lnk"
                     If File.Exists(shortcutStartupPath) Then
-                        ' Without elevation the all-users entry stays, and the user is told.
-                        Try
-                            File.Delete(shortcutStartupPath)
-                        Catch ex As UnauthorizedAccessException
-                            Dim myForm As New Form_MessageBox
-                            myForm.Initialisiere(ex.Message, $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
-                            myForm.Dispose()
-                        End Try
+                        DeleteAllUsersEntry(shortcutStartupPath)
                     End If
 
                     ' Startup Path for None Admin Rights.
@@ -115,6 +101,19 @@ Module Autostart
         Dim config = If(allUsers, If(Environment.GetEnvironmentVariable("XDG_CONFIG_DIRS"), "/etc/xdg").Split(":"c)(0), Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData))
         Return Directory.CreateDirectory(Path.Combine(config, "autostart")).FullName
     End Function
+
+    ''' <summary>
+    ''' Without elevation the all-users entry stays, and the user is told.
+    ''' </summary>
+    Private Sub DeleteAllUsersEntry(shortcutPath As String)
+        Try
+            File.Delete(shortcutPath)
+        Catch ex As UnauthorizedAccessException
+            Dim myForm As New Form_MessageBox
+            myForm.Initialisiere(ex.Message, $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+            myForm.Dispose()
+        End Try
+    End Sub
 
     Private Function CreateShortcut(sLinkFile As String, sTargetFile As String, Optional sArguments As String = "",
         Optional sDescription As String = "", Optional sWorkingDir As String = "") As Boolean
