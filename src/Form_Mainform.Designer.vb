@@ -249,4 +249,10 @@ Partial Class Form_Mainform
     Friend WithEvents Txb_Current_Moon_Rotation_Angle As TextBox
     Friend WithEvents Lab_Settings_Also_Create_Single_Moon_Image_Path As Label
     Friend WithEvents Lab_Settings_Also_Create_Default_Moon_Image_Path As Label
+
+    ''' <summary>
+    ''' This field is Public, while the fields around it are Friend, so code outside this assembly can
+    ''' reach this text box. Narrowing it to Friend would cut off that access.
+    ''' </summary>
+    Public WithEvents Txb_Moon_Information As TextBox
 End Class

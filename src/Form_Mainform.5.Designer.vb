@@ -1,4 +1,0 @@
-Partial Class Form_Mainform
-    Inherits System.Windows.Forms.Form
-
-End Class
