@@ -85,13 +85,13 @@ Public NotInheritable Class App_Json_Config_Manager
         Public Settings_GUI_Language As String = "de"
 
         'Settings für Hotkeys
-        Public Hotkeys_Hotkey_Previous_Wallpaper_First_Key As UInteger = 8UI
+        Public Hotkeys_Hotkey_Previous_Wallpaper_First_Key As UInteger = NativeMethods.MOD_WIN
         Public Hotkeys_Hotkey_Previous_Wallpaper_Second_Key As UInteger = 103UI
-        Public Hotkeys_Hotkey_Next_Wallpaper_First_Key As UInteger = 8UI
+        Public Hotkeys_Hotkey_Next_Wallpaper_First_Key As UInteger = NativeMethods.MOD_WIN
         Public Hotkeys_Hotkey_Next_Wallpaper_Second_Key As UInteger = 104UI
-        Public Hotkeys_Hotkey_Random_Wallpaper_First_Key As UInteger = 8UI
+        Public Hotkeys_Hotkey_Random_Wallpaper_First_Key As UInteger = NativeMethods.MOD_WIN
         Public Hotkeys_Hotkey_Random_Wallpaper_Second_Key As UInteger = 105UI
-        Public Hotkeys_Hotkey_Default_Wallpaper_First_Key As UInteger = 8UI
+        Public Hotkeys_Hotkey_Default_Wallpaper_First_Key As UInteger = NativeMethods.MOD_WIN
         Public Hotkeys_Hotkey_Default_Wallpaper_Second_Key As UInteger = 96UI
         Public Hotkeys_Hotkey_PlaySound As Boolean = True
         Public Hotkeys_Hotkey_PlaySound_Path As String = ""
@@ -145,7 +145,7 @@ Public NotInheritable Class App_Json_Config_Manager
 
         'Settings für GUI
         Public GUI_Active_Page As Integer = 0
-        Public GUI_Last_Used_Systray_Popup_Selection As Integer = 2
+        Public GUI_Last_Used_Systray_Popup_Selection As Integer = NativeMethods.TaskType.RandomWallpaper
         Public GUI_Color_Dark_Menu_BackColor As System.Drawing.Color = System.Drawing.Color.FromArgb(60, 60, 60)
         Public GUI_Color_Dark_Menu_ForeColor As System.Drawing.Color = System.Drawing.Color.White
         Public GUI_Color_Dark_Menu_BackColor_Highlighted As System.Drawing.Color = System.Drawing.Color.Gray
@@ -179,7 +179,7 @@ Public NotInheritable Class App_Json_Config_Manager
         Public GUI_Color_Regular_GUI_Background_Preview As System.Drawing.Color = System.Drawing.SystemColors.Control
 
         'Settings für Timer
-        Public Timer_Use_Timer_Type As Integer = 1
+        Public Timer_Use_Timer_Type As Integer = NativeMethods.TimerType.AppTimer
         Public Timer_Use_App_Timer_Job As Integer = 4
         Public Timer_Update_App_Timer_Interval As Integer = 5
         Public Timer_Use_Task_Timer_Job As Integer = 0

@@ -17,7 +17,7 @@ Module Autostart
         Dim aep As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), Application.ProductName & " - Autostart Entry.exe")
 
         ' Autostart-Eintrag für alle Benutzer erstellen.
-        If schalter = 1 Then
+        If schalter = NativeMethods.AutoStartMode.AllUsers Then
             ' Startup Path for Admin Rights
             shortcutStartupPath = StartupFolder(True) & "\" & Application.ProductName & ".lnk"
             shortcutTargetPath = Application.ExecutablePath
@@ -59,7 +59,7 @@ Module Autostart
             End If
         Else
             ' Autostart-Eintrag für den aktuellen Benutzer erstellen.
-            If schalter = 2 Then
+            If schalter = NativeMethods.AutoStartMode.CurrentUser Then
                 '  Startup Path for None Admin Rights
                 shortcutStartupPath = StartupFolder(False) & "\" & Application.ProductName & ".lnk"
                 shortcutTargetPath = Application.ExecutablePath

@@ -72,9 +72,9 @@ Public Class DarkRenderer
         NativeMethods.isDarkMode = False
         ' 1 forces light, 2 forces dark, and any other value follows the Windows setting.
         Select Case App_Json_Config_Manager.Current.Settings_Dark_Mode_Switch
-            Case 1
+            Case NativeMethods.DarkMode.Bright
                 NativeMethods.isDarkMode = False ' Force light Mode
-            Case 2
+            Case NativeMethods.DarkMode.Dark
                 NativeMethods.isDarkMode = True ' Force Dark Mode
             Case Else
                 ' Check Windows-Mode

@@ -29,9 +29,9 @@ Partial Public Class Form_Mainform
     Select Case App_Json_Config_Manager.Current.Timer_Use_Timer_Type
       Case 0
         Rab_Use_No_Timer.Checked = True
-      Case 1
+      Case NativeMethods.TimerType.AppTimer
         Rab_Use_App_Timer.Checked = True
-      Case 2
+      Case NativeMethods.TimerType.TaskTimer
         Rab_Use_Task_Timer.Checked = True
     End Select
   End Sub
@@ -219,13 +219,13 @@ Partial Public Class Form_Mainform
       Btn_Random_Wallpaper.Enabled = True
 
       Select Case App_Json_Config_Manager.Current.Timer_Use_Timer_Type
-        Case 1
+        Case NativeMethods.TimerType.AppTimer
           Pan_Update_App_Interval.Visible = True
           Pan_Update_Task_Interval.Visible = False
           Txb_Update_App_Interval.Text = ""
           Txb_Task_Timer_Interval.Text = ""
 
-        Case 2
+        Case NativeMethods.TimerType.TaskTimer
           Pan_Update_App_Interval.Visible = False
           Pan_Update_Task_Interval.Visible = True
           Txb_Task_Timer_Interval.Text = ""
@@ -247,8 +247,8 @@ Partial Public Class Form_Mainform
   Private Sub Update_Daily_Wallpaper_Check()
     ' The interval-change panel appears only when the active timer type's job is 0. Timer type 0
     ' always hides it.
-    If (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 1 AndAlso App_Json_Config_Manager.Current.Timer_Use_App_Timer_Job = 0) OrElse
-           (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 2 AndAlso App_Json_Config_Manager.Current.Timer_Use_Task_Timer_Job = 0) Then
+    If (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer AndAlso App_Json_Config_Manager.Current.Timer_Use_App_Timer_Job = 0) OrElse
+           (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.TaskTimer AndAlso App_Json_Config_Manager.Current.Timer_Use_Task_Timer_Job = 0) Then
       Pan_Interval_Timer_Change.Visible = True
     Else
       Pan_Interval_Timer_Change.Visible = False

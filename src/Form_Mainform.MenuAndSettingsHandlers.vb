@@ -80,7 +80,7 @@ Partial Public Class Form_Mainform
         Call Update_Tab_Auswahl()
         ' The preview is rendered again only when page 1 is the active page. On other pages the
         ' layout change from Update_Tab_Auswahl is enough.
-        If App_Json_Config_Manager.Current.GUI_Active_Page = 1 Then Call Preview.RenderPreview(False)
+        If App_Json_Config_Manager.Current.GUI_Active_Page = NativeMethods.Form_Mainform_Tbc_Auswahl_Enum.DirectoryTabPage Then Call Preview.RenderPreview(False)
     End Sub
 
     ' ========================================================================
@@ -141,7 +141,7 @@ Partial Public Class Form_Mainform
             Mnu_Settings_Autostart_Current_User.Checked = False
 
             ' Konfiguration speichern
-            App_Json_Config_Manager.Current.Settings_Autostart = 1
+            App_Json_Config_Manager.Current.Settings_Autostart = NativeMethods.AutoStartMode.AllUsers
 
         Else
             ' Unchecking all users leaves the current user choice in force if it is set, so the
@@ -155,7 +155,7 @@ Partial Public Class Form_Mainform
                 Mnu_Settings_Autostart_All_Users.Checked = False
 
                 ' Konfiguration speichern
-                App_Json_Config_Manager.Current.Settings_Autostart = 2
+                App_Json_Config_Manager.Current.Settings_Autostart = NativeMethods.AutoStartMode.CurrentUser
             Else
                 ' Kein Autostart
                 Mnu_Settings_Autostart_All_Users.Checked = False
@@ -190,7 +190,7 @@ Partial Public Class Form_Mainform
             Mnu_Settings_Autostart_All_Users.Checked = False
 
             ' Konfiguration speichern
-            App_Json_Config_Manager.Current.Settings_Autostart = 2
+            App_Json_Config_Manager.Current.Settings_Autostart = NativeMethods.AutoStartMode.CurrentUser
         Else
             ' Unchecking the current user keeps an existing all users choice, which is saved as 1.
             If Mnu_Settings_Autostart_All_Users.Checked Then
@@ -202,7 +202,7 @@ Partial Public Class Form_Mainform
                 Mnu_Settings_Autostart_Current_User.Checked = False
 
                 ' Konfiguration speichern
-                App_Json_Config_Manager.Current.Settings_Autostart = 1
+                App_Json_Config_Manager.Current.Settings_Autostart = NativeMethods.AutoStartMode.AllUsers
             Else
                 ' Menüeinträge ebenso anpassen
                 Mnu_Settings_Autostart_All_Users.Checked = False
@@ -258,7 +258,7 @@ Partial Public Class Form_Mainform
     ' ========================================================================
     Private Sub Mnu_Program_GUI_Bright_Click(sender As Object, e As EventArgs) Handles _
         Mnu_Settings_GUI_Bright.Click
-        App_Json_Config_Manager.Current.Settings_Dark_Mode_Switch = 1
+        App_Json_Config_Manager.Current.Settings_Dark_Mode_Switch = NativeMethods.DarkMode.Bright
         App_Json_Config_Manager.Save("Mnu_Program_GUI_Bright_Click")
         Call Initialize_Menu_Checked()
         Call CheckDarkWindowsMode(False, True)
@@ -267,7 +267,7 @@ Partial Public Class Form_Mainform
     ' ========================================================================
     Private Sub Mnu_Program_GUI_Dark_Click(sender As Object, e As EventArgs) Handles _
         Mnu_Settings_GUI_Dark.Click
-        App_Json_Config_Manager.Current.Settings_Dark_Mode_Switch = 2
+        App_Json_Config_Manager.Current.Settings_Dark_Mode_Switch = NativeMethods.DarkMode.Dark
         App_Json_Config_Manager.Save("Mnu_Program_GUI_Dark_Click")
         Call Initialize_Menu_Checked()
         Call CheckDarkWindowsMode(False, True)
@@ -375,7 +375,7 @@ Partial Public Class Form_Mainform
         Ctm_SystemTraySymbol_MondBild_Previous_Wallpaper.Click
         ' 0 previous, 1 next, 2 random, 3 default. The choice is stored and the menu checks are
         ' refreshed before the wallpaper changes, so the menu already shows it.
-        App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection = 0
+        App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection = NativeMethods.TaskType.PreviousWallpaper
         Call Initialize_Menu_Checked()
         App_Json_Config_Manager.Save("Ctm_SystemTraySymbol_MondBild_Previous_Wallpaper_Click")
         ' My.Resources.Log_File_Manual is passed as the source, the same parameter
@@ -386,7 +386,7 @@ Partial Public Class Form_Mainform
     ' ========================================================================
     Private Sub Ctm_SystemTraySymbol_MondBild_Next_Wallpaper_Click(sender As Object, e As EventArgs) Handles _
         Ctm_SystemTraySymbol_MondBild_Next_Wallpaper.Click
-        App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection = 1
+        App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection = NativeMethods.TaskType.NextWallpaper
         Call Initialize_Menu_Checked()
         App_Json_Config_Manager.Save("Ctm_SystemTraySymbol_MondBild_Next_Wallpaper_Click")
         Call Next_Wallpaper_From_Settings(My.Resources.Log_File_Manual)
@@ -395,7 +395,7 @@ Partial Public Class Form_Mainform
     ' ========================================================================
     Private Sub Ctm_SystemTraySymbol_MondBild_Random_Wallpaper_Click(sender As Object, e As EventArgs) _
         Handles Ctm_SystemTraySymbol_MondBild_Random_Wallpaper.Click
-        App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection = 2
+        App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection = NativeMethods.TaskType.RandomWallpaper
         Call Initialize_Menu_Checked()
         App_Json_Config_Manager.Save("Ctm_SystemTraySymbol_MondBild_Random_Wallpaper_Click")
         Call Random_Wallpaper_From_Settings(My.Resources.Log_File_Manual)
@@ -404,7 +404,7 @@ Partial Public Class Form_Mainform
     ' ========================================================================
     Private Sub Ctm_SystemTraySymbol_MondBild_Default_Wallpaper_Click(sender As Object, e As EventArgs) _
         Handles Ctm_SystemTraySymbol_MondBild_Default_Wallpaper.Click
-        App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection = 3
+        App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection = NativeMethods.TaskType.DefaultWallpaper
         Call Initialize_Menu_Checked()
         App_Json_Config_Manager.Save("Ctm_SystemTraySymbol_MondBild_Random_Wallpaper_Click")
         Call Default_Wallpaper_From_Settings(My.Resources.Log_File_Manual)
@@ -510,7 +510,7 @@ Partial Public Class Form_Mainform
         App_Json_Config_Manager.Save("Chb_Program_Show_Menu_Bar_Click")
         Call Update_Tab_Auswahl()
         ' Same as in the menu handler: re-render only while page 1 is shown.
-        If App_Json_Config_Manager.Current.GUI_Active_Page = 1 Then Call Preview.RenderPreview(False)
+        If App_Json_Config_Manager.Current.GUI_Active_Page = NativeMethods.Form_Mainform_Tbc_Auswahl_Enum.DirectoryTabPage Then Call Preview.RenderPreview(False)
     End Sub
 
     ' ========================================================================
@@ -558,7 +558,7 @@ Partial Public Class Form_Mainform
 
             Mnu_Settings_Autostart_All_Users.Checked = True
             Mnu_Settings_Autostart_Current_User.Checked = False
-            App_Json_Config_Manager.Current.Settings_Autostart = 1
+            App_Json_Config_Manager.Current.Settings_Autostart = NativeMethods.AutoStartMode.AllUsers
         Else
             ' Reached when all users was unchecked. A current user choice still set keeps value 2.
             If Chb_Settings_Autostart_Current_User.Checked Then
@@ -567,7 +567,7 @@ Partial Public Class Form_Mainform
 
                 Mnu_Settings_Autostart_All_Users.Checked = False
                 Mnu_Settings_Autostart_Current_User.Checked = True
-                App_Json_Config_Manager.Current.Settings_Autostart = 2
+                App_Json_Config_Manager.Current.Settings_Autostart = NativeMethods.AutoStartMode.CurrentUser
             Else
                 ' Zwingend false setzen
                 Chb_Settings_Autostart_All_Users.Checked = False
@@ -595,7 +595,7 @@ Partial Public Class Form_Mainform
 
             Mnu_Settings_Autostart_All_Users.Checked = False
             Mnu_Settings_Autostart_Current_User.Checked = True
-            App_Json_Config_Manager.Current.Settings_Autostart = 2
+            App_Json_Config_Manager.Current.Settings_Autostart = NativeMethods.AutoStartMode.CurrentUser
         Else
             If Chb_Settings_Autostart_All_Users.Checked Then
                 ' Zwingend false setzen
@@ -603,7 +603,7 @@ Partial Public Class Form_Mainform
 
                 Mnu_Settings_Autostart_All_Users.Checked = True
                 Mnu_Settings_Autostart_Current_User.Checked = False
-                App_Json_Config_Manager.Current.Settings_Autostart = 1
+                App_Json_Config_Manager.Current.Settings_Autostart = NativeMethods.AutoStartMode.AllUsers
             Else
                 ' Zwingend false setzen
                 Chb_Settings_Autostart_All_Users.Checked = False
@@ -643,7 +643,7 @@ Partial Public Class Form_Mainform
     ' ========================================================================
     Private Sub Rab_Settings_GUI_Bright_Click(sender As Object, e As EventArgs) Handles _
         Rab_Settings_GUI_Bright.Click
-        App_Json_Config_Manager.Current.Settings_Dark_Mode_Switch = 1
+        App_Json_Config_Manager.Current.Settings_Dark_Mode_Switch = NativeMethods.DarkMode.Bright
         App_Json_Config_Manager.Save("Rab_Program_GUI_Bright_Click")
         Call Initialize_Menu_Checked()
         Call CheckDarkWindowsMode(False, True)
@@ -654,7 +654,7 @@ Partial Public Class Form_Mainform
     ' ========================================================================
     Private Sub Rab_Settings_GUI_Dark_Click(sender As Object, e As EventArgs) Handles _
         Rab_Settings_GUI_Dark.Click
-        App_Json_Config_Manager.Current.Settings_Dark_Mode_Switch = 2
+        App_Json_Config_Manager.Current.Settings_Dark_Mode_Switch = NativeMethods.DarkMode.Dark
         App_Json_Config_Manager.Save("Rab_Program_GUI_Dark_Click")
         Call Initialize_Menu_Checked()
         Call CheckDarkWindowsMode(False, True)
@@ -698,14 +698,14 @@ Partial Public Class Form_Mainform
         ' Führt bei allen Timertypen das Wallpaper-Update durch.
 
         Select Case App_Json_Config_Manager.Current.Timer_Use_Timer_Type
-            Case 1 ' Programm-Timer verwenden
+            Case NativeMethods.TimerType.AppTimer ' Programm-Timer verwenden
                 ' Setting the remaining seconds to -1 puts the program timer past zero, so the
                 ' next Update_App_Timer handles it as expired.
                 App_Timer_RemainingSeconds = -1
                 Call Update_App_Timer()
                 Call Set_App_Timer_Info() ' Tooltip im Label
 
-            Case 2 ' Task-Timer verwenden
+            Case NativeMethods.TimerType.TaskTimer ' Task-Timer verwenden
                 ' Wenn kein Task Mondphasen vorher angelegt, nichts ausführen
                 If IsExistingMoonPhaseTask() = False Then
                     ' Task-Timer wird nicht ausgeführt

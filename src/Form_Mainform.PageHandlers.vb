@@ -14,13 +14,13 @@ Partial Public Class Form_Mainform
             End If
         Else
             Select Case App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection
-                Case 0
+                Case NativeMethods.TaskType.PreviousWallpaper
                     Previous_Wallpaper_From_Settings(My.Resources.Log_File_Manual)
 
-                Case 1
+                Case NativeMethods.TaskType.NextWallpaper
                     Next_Wallpaper_From_Settings(My.Resources.Log_File_Manual)
 
-                Case 2
+                Case NativeMethods.TaskType.RandomWallpaper
                     Random_Wallpaper_From_Settings(My.Resources.Log_File_Manual)
 
                 Case Else   ' 3 or other
@@ -41,13 +41,13 @@ Partial Public Class Form_Mainform
             End If
         Else
             Select Case App_Json_Config_Manager.Current.GUI_Last_Used_Systray_Popup_Selection
-                Case 0
+                Case NativeMethods.TaskType.PreviousWallpaper
                     Previous_Wallpaper_From_Settings(My.Resources.Log_File_Manual)
 
-                Case 1
+                Case NativeMethods.TaskType.NextWallpaper
                     Next_Wallpaper_From_Settings(My.Resources.Log_File_Manual)
 
-                Case 2
+                Case NativeMethods.TaskType.RandomWallpaper
                     Random_Wallpaper_From_Settings(My.Resources.Log_File_Manual)
 
                 Case Else   ' 3 or other

@@ -57,12 +57,12 @@ Partial Public Class Form_Mainform
         End If
 
         Select Case Current.Timer_Use_Timer_Type
-            Case 1
+            Case NativeMethods.TimerType.AppTimer
                 ' Überprüfen, ob die Task tatsächlich existiert
                 If TaskScheduler.IsExistingMoonPhaseTask() Then
-                    Current.Timer_Use_Timer_Type = 2
+                    Current.Timer_Use_Timer_Type = NativeMethods.TimerType.TaskTimer
                 End If
-            Case 2
+            Case NativeMethods.TimerType.TaskTimer
                 ' Überprüfen, ob die Task tatsächlich nicht mehr existiert
                 If Not TaskScheduler.IsExistingMoonPhaseTask() Then
                     Current.Timer_Use_Timer_Type = 0

@@ -18,7 +18,7 @@ Partial Public Class Form_Mainform
 
             ' Moving to any tab except 1 checks the selected preview wallpaper for unsaved
             ' changes. Nothing is checked when the list has no selection.
-            If aktIndex <> 1 Then
+            If aktIndex <> NativeMethods.Form_Mainform_Tbc_Auswahl_Enum.DirectoryTabPage Then
                 If NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedValue IsNot Nothing Then
                     Verify_Preview_Changes_And_Ask_For_Saving(NativeMethods.MainInstance.Cob_Wallpaper_List_Preview.SelectedValue.ToString, False)
                 End If
@@ -30,7 +30,7 @@ Partial Public Class Form_Mainform
             Select Case aktIndex
                 Case 0
                     Btn_Random_Wallpaper.Focus()
-                Case 1
+                Case NativeMethods.Form_Mainform_Tbc_Auswahl_Enum.DirectoryTabPage
                     If NativeMethods.WallpaperImagesList.Count > 0 Then
                         ' Posted to the message queue, so the preview loads after this call yields
                         ' rather than inline.
@@ -41,7 +41,7 @@ Partial Public Class Form_Mainform
                         App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path = ""
                         App_Json_Config_Manager.Save("Tbc_Auswahl_SelectedIndexChanged")
                     End If
-                Case 2
+                Case NativeMethods.Form_Mainform_Tbc_Auswahl_Enum.LogTabPage
                     LogFile.ScrollLogToBottom()
             End Select
 

@@ -85,7 +85,7 @@ Partial Public Class Form_Mainform
         ElseIf Me.Rab_Use_App_Timer.Checked = True Then
             If TaskScheduler.IsExistingMoonPhaseTask = True Then
                 If NativeMethods.IsAdministrator = True Then
-                    App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 1
+                    App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer
                     TaskScheduler.DisableMoonPhaseTask()
                     TaskScheduler.DeleteMoonPhaseTask()
 
@@ -101,11 +101,11 @@ Partial Public Class Form_Mainform
                 End If
             Else
                 Set_Deactivated_Timer(App_Json_Config_Manager.Current.Timer_Use_Timer_Type)
-                App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 1
+                App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer
             End If
 
             ' Logged only when the switch took place, not after a refused restart.
-            If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 1 Then
+            If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer Then
                 r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_App_On
                 NativeMethods.LogZeile = vbCrLf & r
                 Debug.Print(NativeMethods.LogZeile)
@@ -118,7 +118,7 @@ Partial Public Class Form_Mainform
             If NativeMethods.IsAdministrator = True Then
                 ' Removes or logs the previous timer while the stored type still names it.
                 Set_Deactivated_Timer(App_Json_Config_Manager.Current.Timer_Use_Timer_Type)
-                App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 2
+                App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.TaskTimer
                 ' An existing task is kept as it is; it is neither recreated nor logged again.
                 If TaskScheduler.IsExistingMoonPhaseTask = False Then
                     TaskScheduler.CreateMoonPhaseTask()
@@ -180,9 +180,9 @@ Partial Public Class Form_Mainform
         Select Case App_Json_Config_Manager.Current.Timer_Use_Timer_Type
             Case 0
                 Me.Rab_Use_No_Timer.Checked = True
-            Case 1
+            Case NativeMethods.TimerType.AppTimer
                 Me.Rab_Use_App_Timer.Checked = True
-            Case 2
+            Case NativeMethods.TimerType.TaskTimer
                 Me.Rab_Use_Task_Timer.Checked = True
         End Select
 

@@ -69,15 +69,14 @@ Partial Public Class Form_Mainform
             Return
         End If
 
-        ' &H1A is WM_SETTINGCHANGE. The message still falls through to MyBase.WndProc below,
-        ' because only &H4A is withheld.
-        If m.Msg = &H1A Then
+        ' The WM_SETTINGCHANGE message still falls through to MyBase.WndProc below, because only
+        ' WM_COPYDATA is withheld.
+        If m.Msg = NativeMethods.WM_SETTINGCHANGE Then
             DarkRenderer.CheckDarkWindowsMode(False, False)
         End If
 
-        ' &H4A is WM_COPYDATA. Any such message brings the window back and is not passed to the
-        ' base WndProc.
-        If m.Msg = &H4A Then
+        ' A WM_COPYDATA message brings the window back and is not passed to the base WndProc.
+        If m.Msg = NativeMethods.WM_COPYDATA Then
             ' Instanz wurde über Minimieren in das Systemtray geschoben. 
             ' Zweite Instanz wurde von Windows erneut als Benutzer gestartet: Daher wieder sichtbar machen und minimieren
             Me.Show()

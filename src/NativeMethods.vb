@@ -597,10 +597,10 @@ Module NativeMethods
     ''' key combination under the same id and window would stay active next to the new one.
     ''' </summary>
     Public Sub Re_RegisterAllHotkeys()
-        UnregisterHotKey(Form_Mainform.Handle, 0)
-        UnregisterHotKey(Form_Mainform.Handle, 1)
-        UnregisterHotKey(Form_Mainform.Handle, 2)
-        UnregisterHotKey(Form_Mainform.Handle, 3)
+        UnregisterHotKey(Form_Mainform.Handle, HOTKEY_MESSAGE_HOTKEY_ID.PreviousWallpaper)
+        UnregisterHotKey(Form_Mainform.Handle, HOTKEY_MESSAGE_HOTKEY_ID.NextWallpaper)
+        UnregisterHotKey(Form_Mainform.Handle, HOTKEY_MESSAGE_HOTKEY_ID.RandomWallpaper)
+        UnregisterHotKey(Form_Mainform.Handle, HOTKEY_MESSAGE_HOTKEY_ID.DefaultWallpaper)
         Hotkeys_Register()
     End Sub
     ''' <summary>
@@ -608,10 +608,10 @@ Module NativeMethods
     ''' key as the virtual key code.
     ''' </summary>
     Public Sub Hotkeys_Register()
-        RegisterHotKey(Form_Mainform.Handle, 0, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Previous_Wallpaper_First_Key, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Previous_Wallpaper_Second_Key) 'Previous
-        RegisterHotKey(Form_Mainform.Handle, 1, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Next_Wallpaper_First_Key, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Next_Wallpaper_Second_Key) 'Next
-        RegisterHotKey(Form_Mainform.Handle, 2, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Random_Wallpaper_First_Key, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Random_Wallpaper_Second_Key) 'Random
-        RegisterHotKey(Form_Mainform.Handle, 3, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Default_Wallpaper_First_Key, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Default_Wallpaper_Second_Key) 'Default_Moon_Wallpaper
+        RegisterHotKey(Form_Mainform.Handle, HOTKEY_MESSAGE_HOTKEY_ID.PreviousWallpaper, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Previous_Wallpaper_First_Key, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Previous_Wallpaper_Second_Key) 'Previous
+        RegisterHotKey(Form_Mainform.Handle, HOTKEY_MESSAGE_HOTKEY_ID.NextWallpaper, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Next_Wallpaper_First_Key, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Next_Wallpaper_Second_Key) 'Next
+        RegisterHotKey(Form_Mainform.Handle, HOTKEY_MESSAGE_HOTKEY_ID.RandomWallpaper, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Random_Wallpaper_First_Key, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Random_Wallpaper_Second_Key) 'Random
+        RegisterHotKey(Form_Mainform.Handle, HOTKEY_MESSAGE_HOTKEY_ID.DefaultWallpaper, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Default_Wallpaper_First_Key, App_Json_Config_Manager.Current.Hotkeys_Hotkey_Default_Wallpaper_Second_Key) 'Default_Moon_Wallpaper
     End Sub
     Public Sub Hotkeys_PlaySound(lautstärke As Integer, duration As Decimal)
 
@@ -773,7 +773,7 @@ Module NativeMethods
 
         ' Timer type 1 is the in-app timer. Its countdown shows only while no scheduled task
         ' exists.
-        If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 1 AndAlso Not TaskScheduler.IsExistingMoonPhaseTask Then
+        If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer AndAlso Not TaskScheduler.IsExistingMoonPhaseTask Then
 
             Dim ts2 As TimeSpan = TimeSpan.FromSeconds(App_Timer_RemainingSeconds)
             ' hh in a TimeSpan format is the hours part without days, so 90000 s shows as
@@ -791,7 +791,7 @@ Module NativeMethods
 
         ' Timer type 2 is the scheduled task. The remaining time is its next run time minus the
         ' local clock.
-        If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 2 AndAlso TaskScheduler.IsExistingMoonPhaseTask Then
+        If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.TaskTimer AndAlso TaskScheduler.IsExistingMoonPhaseTask Then
 
             Dim nextRun = TaskScheduler.GetNextTaskRunTime(My.Resources.TaskScheduler_Task_Name)
             Dim verbleibendeZeit = nextRun - DateTime.Now
@@ -865,7 +865,7 @@ Module NativeMethods
                 MainInstance.StateChanged_Form_SizeChanged(MainInstance, EventArgs.Empty)
             End If
 
-            If App_Json_Config_Manager.Current.GUI_Active_Page = 2 Then
+            If App_Json_Config_Manager.Current.GUI_Active_Page = NativeMethods.Form_Mainform_Tbc_Auswahl_Enum.LogTabPage Then
                 LogFile.ScrollLogToBottom()
             End If
 

@@ -293,8 +293,8 @@ Module WallpaperClassic
     ''' </summary>
     Public Function IsWallpaperChangeDueInterval() As Boolean
         Dim result As Boolean = False
-        If (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 1 AndAlso App_Json_Config_Manager.Current.Timer_Use_App_Timer_Job = 0) OrElse
-            (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 2 AndAlso App_Json_Config_Manager.Current.Timer_Use_Task_Timer_Job = 0) Then
+        If (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer AndAlso App_Json_Config_Manager.Current.Timer_Use_App_Timer_Job = 0) OrElse
+            (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.TaskTimer AndAlso App_Json_Config_Manager.Current.Timer_Use_Task_Timer_Job = 0) Then
 
             If App_Json_Config_Manager.Current.Timer_Use_Interval_Timer Then
                 App_Json_Config_Manager.Current.Compare_Interval_Timer_Counter -= 1
@@ -669,8 +669,8 @@ Module WallpaperClassic
     ''' </summary>
     Public Function Check_Show_Default_Moon_Image() As Boolean
         Dim result As Boolean
-        If (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 1 AndAlso App_Json_Config_Manager.Current.Timer_Use_App_Timer_Job = 4) OrElse
-            (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 2 AndAlso App_Json_Config_Manager.Current.Timer_Use_Task_Timer_Job = 4) OrElse
+        If (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer AndAlso App_Json_Config_Manager.Current.Timer_Use_App_Timer_Job = 4) OrElse
+            (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.TaskTimer AndAlso App_Json_Config_Manager.Current.Timer_Use_Task_Timer_Job = 4) OrElse
             (App_Json_Config_Manager.Current.Timer_Use_Interval_Timer AndAlso App_Json_Config_Manager.Current.Timer_Use_Interval_Timer_Job = 3) Then
             result = True
         Else
