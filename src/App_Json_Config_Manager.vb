@@ -264,9 +264,9 @@ Public NotInheritable Class App_Json_Config_Manager
             ' The defaults replace whatever Current held. Clean_Start is set only on this
             ' path, and source appears only in the log line below.
             Current = New AppConfig
-            Dim MsgBox_Class As New Form_MessageBox
-            MsgBox_Class.Initialisiere(My.Resources.Error_Config_File_Not_Exists, String.Format(My.Resources.Program_Information_Title, NativeMethods.Program_Name), MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
-            MsgBox_Class.Dispose()
+            Dim messageForm As New Form_MessageBox
+            messageForm.Initialisiere(My.Resources.Error_Config_File_Not_Exists, String.Format(My.Resources.Program_Information_Title, NativeMethods.Program_Name), MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+            messageForm.Dispose()
 
             LogZeile = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_New_Config, source)
             NativeMethods.LogZeile = vbCrLf & LogZeile
@@ -451,19 +451,19 @@ Public NotInheritable Class App_Json_Config_Manager
         Dim targetScreen = Screen.FromPoint(candidate)
         ' A point that lies on no monitor resolves to the nearest screen, so the clamp below
         ' works within that screen's work area.
-        Dim wa = targetScreen.WorkingArea
+        Dim workArea = targetScreen.WorkingArea
 
         ' klemmen, damit Titelzeile sichtbar bleibt
-        If candidate.X < wa.Left OrElse candidate.X > wa.Right - 100 Then
+        If candidate.X < workArea.Left OrElse candidate.X > workArea.Right - 100 Then
             ' Each axis is reset on its own. With a work area from 0 to 1920, X 1850 is beyond
             ' 1820 and becomes 50, while a valid Y is left unchanged. This keeps at least 100
             ' px of the title bar on screen.
-            candidate.X = wa.Left + 50
+            candidate.X = workArea.Left + 50
         End If
         ' Same rule vertically: Y must lie between Top and Bottom − 100, otherwise it becomes
         ' Top + 50.
-        If candidate.Y < wa.Top OrElse candidate.Y > wa.Bottom - 100 Then
-            candidate.Y = wa.Top + 50
+        If candidate.Y < workArea.Top OrElse candidate.Y > workArea.Bottom - 100 Then
+            candidate.Y = workArea.Top + 50
         End If
 
         NativeMethods.MainInstance.Location = candidate

@@ -14,7 +14,7 @@ Module Autostart
 
         Dim shortcutStartupPath As String
         Dim shortcutTargetPath As String
-        Dim aep As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), Application.ProductName & " - Autostart Entry.exe")
+        Dim autostartEntryPath As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), Application.ProductName & " - Autostart Entry.exe")
 
         ' Autostart-Eintrag für alle Benutzer erstellen.
         If schalter = NativeMethods.AutoStartMode.AllUsers Then
@@ -22,7 +22,7 @@ Module Autostart
             shortcutStartupPath = StartupFolder(True) & "\" & Application.ProductName & ".lnk"
             shortcutTargetPath = Application.ExecutablePath
             If Not File.Exists(shortcutStartupPath) Then
-                If File.Exists(aep) Then
+                If File.Exists(autostartEntryPath) Then
                     ' Each argument is quoted. The order is link path, target, an empty arguments
                     ' string, the description "© CompanyName" and the working directory. This is
                     ' the same order as the parameters of CreateShortcut.
@@ -31,7 +31,7 @@ Module Autostart
                         .UseShellExecute = True,
                         .WindowStyle = ProcessWindowStyle.Hidden,
                         .WorkingDirectory = Environment.CurrentDirectory,
-                        .FileName = aep,
+                        .FileName = autostartEntryPath,
                         .Arguments = strParameter,
                         .Verb = "runas" ' launches as administrator
                     }
@@ -42,7 +42,7 @@ Module Autostart
                     Process.Start(startInfo)
                 Else
                     Dim myForm As New Form_MessageBox
-                    myForm.Initialisiere($"File not found: {aep}", $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+                    myForm.Initialisiere($"File not found: {autostartEntryPath}", $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
                     myForm.Dispose()
                     ' No all-users entry is made, so the current user's one is kept.
                     Exit Sub

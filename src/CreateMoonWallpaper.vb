@@ -274,7 +274,7 @@ Module CreateMoonWallpaper
     ''' degree per frame. An age of 14.765294 gives 360, and 7.38 gives CInt(179.93) = 180. Both 0
     ''' and 720 can occur.
     ''' </summary>
-    Public Function GetNearestImagaName_ByMoonAge_720(moonAge As Double) As Integer
+    Public Function GetNearestImageIndex_ByMoonAge_720(moonAge As Double) As Integer
         If moonAge < 0 Then moonAge = 0
         If moonAge > 29.530588 Then moonAge = 29.530588
         Dim index = CInt((moonAge / 29.530588) * 360 * 2)
@@ -284,7 +284,7 @@ Module CreateMoonWallpaper
     End Function
 
     Public Function GetMoonImageResource_ByMoonAge_720(moonAge As Double) As Image
-        Dim index = GetNearestImagaName_ByMoonAge_720(moonAge)
+        Dim index = GetNearestImageIndex_ByMoonAge_720(moonAge)
         ' File names run from Moon_000.moon to Moon_720.moon.
         Dim imagePath = Path.Combine(NativeMethods.Common_Moon_Images_Folder, $"Moon_{index:000}.moon")
         Dim myImage As Image = Nothing

@@ -40,8 +40,8 @@ Public Module DarkMenuEngine
         item.DropDown.Renderer = _renderer
         AddHandler item.DropDownOpening, AddressOf OnDropDownOpening
 
-        For Each [sub] As ToolStripItem In item.DropDownItems
-            Dim submenuItem = TryCast([sub], ToolStripMenuItem)
+        For Each childItem As ToolStripItem In item.DropDownItems
+            Dim submenuItem = TryCast(childItem, ToolStripMenuItem)
             If submenuItem IsNot Nothing Then AttachItem(submenuItem)
         Next
     End Sub

@@ -169,15 +169,15 @@ Partial Public Class Form_Mainform
   End Sub
 
   Public Sub Update_Can_Change_All_Buttons_Enabled(Can_Change_All As Boolean, can_Discard_Changes As Boolean)
-    Dim Can_ChangeAll_Flag As Boolean = False
+    Dim Change_All_Enabled As Boolean = False
 
     If Can_Change_All Then
       ' Change All is enabled only when the caller allows it and Can_Change_All_Flag is also set.
-      Can_ChangeAll_Flag = Can_Change_All_Flag
+      Change_All_Enabled = Can_Change_All_Flag
     End If
 
-    Btn_Change_All.Enabled = Can_ChangeAll_Flag
-    If Can_ChangeAll_Flag Then
+    Btn_Change_All.Enabled = Change_All_Enabled
+    If Change_All_Enabled Then
       Btn_Change_All.BackgroundImage = My.Resources.Button_All
     Else
       Btn_Change_All.BackgroundImage = My.Resources.Button_All_Disabled

@@ -161,42 +161,42 @@ Partial Public Class Form_Mainform
 
         Dim ImageFile_path As String = Current.Current_Preview_Image_Source_Path
         Dim ImageFile_Name As String = System.IO.Path.GetFileNameWithoutExtension(Current.Current_Preview_Image_Source_Path)
-        Dim msgbo As New Form_InputBox
-        Dim NewFileName As String = msgbo.Initialisiere(String.Format(My.Resources.Question_Rename_Image_Info, ImageFile_Name), My.Resources.Question_Rename_Image_Title, ImageFile_Name, "", 0)
-        msgbo.Dispose()
+        Dim inputForm As New Form_InputBox
+        Dim NewFileName As String = inputForm.Initialisiere(String.Format(My.Resources.Question_Rename_Image_Info, ImageFile_Name), My.Resources.Question_Rename_Image_Title, ImageFile_Name, "", 0)
+        inputForm.Dispose()
         If String.IsNullOrEmpty(NewFileName) = False Then
             ' Any extension or folder part the user types is dropped and the image keeps its own
             ' extension; for example, typing "Night.png" for "a.jpg" gives "Night.jpg".
             NewFileName = System.IO.Path.GetFileNameWithoutExtension(NewFileName)
-            Dim AlteXMLDatei As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, System.IO.Path.GetFileNameWithoutExtension(Current.Current_Preview_Image_Source_Path) & ".json")
+            Dim AlteJsonDatei As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, System.IO.Path.GetFileNameWithoutExtension(Current.Current_Preview_Image_Source_Path) & ".json")
             Dim AlteBAKDatei As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, System.IO.Path.GetFileNameWithoutExtension(Current.Current_Preview_Image_Source_Path) & ".bak")
             Try
-                Dim NewImageFile_NameWithOutExtension As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, NewFileName & System.IO.Path.GetExtension(ImageFile_path))
+                Dim NewImageFile_Path As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, NewFileName & System.IO.Path.GetExtension(ImageFile_path))
                 ' A rename that differs only in letter case is treated as no change and returns
                 ' without a message.
-                If String.Equals(System.IO.Path.GetFileNameWithoutExtension(NewImageFile_NameWithOutExtension), ImageFile_Name, StringComparison.OrdinalIgnoreCase) Then
+                If String.Equals(System.IO.Path.GetFileNameWithoutExtension(NewImageFile_Path), ImageFile_Name, StringComparison.OrdinalIgnoreCase) Then
                     Return
                 End If
                 ' An existing file is never overwritten; the user is told and nothing is moved.
-                If System.IO.File.Exists(NewImageFile_NameWithOutExtension) Then
-                    Dim msgbo2 As New Form_MessageBox
-                    msgbo2.Initialisiere(String.Format(My.Resources.Error_Rename_Image_File_Exists_Info, System.IO.Path.GetFileName(NewImageFile_NameWithOutExtension), System.IO.Path.GetDirectoryName(NewImageFile_NameWithOutExtension)), My.Resources.Error_Rename_Image_Title, MessageBoxButtons.OK, MessageBoxIcon.Asterisk, 0, False)
-                    msgbo2.Dispose()
+                If System.IO.File.Exists(NewImageFile_Path) Then
+                    Dim errorBox As New Form_MessageBox
+                    errorBox.Initialisiere(String.Format(My.Resources.Error_Rename_Image_File_Exists_Info, System.IO.Path.GetFileName(NewImageFile_Path), System.IO.Path.GetDirectoryName(NewImageFile_Path)), My.Resources.Error_Rename_Image_Title, MessageBoxButtons.OK, MessageBoxIcon.Asterisk, 0, False)
+                    errorBox.Dispose()
                     Exit Sub
                 End If
                 ' The log line is written before the move, so it also appears when the move
                 ' throws.
-                Dim Log_Text As String = System.DateTime.Now & " - " & My.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Log_File_Rename_File, ImageFile_Name, NewImageFile_NameWithOutExtension)
+                Dim Log_Text As String = System.DateTime.Now & " - " & My.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Log_File_Rename_File, ImageFile_Name, NewImageFile_Path)
                 LogZeile = vbCrLf & Log_Text
                 Append_Application_LogZeile()
                 ' The image is moved and the config saved before the .json and .bak sidecars
                 ' follow. If a sidecar move throws, the image already carries the new name and the
                 ' error box is shown.
-                System.IO.File.Move(ImageFile_path, NewImageFile_NameWithOutExtension)
+                System.IO.File.Move(ImageFile_path, NewImageFile_Path)
                 Current.Current_Preview_Image_Source_Path = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, NewFileName & System.IO.Path.GetExtension(ImageFile_path))
                 App_Json_Config_Manager.Save("Rename_Image")
-                Dim NeueXMLDatei As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, NewFileName & ".json")
-                If System.IO.File.Exists(AlteXMLDatei) Then System.IO.File.Move(AlteXMLDatei, NeueXMLDatei)
+                Dim NeueJsonDatei As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, NewFileName & ".json")
+                If System.IO.File.Exists(AlteJsonDatei) Then System.IO.File.Move(AlteJsonDatei, NeueJsonDatei)
                 Dim NeueBAKDatei As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, NewFileName & ".bak")
                 If System.IO.File.Exists(AlteBAKDatei) Then System.IO.File.Move(AlteBAKDatei, NeueBAKDatei)
                 ' isloaded is False during the refill so code that tests it treats the list change
@@ -206,9 +206,9 @@ Partial Public Class Form_Mainform
                 isloaded = True
                 Update_WallpaperImagesList_Count()
             Catch ex As Exception
-                Dim msgbo2 As New Form_MessageBox
-                msgbo2.Initialisiere(String.Format(My.Resources.Error_Rename_Image_Info, ImageFile_Name, NewFileName, ex.Message), My.Resources.Error_Rename_Image_Title, MessageBoxButtons.OK, MessageBoxIcon.Asterisk, 0, False)
-                msgbo2.Dispose()
+                Dim errorBox As New Form_MessageBox
+                errorBox.Initialisiere(String.Format(My.Resources.Error_Rename_Image_Info, ImageFile_Name, NewFileName, ex.Message), My.Resources.Error_Rename_Image_Title, MessageBoxButtons.OK, MessageBoxIcon.Asterisk, 0, False)
+                errorBox.Dispose()
             End Try
         End If
     End Sub
@@ -230,7 +230,7 @@ Partial Public Class Form_Mainform
                 End If
                 ' Combine with a single element returns that path unchanged.
                 Dim Image_path As String = System.IO.Path.Combine({Current.Current_Preview_Image_Source_Path})
-                Dim Xml_path As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, System.IO.Path.GetFileNameWithoutExtension(Current.Current_Preview_Image_Source_Path) & ".json")
+                Dim Json_path As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, System.IO.Path.GetFileNameWithoutExtension(Current.Current_Preview_Image_Source_Path) & ".json")
                 Dim bak_path As String = System.IO.Path.Combine(Current.Common_Wallpaper_Images_Archive, System.IO.Path.GetFileNameWithoutExtension(Current.Current_Preview_Image_Source_Path) & ".bak")
                 Dim Log_Text As String
                 Try
@@ -247,12 +247,12 @@ Partial Public Class Form_Mainform
                     Exit Sub
                 End Try
                 Try
-                    If System.IO.File.Exists(Xml_path) Then
-                        System.IO.File.Delete(Xml_path)
+                    If System.IO.File.Exists(Json_path) Then
+                        System.IO.File.Delete(Json_path)
                     End If
                 Catch ex As Exception
                     msgbo = New Form_MessageBox
-                    msgbo.Initialisiere(String.Format(My.Resources.Error_File_Can_Not_Be_Written_Info, Xml_path, ex.Message), My.Resources.Error_File_Can_Not_Be_Written_Title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, 0, False)
+                    msgbo.Initialisiere(String.Format(My.Resources.Error_File_Can_Not_Be_Written_Info, Json_path, ex.Message), My.Resources.Error_File_Can_Not_Be_Written_Title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, 0, False)
                     msgbo.Dispose()
                 End Try
                 Try
@@ -289,7 +289,7 @@ Partial Public Class Form_Mainform
         If System.IO.File.Exists(Image_Editor_path) = False Then
             Image_Editor_path = Executable_Dir
         End If
-        Dim openfiledialog1 As New OpenFileDialog With {
+        Dim editorDialog As New OpenFileDialog With {
             .InitialDirectory = System.IO.Path.GetDirectoryName(Image_Editor_path),
             .FileName = System.IO.Path.GetFileName(Image_Editor_path),
             .Title = My.Resources.ResourceManager.GetString("Select_Image_Editor", Thread.CurrentThread.CurrentUICulture),
@@ -299,8 +299,8 @@ Partial Public Class Form_Mainform
         }
         ' Returns True only when the user confirmed a file; the choice is saved to the config at
         ' once.
-        If openfiledialog1.ShowDialog() = DialogResult.OK Then
-            Current.Common_External_Image_Editor_Path = openfiledialog1.FileName
+        If editorDialog.ShowDialog() = DialogResult.OK Then
+            Current.Common_External_Image_Editor_Path = editorDialog.FileName
             App_Json_Config_Manager.Save("Select_Image_Editor")
             Return True
         Else

@@ -174,7 +174,7 @@ Partial Public Class Form_Mainform
     End Sub
 
     ' ========================================================================
-    Private Sub Mnu_Settings_Autostart_Current_Users_Click(sender As Object, e As EventArgs) _
+    Private Sub Mnu_Settings_Autostart_Current_User_Click(sender As Object, e As EventArgs) _
         Handles Mnu_Settings_Autostart_Current_User.Click
 
         ' Wechsel des status
@@ -337,7 +337,7 @@ Partial Public Class Form_Mainform
 #Region "Handlers Mnu_Help_ ..."
 
     ' ========================================================================
-    Private Sub Mnu_Help_HowToUse_Click(sender As Object, e As EventArgs) Handles _
+    Private Sub Mnu_Help_User_Manual_Click(sender As Object, e As EventArgs) Handles _
         Mnu_Help_User_Manual.Click
         Call Show_Help_Window()
     End Sub

@@ -60,7 +60,7 @@ Partial Public Class Form_Mainform
     ''' A fixed item size with a height of 1 and button appearance hides the tab headers. Pages are
     ''' switched through the left-hand labels instead.
     ''' </summary>
-    Private Sub DGV_Tab_Auswahl_OhneReiter()
+    Private Sub Tbc_Auswahl_OhneReiter()
         Tbc_Auswahl.SuspendLayout()
         Tbc_Auswahl.SizeMode = TabSizeMode.Fixed
         Tbc_Auswahl.ItemSize = New Size(0, 1)
@@ -74,7 +74,7 @@ Partial Public Class Form_Mainform
         Lab_Tab_Auswahl(0)
     End Sub
 
-    Private Sub Lab_Tab_Image_Settings_Click(sender As Object, e As EventArgs) Handles Lab_Tab_Image.Click
+    Private Sub Lab_Tab_Image_Click(sender As Object, e As EventArgs) Handles Lab_Tab_Image.Click
         Lab_Tab_Auswahl(1)
     End Sub
 
@@ -82,7 +82,7 @@ Partial Public Class Form_Mainform
         Lab_Tab_Auswahl(2)
     End Sub
 
-    Private Sub Lab_Tab_Settings_Click(sender As Object, e As EventArgs) Handles Lab_Tab_Program.Click
+    Private Sub Lab_Tab_Program_Click(sender As Object, e As EventArgs) Handles Lab_Tab_Program.Click
         Lab_Tab_Auswahl(3)
     End Sub
 
@@ -165,10 +165,10 @@ Partial Public Class Form_Mainform
         End If
     End Sub
 
-    Private Sub Cob_Day_Timer_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Cob_Interval_Timer_Change.SelectedIndexChanged
+    Private Sub Cob_Interval_Timer_Change_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Cob_Interval_Timer_Change.SelectedIndexChanged
         If isloaded Then
             App_Json_Config_Manager.Current.Timer_Use_Interval_Timer_Job = Cob_Interval_Timer_Change.SelectedIndex
-            App_Json_Config_Manager.Save("Cob_Day_Timer_SelectedIndexChanged")
+            App_Json_Config_Manager.Save("Cob_Interval_Timer_Change_SelectedIndexChanged")
             Update_Timer_Panels()
             ' Changing the interval mode restarts the interval countdown, logged as a manual
             ' action.
@@ -176,11 +176,11 @@ Partial Public Class Form_Mainform
         End If
     End Sub
 
-    Private Sub Chb_Use_WallpaperChange_Click(sender As Object, e As EventArgs) Handles Chb_Use_Interval_Timer_Change.Click
+    Private Sub Chb_Use_Interval_Timer_Change_Click(sender As Object, e As EventArgs) Handles Chb_Use_Interval_Timer_Change.Click
         If isloaded Then
             Pan_Use_Interval_Timer_Change.Visible = Chb_Use_Interval_Timer_Change.Checked
             App_Json_Config_Manager.Current.Timer_Use_Interval_Timer = Chb_Use_Interval_Timer_Change.Checked
-            App_Json_Config_Manager.Save("Chb_Use_WallpaperChange_Click")
+            App_Json_Config_Manager.Save("Chb_Use_Interval_Timer_Change_Click")
             SetIntervalTimerToZero(My.Resources.Log_File_Manual)
         End If
     End Sub
@@ -193,7 +193,7 @@ Partial Public Class Form_Mainform
         Select_Wallpaper_Images_Archive_Folder()
     End Sub
 
-    Private Sub Btn_Working_Folder_Click(sender As Object, e As EventArgs) Handles Btn_Common_Working_Folder.Click
+    Private Sub Btn_Common_Working_Folder_Click(sender As Object, e As EventArgs) Handles Btn_Common_Working_Folder.Click
         Select_Working_Folder()
     End Sub
 
@@ -308,7 +308,7 @@ Partial Public Class Form_Mainform
         End If
     End Sub
 
-    Private Sub Nud_UpdateInterval_ValueChanged(sender As Object, e As EventArgs) Handles Nud_Update_App_Interval.ValueChanged
+    Private Sub Nud_Update_App_Interval_ValueChanged(sender As Object, e As EventArgs) Handles Nud_Update_App_Interval.ValueChanged
         If isloaded Then
             Set_UpdateInterval()
             Init_App_Timer()
@@ -347,7 +347,7 @@ Partial Public Class Form_Mainform
         End If
     End Sub
 
-    Private Sub NuD_Interval_Wallpaper_Change_ValueChanged(sender As Object, e As EventArgs) Handles NuD_Interval_Timer_Change.ValueChanged
+    Private Sub NuD_Interval_Timer_Change_ValueChanged(sender As Object, e As EventArgs) Handles NuD_Interval_Timer_Change.ValueChanged
         If isloaded Then
             App_Json_Config_Manager.Current.Timer_Update_Interval_Timer_Interval = Convert.ToInt32(NuD_Interval_Timer_Change.Value)
             ' Set counter to new interval value

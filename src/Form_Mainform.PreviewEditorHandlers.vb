@@ -626,7 +626,7 @@ Partial Public Class Form_Mainform
         If App_Json_Config_Manager.Current.Settings_Log_File_AutoUpdate Then Update_Log_In_Textbox()
     End Sub
 
-    Private Sub Btn_Refresh_Log_File_Click(sender As Object, e As EventArgs) Handles Btn_Reload_Log_File.Click
+    Private Sub Btn_Reload_Log_File_Click(sender As Object, e As EventArgs) Handles Btn_Reload_Log_File.Click
         Update_Log_In_Textbox()
     End Sub
 

@@ -119,7 +119,7 @@ Partial Public Class Form_Mainform
         Chb_AutoUpdate.Checked = Current.Settings_Log_File_AutoUpdate
 
         ' GUI Controll
-        DGV_Tab_Auswahl_OhneReiter()
+        Tbc_Auswahl_OhneReiter()
         Update_Preview_Cob_Images_List()
         RegisterNumericUpDownBoxes()
         Initialize_Menu_Checked()

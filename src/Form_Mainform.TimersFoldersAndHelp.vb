@@ -13,10 +13,10 @@ Partial Public Class Form_Mainform
     ''' Change_Wallpaper returns Nothing or when no temp file ends up on disk.
     ''' </summary>
     Sub Default_Wallpaper_From_Settings(source As String)
-        Dim r As String = WallpaperClassic.Change_Wallpaper(source, 4)
+        Dim newWallpaper_Name As String = WallpaperClassic.Change_Wallpaper(source, 4)
 
-        If r IsNot Nothing Then
-            Dim tempfile As String = WallpaperClassic.Create_And_Save_Wallpaper_To_Temp_Folder(source, r, True, True)
+        If newWallpaper_Name IsNot Nothing Then
+            Dim tempfile As String = WallpaperClassic.Create_And_Save_Wallpaper_To_Temp_Folder(source, newWallpaper_Name, True, True)
             ' Update_Wallpaper_Manual gets only a path that exists; an empty name or a missing
             ' file skips the whole update.
             If String.IsNullOrWhiteSpace(tempfile) = False AndAlso File.Exists(tempfile) Then
@@ -44,7 +44,7 @@ Partial Public Class Form_Mainform
     ''' buttons go back to the stored type.
     ''' </summary>
     Private Sub Choose_Timer_Selection()
-        Dim r As String = ""
+        Dim Log_Text As String = ""
 
         If Me.Rab_Use_No_Timer.Checked = True Then
             ' Only an existing task forces the administrator check. Without one, the change is
@@ -57,8 +57,8 @@ Partial Public Class Form_Mainform
                     TaskScheduler.DisableMoonPhaseTask()
                     TaskScheduler.DeleteMoonPhaseTask()
 
-                    r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_Task_Off
-                    NativeMethods.LogZeile = vbCrLf & r
+                    Log_Text = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_Task_Off
+                    NativeMethods.LogZeile = vbCrLf & Log_Text
                     Debug.Print(NativeMethods.LogZeile)
                     LogFile.Append_Application_LogZeile()
                 Else
@@ -76,8 +76,8 @@ Partial Public Class Form_Mainform
 
             ' Logged only when the switch took place, not after a refused restart.
             If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = 0 Then
-                r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_All_Off
-                NativeMethods.LogZeile = vbCrLf & r
+                Log_Text = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_All_Off
+                NativeMethods.LogZeile = vbCrLf & Log_Text
                 Debug.Print(NativeMethods.LogZeile)
                 LogFile.Append_Application_LogZeile()
             End If
@@ -89,8 +89,8 @@ Partial Public Class Form_Mainform
                     TaskScheduler.DisableMoonPhaseTask()
                     TaskScheduler.DeleteMoonPhaseTask()
 
-                    r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_Task_Off
-                    NativeMethods.LogZeile = vbCrLf & r
+                    Log_Text = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_Task_Off
+                    NativeMethods.LogZeile = vbCrLf & Log_Text
                     Debug.Print(NativeMethods.LogZeile)
                     LogFile.Append_Application_LogZeile()
                 Else
@@ -106,8 +106,8 @@ Partial Public Class Form_Mainform
 
             ' Logged only when the switch took place, not after a refused restart.
             If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer Then
-                r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_App_On
-                NativeMethods.LogZeile = vbCrLf & r
+                Log_Text = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_App_On
+                NativeMethods.LogZeile = vbCrLf & Log_Text
                 Debug.Print(NativeMethods.LogZeile)
                 LogFile.Append_Application_LogZeile()
             End If
@@ -124,8 +124,8 @@ Partial Public Class Form_Mainform
                     TaskScheduler.CreateMoonPhaseTask()
                     TaskScheduler.EnableMoonPhaseTask()
 
-                    r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_Task_On
-                    NativeMethods.LogZeile = vbCrLf & r
+                    Log_Text = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_Task_On
+                    NativeMethods.LogZeile = vbCrLf & Log_Text
                     Debug.Print(NativeMethods.LogZeile)
                     LogFile.Append_Application_LogZeile()
                 End If
@@ -144,25 +144,25 @@ Partial Public Class Form_Mainform
     End Sub
 
     ''' <summary>
-    ''' Receives the timer type being left. Type 1 only writes a log entry. Type 2 removes the task
-    ''' if it exists. Any other value does nothing.
+    ''' Receives the timer type being left. The app timer only writes a log entry. The task timer
+    ''' removes the task if it exists. Any other value does nothing.
     ''' </summary>
-    Private Sub Set_Deactivated_Timer(until As Integer)
-        Dim r As String = ""
-        Select Case until
-            Case 1
-                r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_App_Off
-                NativeMethods.LogZeile = vbCrLf & r
+    Private Sub Set_Deactivated_Timer(previous_Timer_Type As Integer)
+        Dim Log_Text As String = ""
+        Select Case previous_Timer_Type
+            Case NativeMethods.TimerType.AppTimer
+                Log_Text = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_App_Off
+                NativeMethods.LogZeile = vbCrLf & Log_Text
                 Debug.Print(NativeMethods.LogZeile)
                 LogFile.Append_Application_LogZeile()
 
-            Case 2
+            Case NativeMethods.TimerType.TaskTimer
                 If TaskScheduler.IsExistingMoonPhaseTask = True Then
                     TaskScheduler.DisableMoonPhaseTask()
                     TaskScheduler.DeleteMoonPhaseTask()
 
-                    r = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_Task_Off
-                    NativeMethods.LogZeile = vbCrLf & r
+                    Log_Text = Date.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & My.Resources.Resources.Log_File_Timer_Task_Off
+                    NativeMethods.LogZeile = vbCrLf & Log_Text
                     Debug.Print(NativeMethods.LogZeile)
                     LogFile.Append_Application_LogZeile()
                 End If
@@ -441,61 +441,61 @@ Partial Public Class Form_Mainform
     ''' LargeChange 10 give 100.
     ''' </summary>
     Private Sub Update_HSc_Fast_Settings_Tooltip(control_Name As String)
-        Dim current As String = Me.HSc_Fast_Setting.Value.ToString
-        Dim maxi As String = (Me.HSc_Fast_Setting.Maximum - (Me.HSc_Fast_Setting.LargeChange - 1)).ToString
-        Dim s As String = Me.HSc_Fast_Setting.SmallChange.ToString
-        Dim l As String = Me.HSc_Fast_Setting.LargeChange.ToString
+        Dim currentValue As String = Me.HSc_Fast_Setting.Value.ToString
+        Dim maxValue As String = (Me.HSc_Fast_Setting.Maximum - (Me.HSc_Fast_Setting.LargeChange - 1)).ToString
+        Dim smallChange As String = Me.HSc_Fast_Setting.SmallChange.ToString
+        Dim largeChange As String = Me.HSc_Fast_Setting.LargeChange.ToString
 
         ' Moon age is stored on the scroll bar as thousandths. For example, 14750 shows as "14.75"
         ' and LargeChange 1000 as "1.00". Formatting uses the current culture's decimal separator.
         If ActiveNumeric IsNot Nothing AndAlso ActiveNumeric.Name = "NuD_Moon_Age" Then
-            current = Math.Round(Me.HSc_Fast_Setting.Value / 1000, 2).ToString("F2")
-            maxi = ((Me.HSc_Fast_Setting.Maximum - (Me.HSc_Fast_Setting.LargeChange - 1)) / 1000).ToString("F2")
-            s = (Me.HSc_Fast_Setting.SmallChange / 1000).ToString("F2")
-            l = (Me.HSc_Fast_Setting.LargeChange / 1000).ToString("F2")
+            currentValue = Math.Round(Me.HSc_Fast_Setting.Value / 1000, 2).ToString("F2")
+            maxValue = ((Me.HSc_Fast_Setting.Maximum - (Me.HSc_Fast_Setting.LargeChange - 1)) / 1000).ToString("F2")
+            smallChange = (Me.HSc_Fast_Setting.SmallChange / 1000).ToString("F2")
+            largeChange = (Me.HSc_Fast_Setting.LargeChange / 1000).ToString("F2")
 
         End If
 
         HSc_Scrollbar_ToolTip_Text = MainInstance.Lab_Fast_Setting.Text & " " & String.Format(My.Resources.Resources.ToolTip_HSc_Info,
                                                                             Me.HSc_Fast_Setting.Minimum,
-                                                                            current,
-                                                                            maxi,
-                                                                            s,
-                                                                            l)
+                                                                            currentValue,
+                                                                            maxValue,
+                                                                            smallChange,
+                                                                            largeChange)
 
         ControlToolTip.SetToolTip(MainInstance.HSc_Fast_Setting, HSc_Scrollbar_ToolTip_Text)
     End Sub
 
     Public Sub Update_HScroll_Preview_Moon_Location_Tooltip()
-        Dim current As Double = Me.HScroll_Preview_Moon_Location.Value
+        Dim currentValue As Double = Me.HScroll_Preview_Moon_Location.Value
         ' Shows the same reachable maximum, Maximum - LargeChange + 1.
-        Dim maxi As Double = Me.HScroll_Preview_Moon_Location.Maximum - (Me.HScroll_Preview_Moon_Location.LargeChange - 1)
-        Dim s As Double = Me.HScroll_Preview_Moon_Location.SmallChange
-        Dim l As Double = Me.HScroll_Preview_Moon_Location.LargeChange
+        Dim maxValue As Double = Me.HScroll_Preview_Moon_Location.Maximum - (Me.HScroll_Preview_Moon_Location.LargeChange - 1)
+        Dim smallChange As Double = Me.HScroll_Preview_Moon_Location.SmallChange
+        Dim largeChange As Double = Me.HScroll_Preview_Moon_Location.LargeChange
 
         HScroll_Preview_Moon_Location_ToolTip_Text = MainInstance.Lab_Moon_Location_X.Text & " " & String.Format(My.Resources.Resources.ToolTip_HSc_Info,
                                                                               Me.HScroll_Preview_Moon_Location.Minimum.ToString,
-                                                                              current.ToString,
-                                                                              maxi.ToString,
-                                                                              s.ToString,
-                                                                              l.ToString)
+                                                                              currentValue.ToString,
+                                                                              maxValue.ToString,
+                                                                              smallChange.ToString,
+                                                                              largeChange.ToString)
 
         ControlToolTip.SetToolTip(MainInstance.HScroll_Preview_Moon_Location, HScroll_Preview_Moon_Location_ToolTip_Text)
     End Sub
 
     Public Sub Update_VScroll_Preview_Moon_Location_Tooltip()
-        Dim current As Double = Me.VScroll_Preview_Moon_Location.Value
+        Dim currentValue As Double = Me.VScroll_Preview_Moon_Location.Value
         ' Shows the same reachable maximum, Maximum - LargeChange + 1.
-        Dim maxi As Double = Me.VScroll_Preview_Moon_Location.Maximum - (Me.VScroll_Preview_Moon_Location.LargeChange - 1)
-        Dim s As Double = Me.VScroll_Preview_Moon_Location.SmallChange
-        Dim l As Double = Me.VScroll_Preview_Moon_Location.LargeChange
+        Dim maxValue As Double = Me.VScroll_Preview_Moon_Location.Maximum - (Me.VScroll_Preview_Moon_Location.LargeChange - 1)
+        Dim smallChange As Double = Me.VScroll_Preview_Moon_Location.SmallChange
+        Dim largeChange As Double = Me.VScroll_Preview_Moon_Location.LargeChange
 
         VScroll_Preview_Moon_Location_ToolTip_Text = MainInstance.Lab_Moon_Location_Y.Text & " " & String.Format(My.Resources.Resources.ToolTip_HSc_Info,
                                                                               Me.VScroll_Preview_Moon_Location.Minimum.ToString,
-                                                                              current.ToString,
-                                                                              maxi.ToString,
-                                                                              s.ToString,
-                                                                              l.ToString)
+                                                                              currentValue.ToString,
+                                                                              maxValue.ToString,
+                                                                              smallChange.ToString,
+                                                                              largeChange.ToString)
 
         ControlToolTip.SetToolTip(MainInstance.VScroll_Preview_Moon_Location, VScroll_Preview_Moon_Location_ToolTip_Text)
     End Sub

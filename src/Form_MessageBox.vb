@@ -48,7 +48,7 @@ Public Class Form_MessageBox
     ''' moving the cursor.
     ''' </summary>
     Public Function Initialisiere(ByVal BoxText As String, ByVal BoxTitel As String, ByVal Buttons As MessageBoxButtons,
-            ByVal Image As MessageBoxIcon, Optional ByVal MausAufButton As Integer = 0,
+            ByVal Symbol As MessageBoxIcon, Optional ByVal MausAufButton As Integer = 0,
             Optional ByVal GALMEVANLogo As Boolean = False) As DialogResult
 
         ' Stays invisible until Shown has sized and centred it, so it never flashes at the
@@ -65,8 +65,7 @@ Public Class Form_MessageBox
         _MessText = BoxText
         SetLabeltext()
 
-        Dim Icon As Icon = Nothing
-        Dim IconTyp As MessageBoxIcon
+        Dim systemIcon As Icon = Nothing
         _Buttons = Buttons
 
         If GALMEVANLogo Then
@@ -75,18 +74,17 @@ Public Class Form_MessageBox
             Box_Icon.Image = My.Resources.Logo_WeldeRio_Rund
             Box_Icon.SizeMode = PictureBoxSizeMode.Zoom
         Else
-            IconTyp = Image
             ' Error, Stop, Warning and Information share enum values with Hand, Exclamation and
             ' Asterisk, so they are covered here too.
-            Select Case IconTyp
+            Select Case Symbol
                 Case MessageBoxIcon.None
-                    Icon = Nothing
-                Case MessageBoxIcon.Hand : Icon = SystemIcons.Hand
-                Case MessageBoxIcon.Question : Icon = SystemIcons.Question
-                Case MessageBoxIcon.Exclamation : Icon = SystemIcons.Exclamation
-                Case MessageBoxIcon.Asterisk : Icon = SystemIcons.Asterisk
+                    systemIcon = Nothing
+                Case MessageBoxIcon.Hand : systemIcon = SystemIcons.Hand
+                Case MessageBoxIcon.Question : systemIcon = SystemIcons.Question
+                Case MessageBoxIcon.Exclamation : systemIcon = SystemIcons.Exclamation
+                Case MessageBoxIcon.Asterisk : systemIcon = SystemIcons.Asterisk
             End Select
-            Box_Icon.BackgroundImage = If(Icon Is Nothing, Nothing, Icon.ToBitmap)
+            Box_Icon.BackgroundImage = If(systemIcon Is Nothing, Nothing, systemIcon.ToBitmap)
         End If
 
         ' Covers all six MessageBoxButtons values. The click handlers below must map each slot to
@@ -153,7 +151,7 @@ Public Class Form_MessageBox
     ''' <summary>
     ''' Mouse and focus can only be set here, once the buttons have screen positions.
     ''' </summary>
-    Private Sub Form_MessageBox_Eingabe_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub Form_MessageBox_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         SetzeFensterPositionUndGrösse()
         If _AnzahlButtons >= _MausAufButton AndAlso _MausAufButton > 0 Then
             Select Case _MausAufButton

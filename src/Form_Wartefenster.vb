@@ -169,8 +169,8 @@ Public Class Form_Wartefenster
 
         Dim labelWidth As Integer = Me.MaximumSize.Width - Box_Icon.Width - 20
 
-        Const FormFlags = TextFormatFlags.TextBoxControl Or TextFormatFlags.WordBreak
-        Dim textSize As Size = TextRenderer.MeasureText(Lbl_Form_Wartefenster_Ausgabe.Text, Lbl_Form_Wartefenster_Ausgabe.Font, New Size(labelWidth, Int32.MaxValue), FormFlags)
+        Const measureFlags = TextFormatFlags.TextBoxControl Or TextFormatFlags.WordBreak
+        Dim textSize As Size = TextRenderer.MeasureText(Lbl_Form_Wartefenster_Ausgabe.Text, Lbl_Form_Wartefenster_Ausgabe.Font, New Size(labelWidth, Int32.MaxValue), measureFlags)
 
         ' Begrenze die Größe des Labels auf die erforderliche Fläche
         Dim newLabelWidth As Integer = Math.Max(textSize.Width, Me.Text_MinimumSize.Width)

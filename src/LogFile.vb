@@ -249,21 +249,21 @@ Module LogFile
                 ' the loaded text.
                 MainInstance.Txb_Log.Text = My.Resources.Info_Please_Wait_Loading_Log_File
 
-                Dim Text As String = Await Task.Run(Function()
-                                                       Using fs As New FileStream(AppData_Log_File_Path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                                                           Using sr As New StreamReader(fs)
-                                                               Dim content As String = sr.ReadToEnd()
-                                                               ' Set on the worker thread. Update_Log_In_Textbox
-                                                               ' later continues from this offset.
-                                                               lastPosition = fs.Position
-                                                               Return content
-                                                           End Using
-                                                       End Using
-                                                   End Function)
+                Dim logText As String = Await Task.Run(Function()
+                                                          Using fs As New FileStream(AppData_Log_File_Path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                                                              Using sr As New StreamReader(fs)
+                                                                  Dim content As String = sr.ReadToEnd()
+                                                                  ' Set on the worker thread. Update_Log_In_Textbox
+                                                                  ' later continues from this offset.
+                                                                  lastPosition = fs.Position
+                                                                  Return content
+                                                              End Using
+                                                          End Using
+                                                      End Function)
 
                 ' When this is awaited from the UI thread, the continuation resumes there, so the
                 ' text box is set on its own thread. The refresh then shows the entries and size.
-                MainInstance.Txb_Log.Text = Text
+                MainInstance.Txb_Log.Text = logText
                 Update_Log_In_Textbox()
                 MainInstance.BeginInvoke(New MethodInvoker(Sub()
                                                                MainInstance.Txb_Log.SelectionStart = MainInstance.Txb_Log.TextLength

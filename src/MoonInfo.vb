@@ -129,12 +129,12 @@ Module MoonInfo
 		Dim suchtiefeTage = 1.5
 		' SearchRiseSet returns Nothing when no event lies within the window, which is handled
 		' below.
-		Dim uhrtzeitAufgang = Astronomy.SearchRiseSet(himmelskoerper, obs, Direction.Rise, startTime, suchtiefeTage, 0)
+		Dim uhrzeitAufgang = Astronomy.SearchRiseSet(himmelskoerper, obs, Direction.Rise, startTime, suchtiefeTage, 0)
 		Dim uhrzeitUntergang = Astronomy.SearchRiseSet(himmelskoerper, obs, Direction.Set, startTime, suchtiefeTage, 0)
 
 		'Zeiten auf gewünschten Tag prüfen und einsetzen
-		If uhrtzeitAufgang IsNot Nothing Then
-			Dim uhrzeitAufgangUtc = uhrtzeitAufgang.ToUtcDateTime()
+		If uhrzeitAufgang IsNot Nothing Then
+			Dim uhrzeitAufgangUtc = uhrzeitAufgang.ToUtcDateTime()
 			Dim uhrzeitAufgangLokal = TimeZoneInfo.ConvertTimeFromUtc(uhrzeitAufgangUtc, TimeZoneInfo.Local)
 			' Only the first rise or set after local midnight is searched. If it falls on the next
 			' local day, for example on the day each month when the moon does not rise, the output
@@ -498,26 +498,26 @@ Module MoonInfo
 
 #Region "Check_Current_Moon_Image_Changes - Function"
 	Public Function Check_Current_Moon_Image_Changes(source As String) As Boolean
-		Dim current_moonImageName As Integer = GetNearestImageAngle_720(CalculateMoonAngle())
+		Dim current_moonImageIndex As Integer = GetNearestImageAngle_720(CalculateMoonAngle())
 		Dim logfile_text As String = "Unchanged"
-		Dim subreturn As Boolean = False
+		Dim imageChanged As Boolean = False
 		' A redraw is reported when the half-degree image index changes or the rotation changes by
 		' a whole rounded degree. The stored values are updated so the next call compares against
 		' these.
-		If current_moonImageName <> App_Json_Config_Manager.Current.Current_Moon_Image_File_Index OrElse
+		If current_moonImageIndex <> App_Json_Config_Manager.Current.Current_Moon_Image_File_Index OrElse
 		 Math.Round(App_Json_Config_Manager.Current.Compare_Last_MoonImage_Moon_Rotation, 0) <> Math.Round(Current_Moon_Information.Rotation, 0) Then
 			' For the source "Minutes_Timer" the log line is still appended, but it only says
 			' "Unchanged" in both branches.
-			If source <> "Minutes_Timer" Then logfile_text = Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_Moon_Image_Changed, "Moon_" & current_moonImageName.ToString("000"), Math.Round(Current_Moon_Information.Rotation, 0).ToString)
-			App_Json_Config_Manager.Current.Current_Moon_Image_File_Index = current_moonImageName
+			If source <> "Minutes_Timer" Then logfile_text = Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_Moon_Image_Changed, "Moon_" & current_moonImageIndex.ToString("000"), Math.Round(Current_Moon_Information.Rotation, 0).ToString)
+			App_Json_Config_Manager.Current.Current_Moon_Image_File_Index = current_moonImageIndex
 			App_Json_Config_Manager.Current.Compare_Last_MoonImage_Moon_Rotation = Current_Moon_Information.Rotation
-			subreturn = True
+			imageChanged = True
 		Else
-			If source <> "Minutes_Timer" Then logfile_text = Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_Moon_Image_Unchanged, "Moon_" & current_moonImageName.ToString("000"), Math.Round(Current_Moon_Information.Rotation, 0).ToString)
+			If source <> "Minutes_Timer" Then logfile_text = Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_Moon_Image_Unchanged, "Moon_" & current_moonImageIndex.ToString("000"), Math.Round(Current_Moon_Information.Rotation, 0).ToString)
 		End If
 		LogZeile = logfile_text
 		Append_Application_LogZeile()
-		Return subreturn
+		Return imageChanged
 	End Function
 #End Region
 

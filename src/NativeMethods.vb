@@ -101,8 +101,8 @@ Module NativeMethods
     Private ReadOnly asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
     Private ReadOnly titleAttr As AssemblyTitleAttribute = CType(Attribute.GetCustomAttribute(asm, GetType(AssemblyTitleAttribute)), AssemblyTitleAttribute)
     Private ReadOnly productAttr As AssemblyProductAttribute = CType(Attribute.GetCustomAttribute(asm, GetType(AssemblyProductAttribute)), AssemblyProductAttribute)
-    Private ReadOnly productcompany As String = Reflection.Assembly.GetExecutingAssembly().GetCustomAttributes(GetType(AssemblyCompanyAttribute), False).Cast(Of AssemblyCompanyAttribute)().FirstOrDefault()?.Company
-    Private ReadOnly attr As AssemblyCopyrightAttribute = CType(Attribute.GetCustomAttribute(Reflection.Assembly.GetExecutingAssembly(), GetType(AssemblyCopyrightAttribute)), AssemblyCopyrightAttribute)
+    Private ReadOnly companyName As String = Reflection.Assembly.GetExecutingAssembly().GetCustomAttributes(GetType(AssemblyCompanyAttribute), False).Cast(Of AssemblyCompanyAttribute)().FirstOrDefault()?.Company
+    Private ReadOnly copyrightAttr As AssemblyCopyrightAttribute = CType(Attribute.GetCustomAttribute(Reflection.Assembly.GetExecutingAssembly(), GetType(AssemblyCopyrightAttribute)), AssemblyCopyrightAttribute)
 
     Public DPIScale As Single = 1.0F
 
@@ -115,8 +115,8 @@ Module NativeMethods
     ''' With no company attribute, Program_Company is "", and Path.Combine skips the empty part, so
     ''' the folders below sit directly under AppData as "Real Moon Phases Wallpapers".
     ''' </summary>
-    Public Program_Company As String = If(productcompany, "")
-    Public Program_Copyright As String = If(attr.Copyright, "")
+    Public Program_Company As String = If(companyName, "")
+    Public Program_Copyright As String = If(copyrightAttr.Copyright, "")
 
     Public Executable_Path As String = Application.ExecutablePath
     Public Executable_Version As String = Application.ProductVersion
@@ -775,10 +775,10 @@ Module NativeMethods
         ' exists.
         If App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer AndAlso Not TaskScheduler.IsExistingMoonPhaseTask Then
 
-            Dim ts2 As TimeSpan = TimeSpan.FromSeconds(App_Timer_RemainingSeconds)
+            Dim remainingTime As TimeSpan = TimeSpan.FromSeconds(App_Timer_RemainingSeconds)
             ' hh in a TimeSpan format is the hours part without days, so 90000 s shows as
             ' 01:00:00.
-            MainInstance.Txb_Update_App_Interval.Text = String.Format(My.Resources.Timer_Update_Minutes, ts2.ToString("hh\:mm\:ss"))
+            MainInstance.Txb_Update_App_Interval.Text = String.Format(My.Resources.Timer_Update_Minutes, remainingTime.ToString("hh\:mm\:ss"))
 
         Else
 
@@ -1145,7 +1145,7 @@ Module NativeMethods
     ''' \\server\share), 1 for fixed drives, 2 for network drives, and 3 for removable, optical, RAM
     ''' and other drives.
     ''' </summary>
-    Public Function IsLANDrive(laufwerk As String) As Integer
+    Public Function GetDriveCategory(laufwerk As String) As Integer
 
         Try
             Dim laufwerkInfo As New IO.DriveInfo(laufwerk)
@@ -1214,7 +1214,7 @@ Module NativeMethods
 
     End Function
     ''' <summary>
-    ''' Empty or blank paths count as available. Only drives that IsLANDrive rates above 1 are
+    ''' Empty or blank paths count as available. Only drives that GetDriveCategory rates above 1 are
     ''' waited for; fixed drives and unknown roots, UNC paths included, pass straight through. False
     ''' only comes after the wait timed out and the error was shown.
     ''' </summary>
@@ -1223,7 +1223,7 @@ Module NativeMethods
         If Not String.IsNullOrWhiteSpace(pfad) Then 'Pfadangabe vorhanden
 
             Dim laufwerk As String = IO.Path.GetPathRoot(pfad)
-            If IsLANDrive(laufwerk) > 1 Then 'kein lokales Laufwerk
+            If GetDriveCategory(laufwerk) > 1 Then 'kein lokales Laufwerk
                 If Not WaitForDrive(laufwerk) Then
                     Using Form_Messagebox As New Form_MessageBox
                         Form_Messagebox.Initialisiere(String.Format(My.Resources.Error_Drive_Not_Available, laufwerk), String.Format(My.Resources.Program_Information_Title, Program_Name), MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1272,8 +1272,8 @@ Module NativeMethods
 
         Dim answer As Boolean = True
         Dim response As DialogResult
-        Using MessageBox As New Form_MessageBox
-            response = MessageBox.Initialisiere(question, Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        Using messageForm As New Form_MessageBox
+            response = messageForm.Initialisiere(question, Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         End Using
         If Not response = DialogResult.Yes Then answer = False
 
@@ -1290,8 +1290,8 @@ Module NativeMethods
 
         Dim answer As Boolean = True
         Dim response As DialogResult
-        Using MessageBox As New Form_MessageBox
-            response = MessageBox.Initialisiere(question, Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        Using messageForm As New Form_MessageBox
+            response = messageForm.Initialisiere(question, Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         End Using
         If Not response = DialogResult.Yes Then answer = False
 
@@ -1360,12 +1360,12 @@ Module NativeMethods
         Dim screenSize As Size = screenBounds.Size
         ' Hole den DPI-Wert des aktuellen Screens
         Using g = MainInstance.CreateGraphics()
-            Dim dpiX = g.DpiX / 96.0F
-            Dim dpiY = g.DpiY / 96.0F
+            Dim scaleX = g.DpiX / 96.0F
+            Dim scaleY = g.DpiY / 96.0F
 
             ' Berechne die tatsächliche Auflösung
-            Dim actualWidth = CInt(screenSize.Width / dpiX)
-            Dim actualHeight = CInt(screenSize.Height / dpiY)
+            Dim actualWidth = CInt(screenSize.Width / scaleX)
+            Dim actualHeight = CInt(screenSize.Height / scaleY)
             Return New Size(actualWidth, actualHeight)
 
         End Using
@@ -1609,15 +1609,15 @@ Module NativeMethods
         Dim controls() As Control = MainInstance.Controls.Find(Control_Name, True)
 
         If controls.Length > 0 Then
-            Dim Current_Control As Control = controls(0)
+            Dim foundControl As Control = controls(0)
 
-            If TypeOf Current_Control Is NumericUpDown Then
+            If TypeOf foundControl Is NumericUpDown Then
                 ' Decimal.ToString uses the current culture, so with German set by
                 ' Set_GUI_Culture, 14.76 comes back as "14,76". CheckBox values come back as
                 ' "True" or "False".
-                Return DirectCast(Current_Control, NumericUpDown).Value.ToString()
-            ElseIf TypeOf Current_Control Is CheckBox Then
-                Return DirectCast(Current_Control, CheckBox).Checked.ToString()
+                Return DirectCast(foundControl, NumericUpDown).Value.ToString()
+            ElseIf TypeOf foundControl Is CheckBox Then
+                Return DirectCast(foundControl, CheckBox).Checked.ToString()
             End If
         End If
         Return "" ' Standardwert zurückgeben, falls das Control nicht existiert
@@ -1628,10 +1628,10 @@ Module NativeMethods
         Dim controls() As Control = MainInstance.Controls.Find(Control_Name, True)
 
         If controls.Length > 0 Then
-            Dim Current_Control As Control = controls(0)
+            Dim foundControl As Control = controls(0)
 
-            If TypeOf Current_Control Is CheckBox Then
-                Return DirectCast(Current_Control, CheckBox).Checked.ToString()
+            If TypeOf foundControl Is CheckBox Then
+                Return DirectCast(foundControl, CheckBox).Checked.ToString()
             End If
         End If
         Return "" ' Standardwert zurückgeben, falls das Control nicht existiert

@@ -964,14 +964,14 @@ Public Module Preview
         'Abrufen der eigentlichen Moon Daten für die Vorschau
         Dim backgroundSize As New Size(Convert.ToInt32(NativeMethods.MainInstance.NuD_Wallpaper_Width.Value), Convert.ToInt32(NativeMethods.MainInstance.NuD_Wallpaper_Height.Value))
 
-        Dim moonAge As Double
+        Dim moonRotation As Double
         Dim moonImageResource As Image
 
         ' Ist die MondPhase aktiviert?
         If NativeMethods.MainInstance.Chb_Moon_Rotation.Checked Then
-            moonAge = Convert.ToDouble(NativeMethods.MainInstance.NuD_Moon_Rotation.Value)
+            moonRotation = Convert.ToDouble(NativeMethods.MainInstance.NuD_Moon_Rotation.Value)
         Else
-            moonAge = MoonInfo.Get_Moon_Rotation()
+            moonRotation = MoonInfo.Get_Moon_Rotation()
         End If
 
         ' Die Mond Resourcen Datei laden/suchen
@@ -981,11 +981,11 @@ Public Module Preview
             moonImageResource = CreateMoonWallpaper.GetMoonImageResource_ByMoonAge_720(Convert.ToDouble(NativeMethods.MainInstance.NuD_Moon_Age.Value))                         ' Manuell gesetztes Bild
             ' The label shows the number of the nearest moon picture with three digits, for
             ' example 7 → "Moon_007".
-            NativeMethods.MainInstance.Lab_Moon.Text = My.Resources.Lab_Moon & " (""Moon_" & CreateMoonWallpaper.GetNearestImagaName_ByMoonAge_720(Convert.ToDouble(NativeMethods.MainInstance.NuD_Moon_Age.Value)).ToString("000") & """):"
+            NativeMethods.MainInstance.Lab_Moon.Text = My.Resources.Lab_Moon & " (""Moon_" & CreateMoonWallpaper.GetNearestImageIndex_ByMoonAge_720(Convert.ToDouble(NativeMethods.MainInstance.NuD_Moon_Age.Value)).ToString("000") & """):"
         Else
             ' Es wird des anktuelle Bild zur anktuellen Mondphasen-Rotation benutzt
             moonImageResource = CreateMoonWallpaper.GetMoonImageResource_ByMoonAge_720(NativeMethods.moon_MinutesTimer.AgeTotalDays)                                                      ' Automatisch gesetztes Bild
-            NativeMethods.MainInstance.Lab_Moon.Text = My.Resources.Lab_Moon & " (""Moon_" & CreateMoonWallpaper.GetNearestImagaName_ByMoonAge_720(NativeMethods.moon_MinutesTimer.AgeTotalDays).ToString("000") & """):"
+            NativeMethods.MainInstance.Lab_Moon.Text = My.Resources.Lab_Moon & " (""Moon_" & CreateMoonWallpaper.GetNearestImageIndex_ByMoonAge_720(NativeMethods.moon_MinutesTimer.AgeTotalDays).ToString("000") & """):"
         End If
 
         ' Eine Mondausnahme ?
@@ -996,7 +996,7 @@ Public Module Preview
         End If
 
         ' Rundung
-        Dim halbY As Integer = Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Size.Value) \ 2
+        Dim halbeMondgroesse As Integer = Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Size.Value) \ 2
 
         If current_Preview_Wallpaper IsNot Nothing Then
             current_Preview_Wallpaper.Dispose()
@@ -1011,11 +1011,11 @@ Public Module Preview
                     Convert.ToInt32(NativeMethods.MainInstance.NuD_Wallpaper_Brightness.Value),                                                                         ' Helligkeit des Hintergrundes
                     Convert.ToInt32(NativeMethods.MainInstance.NuD_Wallpaper_Shadow.Value),                                                                                    ' Schatten des Hintergrundes
                     moonImageResource,                                                                                                                          ' Das Mond Bild
-                    New Point(Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Location_X.Value - halbY), Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Location_Y.Value - halbY)),                                               ' Position des Mondes
+                    New Point(Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Location_X.Value - halbeMondgroesse), Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Location_Y.Value - halbeMondgroesse)),                         ' Position des Mondes
                     Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Size.Value),                                                                                ' Mondgröße
                     Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Brightness.Value),                                                                              ' Mondhelligkeit
                     Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Shadow.Value),                                                                                         ' Mondschatten
-                    moonAge,                                                                                                                                    ' Mondphase
+                    moonRotation,                                                                                                                               ' Mondrotation
                     Convert.ToInt32(NativeMethods.MainInstance.NuD_Moon_Hue.Value))
 
         ' The full-size bitmap is kept in current_Preview_Wallpaper, and the box gets a scaled

@@ -77,11 +77,11 @@ Module WallpaperClassic
 
 
         ' Auswahl Mondrotation (manuell oder berechnet)
-        Dim moonAgeValue As Double
+        Dim moonRotation As Double
         If App_Json_Config_Manager.Current.Default_Moon_Image_Use_Manual_Moon_Rotation Then
-            moonAgeValue = App_Json_Config_Manager.Current.Default_Moon_Image_Manual_Moon_Rotation
+            moonRotation = App_Json_Config_Manager.Current.Default_Moon_Image_Manual_Moon_Rotation
         Else
-            moonAgeValue = Get_Moon_Rotation()
+            moonRotation = Get_Moon_Rotation()
         End If
 
         ' Auswahl Mondbild (Bild oder null)
@@ -109,7 +109,7 @@ Module WallpaperClassic
             App_Json_Config_Manager.Current.Default_Moon_Image_Wallpaper_Brightness, App_Json_Config_Manager.Current.Default_Moon_Image_Wallpaper_Shadow,
             MoonImage, New Point(App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Location_X - App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Size \ 2, App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Location_Y - App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Size \ 2), App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Size,
             App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Brightness, App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Shadow,
-            moonAgeValue, App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Hue)
+            moonRotation, App_Json_Config_Manager.Current.Default_Moon_Image_Moon_Hue)
 
         ' Nothing is logged when rendering returns no bitmap.
         If img IsNot Nothing Then
@@ -129,25 +129,24 @@ Module WallpaperClassic
     Public Sub Copy_Temp_Wallpaper_To_Current_Wallpaper_Image(source As String, image_Path As String)
         Dim logText As String = ""
         ' Pfad zur Ziel-Datei: Wallpaper_Image_Path (z. B. Wallpaper_Image.bmp)
-        Dim sourceFile As String = App_Json_Config_Manager.Current.Wallpaper_Image_Copy_Path
+        Dim targetFile As String = App_Json_Config_Manager.Current.Wallpaper_Image_Copy_Path
 
         Try
             ' Vorhandene Zieldatei ggf. löschen
-            If File.Exists(sourceFile) Then
-                ' sourceFile holds the destination path. It is removed first, then rewritten as
-                ' BMP whatever format image_Path has.
-                File.Delete(sourceFile)
+            If File.Exists(targetFile) Then
+                ' It is removed first, then rewritten as BMP whatever format image_Path has.
+                File.Delete(targetFile)
             End If
 
             ' Bild laden und als Bitmap im festen Pfad speichern
             Using img As Image = Image.FromFile(image_Path)
                 ' Leaving the Using block releases the lock Image.FromFile keeps on image_Path.
-                img.Save(sourceFile, ImageFormat.Bmp)
+                img.Save(targetFile, ImageFormat.Bmp)
             End Using
-            logText = Date.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_And_Saved_Current_Wallpaper, sourceFile)
+            logText = Date.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_And_Saved_Current_Wallpaper, targetFile)
         Catch ex As Exception
             ' Any failure, including one in the delete, is logged instead of thrown.
-            logText = Date.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_And_Saved_Current_Wallpaper_Error, sourceFile)
+            logText = Date.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_And_Saved_Current_Wallpaper_Error, targetFile)
         End Try
         LogZeile = logText
         Append_Application_LogZeile()
@@ -310,7 +309,7 @@ Module WallpaperClassic
     End Function
     Public Function Change_Wallpaper(source As String, direction As Integer) As String
         Dim logText As String = ""
-        Dim logfile As String = ""
+        Dim change_Description As String = ""
         Dim newWallpaper_Name As String = Nothing
         Dim change_Wallapaper_Success As Boolean = False
         Dim background_Image_Changed As Boolean = False
@@ -320,7 +319,7 @@ Module WallpaperClassic
         Temp_Current_Wallpaper_Image_Source_Path = App_Json_Config_Manager.Current.Current_Wallpaper_Image_Source_Path
 
         ' A direction outside 0 to 4 matches no case. The method then logs the undefined-change
-        ' error with an empty log name and returns Nothing.
+        ' error with an empty change description and returns Nothing.
         Select Case direction
             Case 0
                 ' Direction 0 keeps the saved background. If that file is gone, it falls back to
@@ -341,7 +340,7 @@ Module WallpaperClassic
                     background_Image_Changed = True
                 End If
                 change_Wallapaper_Success = True
-                logfile = My.Resources.Log_File_Created_Wallpaper_Default_Image
+                change_Description = My.Resources.Log_File_Created_Wallpaper_Default_Image
             Case 1
                 ' Change wallpaper to previous image in list
                 Dim prev As (NativeMethods.ImageFileInfo, Integer) = GetPreviousWallpaperImage(WallpaperImagesList, App_Json_Config_Manager.Current.Current_Wallpaper_Image_Source_Path)
@@ -355,7 +354,7 @@ Module WallpaperClassic
                 Else
                     change_Wallapaper_Success = False
                 End If
-                logfile = My.Resources.Log_File_Created_Wallpaper_Change_Previous
+                change_Description = My.Resources.Log_File_Created_Wallpaper_Change_Previous
             Case 2
                 ' Change wallpaper to next image in list
                 Dim nextImg As (NativeMethods.ImageFileInfo, Integer) = GetNextWallpaperImage(WallpaperImagesList, App_Json_Config_Manager.Current.Current_Wallpaper_Image_Source_Path)
@@ -369,7 +368,7 @@ Module WallpaperClassic
                 Else
                     change_Wallapaper_Success = False
                 End If
-                logfile = My.Resources.Log_File_Created_Wallpaper_Change_Next
+                change_Description = My.Resources.Log_File_Created_Wallpaper_Change_Next
             Case 3
                 ' Change wallpaper to random image from list
                 Dim rnd As (NativeMethods.ImageFileInfo, Integer) = GetRandomWallpaperImage(WallpaperImagesList, App_Json_Config_Manager.Current.Current_Wallpaper_Image_Source_Path)
@@ -383,7 +382,7 @@ Module WallpaperClassic
                 Else
                     change_Wallapaper_Success = False
                 End If
-                logfile = My.Resources.Log_File_Created_Wallpaper_Change_Random
+                change_Description = My.Resources.Log_File_Created_Wallpaper_Change_Random
             Case 4
                 Dim defaultBgPath As String = ""
                 ' An external user background is used in place, without a temp copy. Resource
@@ -407,22 +406,22 @@ Module WallpaperClassic
                 Else
                     change_Wallapaper_Success = False
                 End If
-                logfile = My.Resources.Log_File_Created_Wallpaper_Change_DefaultMoonWallpaper
+                change_Description = My.Resources.Log_File_Created_Wallpaper_Change_DefaultMoonWallpaper
         End Select
         If change_Wallapaper_Success Then
             If Not background_Image_Changed Then
                 logText = DateTime.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Create_Background_Image_Change_Not_Necessary, Path.GetFileName(Temp_Current_Wallpaper_Image_Source_Path))
             Else
                 If source = My.Resources.Log_File_Timer Then
-                    logText = DateTime.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Create_Background_Image_Change_Timer, logfile, Path.GetFileName(Temp_Current_Wallpaper_Image_Source_Path))
+                    logText = DateTime.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Create_Background_Image_Change_Timer, change_Description, Path.GetFileName(Temp_Current_Wallpaper_Image_Source_Path))
                 ElseIf source = My.Resources.Log_File_Task Then
-                    logText = DateTime.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Create_Background_Image_Change_Task, logfile, Path.GetFileName(Temp_Current_Wallpaper_Image_Source_Path))
+                    logText = DateTime.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Create_Background_Image_Change_Task, change_Description, Path.GetFileName(Temp_Current_Wallpaper_Image_Source_Path))
                 Else
-                    logText = DateTime.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Create_Background_Image_Change_Manual, logfile, Path.GetFileName(Temp_Current_Wallpaper_Image_Source_Path))
+                    logText = DateTime.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Create_Background_Image_Change_Manual, change_Description, Path.GetFileName(Temp_Current_Wallpaper_Image_Source_Path))
                 End If
             End If
         Else
-            logText = DateTime.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_Wallpaper_Change_Error_Undefined, logfile)
+            logText = DateTime.Now & " - " & source & ": " & String.Format(My.Resources.Log_File_Created_Wallpaper_Change_Error_Undefined, change_Description)
         End If
         LogZeile = logText
         Append_Application_LogZeile()

@@ -510,9 +510,9 @@ Public NotInheritable Class Wallpaper_Json_Manager
         Dim offset As String = "0"
         Dim iOffset As Integer = 0
         If (selected_Control <> 1) AndAlso (selected_Control <> 2) AndAlso (selected_Control <> 13) AndAlso (selected_Control <> 14) AndAlso (selected_Control <> 23) Then
-            Dim Form_InputBox As New Form_InputBox
-            offset = Form_InputBox.Initialisiere(My.Resources.Question_Use_Offset_Info, My.Resources.Question_Use_Offset_Title, "0", "", 0)
-            Form_InputBox.Dispose()
+            Dim Form_Input As New Form_InputBox
+            offset = Form_Input.Initialisiere(My.Resources.Question_Use_Offset_Info, My.Resources.Question_Use_Offset_Title, "0", "", 0)
+            Form_Input.Dispose()
         End If
         ' A cancelled or empty input aborts. For checkbox controls the preset "0" lets the call
         ' through.
@@ -854,7 +854,6 @@ Public NotInheritable Class Wallpaper_Json_Manager
         Dim backupFiles As String() = Directory.GetFiles(folderPath, "*.bak", SearchOption.TopDirectoryOnly)
         Dim counter As Integer = 0
         Dim restored As Integer = 0
-        Dim Form_Message As New Form_MessageBox
         For Each backupFile As String In backupFiles
             Try
                 counter += 1
@@ -870,9 +869,9 @@ Public NotInheritable Class Wallpaper_Json_Manager
             End Try
             Application.DoEvents()
         Next
-        Dim Form_MessageBox As New Form_MessageBox
-        Form_MessageBox.Initialisiere(String.Format(My.Resources.Info_Change_All, Str(restored)), String.Format(My.Resources.Program_Information_Title, Program_Title), MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
-        Form_MessageBox.Dispose()
+        Dim Form_Message As New Form_MessageBox
+        Form_Message.Initialisiere(String.Format(My.Resources.Info_Change_All, Str(restored)), String.Format(My.Resources.Program_Information_Title, Program_Title), MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+        Form_Message.Dispose()
     End Sub
 
     ''' <summary>

@@ -39,7 +39,7 @@ Public Class MoonRulesTests
     <InlineData(29.530588, 720)>
     <InlineData(40.0, 720)>
     Public Sub ImageIndex_MapsAgeOntoHalfDegreeFrames(age As Double, expected As Integer)
-        Assert.Equal(expected, CreateMoonWallpaper.GetNearestImagaName_ByMoonAge_720(age))
+        Assert.Equal(expected, CreateMoonWallpaper.GetNearestImageIndex_ByMoonAge_720(age))
     End Sub
 
     <Fact>
