@@ -210,7 +210,7 @@ Public NotInheritable Class App_Json_Config_Manager
     ''' Lädt die Config; bei Fehler oder fehlender Datei wird eine neue Default-Config angelegt
     ''' </summary>
     Public Shared Sub Load(ByVal source As String)
-        Dim LogZeile As String
+        Dim Log_Text As String
 
         ' sicherstellen, dass der Ordner existiert
         If Not IO.Directory.Exists(IO.Path.GetDirectoryName(NativeMethods.AppData_Json_Config_Path)) Then
@@ -268,8 +268,8 @@ Public NotInheritable Class App_Json_Config_Manager
             messageForm.Initialisiere(My.Resources.Error_Config_File_Not_Exists, String.Format(My.Resources.Program_Information_Title, NativeMethods.Program_Name), MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
             messageForm.Dispose()
 
-            LogZeile = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_New_Config, source)
-            NativeMethods.LogZeile = vbCrLf & LogZeile
+            Log_Text = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_New_Config, source)
+            NativeMethods.LogZeile = vbCrLf & Log_Text
             Call LogFile.Append_Application_LogZeile()
             NativeMethods.Clean_Start = True
 
@@ -283,13 +283,13 @@ Public NotInheritable Class App_Json_Config_Manager
     ''' </summary>
     Private Shared Function Load_Internal(ByVal Settings_Path As String) As Boolean
 
-        Dim LogZeile As String
+        Dim Log_Text As String
         ' A missing file is logged and returns False instead of throwing, so Load can still
         ' try the backup.
         If Not IO.File.Exists(Settings_Path) Then
 
-            LogZeile = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_Config_Not_Found, Settings_Path)
-            NativeMethods.LogZeile = vbCrLf & LogZeile
+            Log_Text = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_Config_Not_Found, Settings_Path)
+            NativeMethods.LogZeile = vbCrLf & Log_Text
             Call LogFile.Append_Application_LogZeile()
             Return False
 
@@ -313,8 +313,8 @@ Public NotInheritable Class App_Json_Config_Manager
         ' JSON leaves cfg Nothing too. That counts as a failed load, so Load goes on to the backup.
         If cfg Is Nothing Then
 
-            LogZeile = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_Config_Deserialize_Error, Settings_Path)
-            NativeMethods.LogZeile = vbCrLf & LogZeile
+            Log_Text = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_Config_Deserialize_Error, Settings_Path)
+            NativeMethods.LogZeile = vbCrLf & Log_Text
             Call LogFile.Append_Application_LogZeile()
             Return False
 
@@ -332,7 +332,7 @@ Public NotInheritable Class App_Json_Config_Manager
     ''' </summary>
     Public Shared Sub Save(ByVal source As String)
 
-        Dim LogZeile As String
+        Dim Log_Text As String
         If Not IO.Directory.Exists(NativeMethods.User_AppData_Application_Folder) Then IO.Directory.CreateDirectory(NativeMethods.User_AppData_Application_Folder)
         If NativeMethods.WarteAufLaufwerk(NativeMethods.AppData_Json_Config_Path) Then
 
@@ -379,8 +379,8 @@ Public NotInheritable Class App_Json_Config_Manager
         End If
 
         ' Reached only when the drive check failed or all 100 attempts threw IOException.
-        LogZeile = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_Config_Save_Error, NativeMethods.AppData_Json_Config_Path)
-        NativeMethods.LogZeile = vbCrLf & LogZeile
+        Log_Text = Date.Now & " - " & String.Format(My.Resources.Log_File_Error_Config_Save_Error, NativeMethods.AppData_Json_Config_Path)
+        NativeMethods.LogZeile = vbCrLf & Log_Text
         Call LogFile.Append_Application_LogZeile()
 
     End Sub

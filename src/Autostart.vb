@@ -42,7 +42,7 @@ Module Autostart
                     Process.Start(startInfo)
                 Else
                     Dim myForm As New Form_MessageBox
-                    myForm.Initialisiere($"File not found: {autostartEntryPath}", $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+                    myForm.Initialisiere($"File not found: {autostartEntryPath}", "Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
                     myForm.Dispose()
                     ' No all-users entry is made, so the current user's one is kept.
                     Exit Sub
@@ -64,9 +64,7 @@ Module Autostart
                 shortcutStartupPath = StartupFolder(False) & "\" & Application.ProductName & ".lnk"
                 shortcutTargetPath = Application.ExecutablePath
                 If Not File.Exists(shortcutStartupPath) Then
-                    If Not File.Exists(shortcutStartupPath) Then
-                        CreateShortcut(shortcutStartupPath, shortcutTargetPath, "", Chr(169) & " " & Application.CompanyName, Application.StartupPath)
-                    End If
+                    CreateShortcut(shortcutStartupPath, shortcutTargetPath, "", Chr(169) & " " & Application.CompanyName, Application.StartupPath)
                 End If
                 ' Startup Path for Admin Rights.
                 ' Remove if it exists.
@@ -110,7 +108,7 @@ Module Autostart
             File.Delete(shortcutPath)
         Catch ex As UnauthorizedAccessException
             Dim myForm As New Form_MessageBox
-            myForm.Initialisiere(ex.Message, $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+            myForm.Initialisiere(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
             myForm.Dispose()
         End Try
     End Sub
@@ -133,7 +131,7 @@ Module Autostart
             Return True
         Catch ex As Exception
             Dim myForm As New Form_MessageBox
-            myForm.Initialisiere($"Error in Sub CreateShortcut", $"Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
+            myForm.Initialisiere("Error in Sub CreateShortcut", "Error", MessageBoxButtons.OK, MessageBoxIcon.Information, 0, False)
             myForm.Dispose()
             Return False
         End Try

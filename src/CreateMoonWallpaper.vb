@@ -49,9 +49,6 @@ Module CreateMoonWallpaper
             Dim moonBrightnessFactor As Single = moonBrightness255 / 128.0F
             ' 2. Shadow Funktion
             Dim bgShadow As Single = (backgroundShadow255 - 128) / 255.0F
-            ' The fifth ColorMatrix row adds an offset to each channel. A value of 0 gives about
-            ' -0.50, 128 gives 0, and 255 gives about +0.50 of full scale.
-            Dim moonShadow As Single = (moonShadow255 - 128) / 255.0F
             ' Create empty Bitmap
             Dim wallpaperBitmap As New Bitmap(backgroundSize.Width, backgroundSize.Height, PixelFormat.Format32bppRgb)
             Dim backgroundImage As Image
@@ -108,6 +105,8 @@ Module CreateMoonWallpaper
                     End Using
                     ' Draw Moon if Moon Film present
                     If moonImage IsNot Nothing Then
+                        ' The fifth ColorMatrix row adds an offset to each channel. A value of 0 gives about
+                        ' -0.50, 128 gives 0, and 255 gives about +0.50 of full scale.
                         Dim moonShadowNorm As Single = (moonShadow255 - 128) / 255.0F
                         Dim moonShadowColorMatrix As New ColorMatrix(New Single()() {
                             New Single() {moonBrightnessFactor, 0, 0, 0, 0},
@@ -235,7 +234,7 @@ Module CreateMoonWallpaper
         Else
             moonImage = GetMoonImageResource_ByMoonAge_720(NativeMethods.moon_MinutesTimer.AgeTotalDays)
         End If
-        Dim wallpaper As Bitmap = CreateMoonWallpaperAsBitmap(My.Resources.Log_File_App, backgroundImagePath, NativeMethods.Preview_Flip_Background_Horizontal, NativeMethods.Preview_Flip_Background_Vertical, ImageSize, backgroundBrightness255, backgroundShadow255, moonImage, moonLocation, moonSize, moonBrightness255, moonShadow255, CSng(moonRotation), moonHue255)
+        Dim wallpaper As Bitmap = CreateMoonWallpaperAsBitmap(My.Resources.Log_File_App, backgroundImagePath, NativeMethods.Preview_Flip_Background_Horizontal, NativeMethods.Preview_Flip_Background_Vertical, ImageSize, backgroundBrightness255, backgroundShadow255, moonImage, moonLocation, moonSize, moonBrightness255, moonShadow255, moonRotation, moonHue255)
         If wallpaper IsNot Nothing Then
             ' A failed save keeps the stored path; SaveImageToPath disposes only after a save.
             If Not SaveImageToPath(wallpaper, output_Path) Then

@@ -251,8 +251,7 @@ Public Class DarkRenderer
     ''' </summary>
     Public Shared Sub DropDownPaint(sender As Object, e As PaintEventArgs)
         Dim dd = CType(sender, ToolStripDropDownMenu)
-        Dim bc = dd.BackColor
-        Using b As New SolidBrush(bc)
+        Using b As New SolidBrush(dd.BackColor)
             e.Graphics.FillRectangle(b, dd.ClientRectangle)
         End Using
     End Sub

@@ -296,10 +296,10 @@ Partial Public Class Form_Mainform
     ' The scrollbar's highest reachable Value is Maximum - LargeChange + 1, so LargeChange - 1 is
     ' added back to make maxX itself reachable. For example, a width of 1920 with LargeChange 10
     ' gives Maximum 1929, and the thumb stops at 1920.
-    MainInstance.HScroll_Preview_Moon_Location.Maximum = CInt(maxX + MainInstance.HScroll_Preview_Moon_Location.LargeChange - 1)
+    MainInstance.HScroll_Preview_Moon_Location.Maximum = maxX + MainInstance.HScroll_Preview_Moon_Location.LargeChange - 1
 
     MainInstance.VScroll_Preview_Moon_Location.Minimum = 0
-    MainInstance.VScroll_Preview_Moon_Location.Maximum = CInt(maxY + MainInstance.VScroll_Preview_Moon_Location.LargeChange - 1)
+    MainInstance.VScroll_Preview_Moon_Location.Maximum = maxY + MainInstance.VScroll_Preview_Moon_Location.LargeChange - 1
 
     ' Each of the four controls is clamped into 0..maxX or 0..maxY, so a smaller wallpaper size
     ' cannot leave the moon position outside the image.

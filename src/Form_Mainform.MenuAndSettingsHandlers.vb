@@ -159,7 +159,6 @@ Partial Public Class Form_Mainform
             Else
                 ' Kein Autostart
                 Mnu_Settings_Autostart_All_Users.Checked = False
-                Mnu_Settings_Autostart_All_Users.Checked = False
 
                 Chb_Settings_Autostart_All_Users.Checked = False
                 Chb_Settings_Autostart_Current_User.Checked = False

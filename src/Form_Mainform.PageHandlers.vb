@@ -328,11 +328,10 @@ Partial Public Class Form_Mainform
 
             If IsAdministrator() Then
                 ' Running as administrator:
-                Dim taskname As String = My.Resources.TaskScheduler_Task_Name
                 App_Json_Config_Manager.Current.Timer_Update_Task_Timer_Interval = newValue
                 App_Json_Config_Manager.Save("Nud_Update_Task_Interval_ValueChanged")
                 Set_Task_Timer_Info()
-                Call TaskScheduler.SetCurrentTaskInterval(taskname, App_Json_Config_Manager.Current.Timer_Update_Task_Timer_Interval)
+                Call TaskScheduler.SetCurrentTaskInterval(My.Resources.TaskScheduler_Task_Name, App_Json_Config_Manager.Current.Timer_Update_Task_Timer_Interval)
 
             Else
                 ' Not running as administrator.
@@ -600,7 +599,7 @@ Partial Public Class Form_Mainform
         Else
             ' Make preview visible
             Pan_SelectImages.BringToFront()
-            Pan_Default_Moon_Image.BackgroundImage = DirectCast(My.Resources.Button_Moon, Image)
+            Pan_Default_Moon_Image.BackgroundImage = My.Resources.Button_Moon
 
             Select_Cob_Wallpaper_List_Preview()
             Load_Image_By_Combobox_Index(delayed:=False)

@@ -11,18 +11,18 @@ Partial Public Class Form_Mainform
         ' saves into the app config. The values are saved before the wallpaper is created.
         Save_Values_To_Json(My.Resources.Resources.Log_File_Manual, MainInstance.Cob_Wallpaper_List_Preview.SelectedValue?.ToString())
 
-        Dim LogZeile As String = Nothing
+        Dim Log_Text As String = Nothing
 
         ' An archive image logs the preview source path; the default moon its background path.
         If Not Preview_Shows_Default_Moon_Wallpaper Then
-            LogZeile = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Log_File_Set_Preview_As_Wallpaper, App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path)
+            Log_Text = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Log_File_Set_Preview_As_Wallpaper, App_Json_Config_Manager.Current.Current_Preview_Image_Source_Path)
         Else
-            LogZeile = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Log_File_Set_Preview_As_Wallpaper, App_Json_Config_Manager.Current.Default_Moon_Image_Background_Image_Path)
+            Log_Text = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Log_File_Set_Preview_As_Wallpaper, App_Json_Config_Manager.Current.Default_Moon_Image_Background_Image_Path)
         End If
 
         ' Only this first entry starts with a line break, which separates this action from earlier
         ' log entries.
-        NativeMethods.LogZeile = vbCrLf & LogZeile
+        NativeMethods.LogZeile = vbCrLf & Log_Text
         Append_Application_LogZeile()
         ' Create wallpaper
         If CreateMoonWallpaper.Create_Moon_Wallpaper_From_Preview_And_Save_To_Temp() Then
@@ -31,8 +31,8 @@ Partial Public Class Form_Mainform
             If WallpaperClassic.Set_Wallpaper(App_Json_Config_Manager.Current.Current_Wallpaper_Image_Path) Then
 
                 ' Save as curent wallpaper source image
-                LogZeile = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Log_File_Set_Wallpaper_From_Preview, System.IO.Path.GetFileName(App_Json_Config_Manager.Current.Current_Wallpaper_Image_Path))
-                NativeMethods.LogZeile = LogZeile
+                Log_Text = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Log_File_Set_Wallpaper_From_Preview, System.IO.Path.GetFileName(App_Json_Config_Manager.Current.Current_Wallpaper_Image_Path))
+                NativeMethods.LogZeile = Log_Text
                 Append_Application_LogZeile()
 
                 ' The wallpaper source is replaced only when the preview source file exists.
@@ -43,9 +43,9 @@ Partial Public Class Form_Mainform
                 End If
 
             Else
-                LogZeile = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Error_Set_Wallpaper_Exception, App_Json_Config_Manager.Current.Current_Wallpaper_Image_Path)
+                Log_Text = DateTime.Now & " - " & My.Resources.Resources.Log_File_Manual & ": " & String.Format(My.Resources.Resources.Error_Set_Wallpaper_Exception, App_Json_Config_Manager.Current.Current_Wallpaper_Image_Path)
 
-                NativeMethods.LogZeile = LogZeile
+                NativeMethods.LogZeile = Log_Text
                 Append_Application_LogZeile()
             End If
         End If

@@ -138,7 +138,7 @@ Partial Public Class Form_Mainform
     End Sub
 
     Private Sub Form_Mainform_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Dim LogZeile As String = ""
+        Dim Log_Text As String = ""
         ' Mono raises Load again when ShowInTaskbar recreates the handle (into the tray and back);
         ' Windows raises it once.
         If completedLoadAndShown Then Exit Sub
@@ -160,8 +160,8 @@ Partial Public Class Form_Mainform
                 notice_Window.Dispose()
                 ' The entry reads like "<date time> - <App>: <Restored>". The leading vbCrLf below
                 ' puts it on a new log line.
-                LogZeile = DateTime.Now & " - " & My.Resources.Log_File_App & ": " & My.Resources.Log_File_App_Restored
-                NativeMethods.LogZeile = vbCrLf & LogZeile
+                Log_Text = DateTime.Now & " - " & My.Resources.Log_File_App & ": " & My.Resources.Log_File_App_Restored
+                NativeMethods.LogZeile = vbCrLf & Log_Text
                 LogFile.Append_Application_LogZeile()
                 ' Application.Exit raises FormClosing. With this False, that handler closes
                 ' instead of cancelling and minimizing to the tray.
@@ -173,12 +173,12 @@ Partial Public Class Form_Mainform
             Else
                 ' Log entry for the type of start
                 If NativeMethods.IsAdministrator() Then
-                    LogZeile = DateTime.Now & " - " & My.Resources.Log_File_App & ": " & My.Resources.Log_File_Start_As_Administrator
-                    NativeMethods.LogZeile = vbCrLf & LogZeile
+                    Log_Text = DateTime.Now & " - " & My.Resources.Log_File_App & ": " & My.Resources.Log_File_Start_As_Administrator
+                    NativeMethods.LogZeile = vbCrLf & Log_Text
                     LogFile.Append_Application_LogZeile()
                 Else
-                    LogZeile = DateTime.Now & " - " & My.Resources.Log_File_App & ": " & My.Resources.Log_File_Start_As_User
-                    NativeMethods.LogZeile = vbCrLf & LogZeile
+                    Log_Text = DateTime.Now & " - " & My.Resources.Log_File_App & ": " & My.Resources.Log_File_Start_As_User
+                    NativeMethods.LogZeile = vbCrLf & Log_Text
                     LogFile.Append_Application_LogZeile()
                 End If
 

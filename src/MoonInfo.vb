@@ -225,8 +225,7 @@ Module MoonInfo
 	Public Function MoonIllumination(angleDeg As Double) As Double
 		Dim angleRad As Double = angleDeg * Math.PI / 180
 		' Example values are 0° → 0, 90° → 0.5 and 180° → 1.
-		Dim illumination As Double = (1 - Math.Cos(angleRad)) / 2
-		Return illumination 'Wert zwischen 0 und 1
+		Return (1 - Math.Cos(angleRad)) / 2 'Wert zwischen 0 und 1
 	End Function
 #End Region
 
@@ -355,8 +354,7 @@ Module MoonInfo
 		  moonriseText, moonsetText)
 
 		Dim nearest As Integer = GetNearestImageAngle_720(CalculateMoonAngle)
-		Dim text_next_moon_res_name As String = My.Resources.Txb_Current_Moon_Resource_Name & ": " & nearest.ToString("000")
-		MainInstance.Txb_Current_Moon_Resource_Name.Text = text_next_moon_res_name
+		MainInstance.Txb_Current_Moon_Resource_Name.Text = My.Resources.Txb_Current_Moon_Resource_Name & ": " & nearest.ToString("000")
 		MainInstance.Txb_Current_Moon_Rotation_Angle.Text = My.Resources.Chb_Moon_Rotation & ": " & moon_MinutesTimer.Rotation.ToString("0.00", System.Globalization.CultureInfo.InvariantCulture).Replace(".", ",") & "°"
 	End Sub
 #End Region
@@ -536,8 +534,7 @@ Module MoonInfo
 		' 0..SynodicMonth.
 		If age < 0 Then age += SynodicMonth
 		'Phase als Winkel: 0° = Neumond, 360° = Neumond
-		Dim MoonAngle As Double = (age / SynodicMonth) * 360.0
-		Return MoonAngle
+		Return (age / SynodicMonth) * 360.0
 	End Function
 #End Region
 

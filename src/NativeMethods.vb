@@ -933,7 +933,6 @@ Module NativeMethods
     End Function
     Public Sub Check_Exists_Folders_And_File_Names()
 
-        Dim Form_Messagebox = New Form_MessageBox
         Dim Title As String = ""
         Dim Information As String
 
@@ -951,8 +950,8 @@ Module NativeMethods
                 Catch ex As Exception
                     Title = My.Resources.Error_Folder_Can_Not_Be_Created_Title
                     Information = String.Format(My.Resources.Error_Folder_Cannot_Be_Created_Info, App_Json_Config_Manager.Current.Common_Working_Folder)
-                    Using Form_Messagebox2 As New Form_MessageBox
-                        Form_Messagebox2.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Using Form_Messagebox As New Form_MessageBox
+                        Form_Messagebox.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End Using
                 End Try
             End If
@@ -972,8 +971,8 @@ Module NativeMethods
             If Not Clean_Start Then
                 Title = My.Resources.Error_Wallpaper_Image_Archive_Not_Found_Title
                 Information = String.Format(My.Resources.Error_Wallpaper_Image_Archive_Not_Found_Info, App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive, Current_Wallpaper_Folder)
-                Using Form_Messagebox2 As New Form_MessageBox
-                    Form_Messagebox2.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Using Form_Messagebox As New Form_MessageBox
+                    Form_Messagebox.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End Using
             End If
             App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive = Current_Wallpaper_Folder
@@ -983,8 +982,8 @@ Module NativeMethods
                 Catch ex As Exception
                     Title = My.Resources.Error_Folder_Can_Not_Be_Created_Title
                     Information = String.Format(My.Resources.Error_Folder_Cannot_Be_Created_Info, App_Json_Config_Manager.Current.Common_Wallpaper_Images_Archive)
-                    Using Form_Messagebox2 As New Form_MessageBox
-                        Form_Messagebox2.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Using Form_Messagebox As New Form_MessageBox
+                        Form_Messagebox.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End Using
                 End Try
             End If
@@ -1004,8 +1003,8 @@ Module NativeMethods
             Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), Program_Company, Program_Title, "Common Moon Images")
 
         If Not Directory.Exists(Common_Moon_Images_Folder) OrElse Not WarteAufLaufwerk(Common_Moon_Images_Folder) Then
-            Using Form_Messagebox2 As New Form_MessageBox
-                Form_Messagebox2.Initialisiere(String.Format(My.Resources.Error_Common_Moon_Images_Missing, Common_Moon_Images_Folder), String.Format(My.Resources.Program_Information_Title, Program_Name), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Using Form_Messagebox As New Form_MessageBox
+                Form_Messagebox.Initialisiere(String.Format(My.Resources.Error_Common_Moon_Images_Missing, Common_Moon_Images_Folder), String.Format(My.Resources.Program_Information_Title, Program_Name), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Using
             ' Application.Exit closes the forms but returns, so the remaining checks and the Save
             ' below still run.
@@ -1023,8 +1022,8 @@ Module NativeMethods
             Catch ex As Exception
                 Title = My.Resources.Error_Folder_Can_Not_Be_Created_Title
                 Information = String.Format(My.Resources.Error_Folder_Cannot_Be_Created_Info, Path.GetDirectoryName(App_Json_Config_Manager.Current.Default_Moon_Image_Copy_Path))
-                Using Form_Messagebox2 As New Form_MessageBox
-                    Form_Messagebox2.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Using Form_Messagebox As New Form_MessageBox
+                    Form_Messagebox.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End Using
             End Try
 
@@ -1042,8 +1041,8 @@ Module NativeMethods
             Catch ex As Exception
                 Title = My.Resources.Error_Folder_Can_Not_Be_Created_Title
                 Information = String.Format(My.Resources.Error_Folder_Cannot_Be_Created_Info, Path.GetDirectoryName(App_Json_Config_Manager.Current.Wallpaper_Image_Copy_Path))
-                Using Form_Messagebox2 As New Form_MessageBox
-                    Form_Messagebox2.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Using Form_Messagebox As New Form_MessageBox
+                    Form_Messagebox.Initialisiere(Information, Title, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End Using
             End Try
         End If
@@ -1179,7 +1178,6 @@ Module NativeMethods
 
         'Set maxwaittime if not given
         If maxWaitTime = -1 Then maxWaitTime = (App_Json_Config_Manager.Current.Common_Wait_For_Drive_Availability_Seconds * 1000)
-        Dim endTime As DateTime = Now.AddSeconds(maxWaitTime)
 
         Select Case laufwerkInfo.DriveType
             Case IO.DriveType.NoRootDirectory : laufwerkTyp = My.Resources.Main_DriveType1 'Das Laufwerk ist kein Stammverzeichnis.
@@ -1306,8 +1304,6 @@ Module NativeMethods
         ' The tray icon is disposed before Environment.Exit, which ends the process without the
         ' form's own cleanup and would leave a dead icon in the notification area. If the
         ' launcher is missing, the application keeps running with its tray icon.
-        Dim exePath As String = Application.ExecutablePath
-        Dim startInfo As New ProcessStartInfo With {.FileName = exePath}
         ' Saved before the launcher starts, so the flag is already on disk when the launcher runs.
         App_Json_Config_Manager.Current.Settings_Start_As_Administrator = asAdmin
         App_Json_Config_Manager.Save("RestartApplication")
@@ -2058,7 +2054,6 @@ Module NativeMethods
         ControlToolTip.SetToolTip(MainInstance.Btn_Preview_Refresh_Wallpaper_List, My.Resources.ToolTip_Btn_Update_Wallpaper_List)
         ControlToolTip.SetToolTip(MainInstance.Btn_Reload_Image, My.Resources.ToolTip_Btn_Reload_Image)
         ControlToolTip.SetToolTip(MainInstance.Chb_Integrate_Background_Image, My.Resources.ToolTip_Chb_Select_Background_Image)
-        ControlToolTip.SetToolTip(MainInstance.Btn_Flip_Background_Image_Horizontal, My.Resources.ToolTip_Btn_Flip_Background_Image_Horizontal)
         ControlToolTip.SetToolTip(MainInstance.Btn_Flip_Background_Image_Horizontal, My.Resources.ToolTip_Btn_Flip_Background_Image_Horizontal)
         ControlToolTip.SetToolTip(MainInstance.Btn_Flip_Background_Image_Vertical, My.Resources.ToolTip_Btn_Flip_Background_Image_Vertical)
         ControlToolTip.SetToolTip(MainInstance.NuD_Wallpaper_Brightness, My.Resources.ToolTip_NuD_Wallpaper_Brightness)

@@ -59,9 +59,7 @@ Module TaskScheduler
             End If
 
             ' Haengt die Aufgabentrigger und aktivert die wiederholte Aufgabe
-            Dim dailyTriggerRepeated As DailyTrigger = dailyTrigger
-            ' This is the same object as dailyTrigger, not a copy.
-            With dailyTriggerRepeated
+            With dailyTrigger
 
                 ' Repetitions cover the whole day until the next daily start. For example, an
                 ' interval of 30 minutes gives 48 runs a day.
@@ -79,7 +77,7 @@ Module TaskScheduler
             End With
             ' The daily trigger is always added. Without the interval option it fires once a day
             ' at midnight.
-            td.Triggers.Add(dailyTriggerRepeated)
+            td.Triggers.Add(dailyTrigger)
 
             ' Aktiviert das Aufwachen des Systems
             ' Verwendet eine XPath-Abfrage auf Power-Troubleshooter Event ID 1 (resume from sleep) in Windows Event Log

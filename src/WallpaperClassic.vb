@@ -438,9 +438,7 @@ Module WallpaperClassic
         Dim non_Timed_Name As String = Path.GetFileNameWithoutExtension(newWallpaper_Name) & "+Moon_" & App_Json_Config_Manager.Current.Current_Moon_Image_File_Index.ToString("000") & "+" & My.Resources.Moon_Rotation & "_" & Current_Moon_Information.Rotation.ToString("0.00", Globalization.CultureInfo.InvariantCulture).Replace(".", ",") & ".bmp"
         Dim output_File_Path As String = Path.Combine(AppData_Temp_Path, non_Timed_Name)
 
-        Dim newWallpaperImage As String = Preview.Create_And_Save_Wallpaper_From_JSon(source, output_File_Path, Manuelles_Wallpaper_Update, Show_Default_Moon_Image)
-
-        Return newWallpaperImage
+        Return Preview.Create_And_Save_Wallpaper_From_JSon(source, output_File_Path, Manuelles_Wallpaper_Update, Show_Default_Moon_Image)
     End Function
 
     ''' <summary>
@@ -704,8 +702,7 @@ Module WallpaperClassic
     Public Function Set_Wallpaper(wallpaper As String) As Boolean
         ' Flags 1 Or 2 = 3 write the choice to the user profile and broadcast WM_SETTINGCHANGE, so
         ' running windows are told of the new wallpaper.
-        Dim result As Boolean = SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, wallpaper, SPIF_UPDATEINIFILE Or SPIF_SENDWININICHANGE)
-        Return result
+        Return SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, wallpaper, SPIF_UPDATEINIFILE Or SPIF_SENDWININICHANGE)
 
     End Function
 

@@ -888,7 +888,6 @@ Public NotInheritable Class Wallpaper_Json_Manager
             Try
                 counter += 1
                 MainInstance.Show_Text_In_Disable_GUI_Panel(String.Format(My.Resources.Info_Please_Wait_Changing_Image_Settings_Info, counter, jsonFiles.Count) & " ...", 28)
-                Dim backupFile As String = Path.Combine(Path.GetDirectoryName(jsonFile), $"{Path.GetFileNameWithoutExtension(jsonFile)}.bak")
 
                 Dim jsonObject As JObject = JObject.Parse(File.ReadAllText(jsonFile))
 
