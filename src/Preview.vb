@@ -318,11 +318,11 @@ Public Module Preview
                     ' Farbmatrix für Helligkeit und Offset (Kontrast und Schatten) (vorberechnen)
                     Dim moonOffset255 As Single = (CSng(moonShadow255) - 128.0F) / 255.0F
                     Dim moonMatrix As New ColorMatrix(New Single()() {
-                        New [Single]() {moonBrightness, 0, 0, 0, 0},
-                        New [Single]() {0, moonBrightness, 0, 0, 0},
-                        New [Single]() {0, 0, moonBrightness, 0, 0},
-                        New [Single]() {0, 0, 0, 1, 0},
-                        New [Single]() {moonOffset255, moonOffset255, moonOffset255, 0, 1}})
+                        New Single() {moonBrightness, 0, 0, 0, 0},
+                        New Single() {0, moonBrightness, 0, 0, 0},
+                        New Single() {0, 0, moonBrightness, 0, 0},
+                        New Single() {0, 0, 0, 1, 0},
+                        New Single() {moonOffset255, moonOffset255, moonOffset255, 0, 1}})
 
                     ' an das Brightness Matrix binden
                     Using attributes As New ImageAttributes()
@@ -340,11 +340,11 @@ Public Module Preview
                         ' theta 0 (hue 128) c is 1 and s is 0, so every row reduces to the
                         ' identity and the moon colors stay unchanged.
                         Dim hueMatrix As New ColorMatrix(New Single()() {
-                            New [Single]() {lumR + c * (1 - lumR) + s * (-lumR), lumG + c * (-lumG) + s * (-lumG), lumB + c * (-lumB) + s * (1 - lumB), 0, 0},
-                            New [Single]() {lumR + c * (-lumR) + s * 0.143F, lumG + c * (1 - lumG) + s * 0.140F, lumB + c * (-lumB) + s * (-0.283F), 0, 0},
-                            New [Single]() {lumR + c * (-lumR) + s * (-(1 - lumR)), lumG + c * (-lumG) + s * lumG, lumB + c * (1 - lumB) + s * lumB, 0, 0},
-                            New [Single]() {0, 0, 0, 1, 0},
-                            New [Single]() {0, 0, 0, 0, 1}})
+                            New Single() {lumR + c * (1 - lumR) + s * (-lumR), lumG + c * (-lumG) + s * (-lumG), lumB + c * (-lumB) + s * (1 - lumB), 0, 0},
+                            New Single() {lumR + c * (-lumR) + s * 0.143F, lumG + c * (1 - lumG) + s * 0.140F, lumB + c * (-lumB) + s * (-0.283F), 0, 0},
+                            New Single() {lumR + c * (-lumR) + s * (-(1 - lumR)), lumG + c * (-lumG) + s * lumG, lumB + c * (1 - lumB) + s * lumB, 0, 0},
+                            New Single() {0, 0, 0, 1, 0},
+                            New Single() {0, 0, 0, 0, 1}})
 
                         ' Kombiniere Brightness und Hue
                         Dim finalMatrix As ColorMatrix = MultiplyColorMatrix(moonMatrix, hueMatrix)
@@ -696,10 +696,10 @@ Public Module Preview
 
     Public Sub Preview_Select_First_Wallpaper()
 
-        Dim ereignis_Zeit As String = CStr(System.DateTime.Now) & " - " & My.Resources.Log_File_Manual & ": " & My.Resources.Log_File_Preview_First_Wallpaper
+        Dim Log_Text As String = CStr(System.DateTime.Now) & " - " & My.Resources.Log_File_Manual & ": " & My.Resources.Log_File_Preview_First_Wallpaper
 
         ' Logdatei
-        NativeMethods.LogZeile = vbCrLf & ereignis_Zeit
+        NativeMethods.LogZeile = vbCrLf & Log_Text
         LogFile.Append_Application_LogZeile()
 
         If NativeMethods.WallpaperImagesList.Count > 0 Then
@@ -720,10 +720,10 @@ Public Module Preview
 
     Public Sub Preview_Select_Previous_Wallpaper()
 
-        Dim ereignis_Zeit As String = CStr(System.DateTime.Now) & " - " & My.Resources.Log_File_Manual & ": " & My.Resources.Log_File_Preview_Previous_Wallpaper
+        Dim Log_Text As String = CStr(System.DateTime.Now) & " - " & My.Resources.Log_File_Manual & ": " & My.Resources.Log_File_Preview_Previous_Wallpaper
 
         ' Logdatei
-        NativeMethods.LogZeile = vbCrLf & ereignis_Zeit
+        NativeMethods.LogZeile = vbCrLf & Log_Text
         LogFile.Append_Application_LogZeile()
 
 
@@ -750,9 +750,9 @@ Public Module Preview
 
     Public Sub Preview_Select_Next_Wallpaper()
 
-        Dim ereignis_Zeit As String = CStr(System.DateTime.Now) & " - " & My.Resources.Log_File_Manual & ": " & My.Resources.Log_File_Preview_Next_Wallpaper
+        Dim Log_Text As String = CStr(System.DateTime.Now) & " - " & My.Resources.Log_File_Manual & ": " & My.Resources.Log_File_Preview_Next_Wallpaper
         ' Logdatei
-        NativeMethods.LogZeile = vbCrLf & ereignis_Zeit
+        NativeMethods.LogZeile = vbCrLf & Log_Text
         LogFile.Append_Application_LogZeile()
 
         If NativeMethods.WallpaperImagesList.Count > 0 Then
@@ -776,10 +776,10 @@ Public Module Preview
 
     Public Sub Preview_Select_Last_Wallpaper()
 
-        Dim ereignis_Zeit As String = CStr(System.DateTime.Now) & " - " & My.Resources.Log_File_Manual & ": " & My.Resources.Log_File_Preview_Last_Wallpaper
+        Dim Log_Text As String = CStr(System.DateTime.Now) & " - " & My.Resources.Log_File_Manual & ": " & My.Resources.Log_File_Preview_Last_Wallpaper
 
         ' Logdatei
-        NativeMethods.LogZeile = vbCrLf & ereignis_Zeit
+        NativeMethods.LogZeile = vbCrLf & Log_Text
         LogFile.Append_Application_LogZeile()
 
         If NativeMethods.WallpaperImagesList.Count > 0 Then

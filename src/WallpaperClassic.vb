@@ -665,15 +665,9 @@ Module WallpaperClassic
     ''' last differs because interval jobs are offset by one.
     ''' </summary>
     Public Function Check_Show_Default_Moon_Image() As Boolean
-        Dim result As Boolean
-        If (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer AndAlso App_Json_Config_Manager.Current.Timer_Use_App_Timer_Job = 4) OrElse
+        Return (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.AppTimer AndAlso App_Json_Config_Manager.Current.Timer_Use_App_Timer_Job = 4) OrElse
             (App_Json_Config_Manager.Current.Timer_Use_Timer_Type = NativeMethods.TimerType.TaskTimer AndAlso App_Json_Config_Manager.Current.Timer_Use_Task_Timer_Job = 4) OrElse
-            (App_Json_Config_Manager.Current.Timer_Use_Interval_Timer AndAlso App_Json_Config_Manager.Current.Timer_Use_Interval_Timer_Job = 3) Then
-            result = True
-        Else
-            result = False
-        End If
-        Return result
+            (App_Json_Config_Manager.Current.Timer_Use_Interval_Timer AndAlso App_Json_Config_Manager.Current.Timer_Use_Interval_Timer_Job = 3)
     End Function
     Public Sub Update_Wallpaper_Manual(source As String, image_path As String)
         Set_Windows_Wallpaper(source, image_path, False)
@@ -687,16 +681,16 @@ Module WallpaperClassic
         DeleteOldMoonFiles()
     End Sub
     Public Function Get_Wallpaper() As String
-        Dim function_return As String
+        Dim wallpaperPath As String
         Dim currentWallpaper As New StringBuilder(MAX_PATH)
         ' The buffer capacity (260) is passed as uParam so the call knows the buffer size. Failure
         ' yields "" rather than an exception.
         If SystemParametersInfo(SPI_GETDESKWALLPAPER, CType(currentWallpaper.Capacity, UInt32), currentWallpaper, 0) Then
-            function_return = currentWallpaper.ToString()
+            wallpaperPath = currentWallpaper.ToString()
         Else
-            function_return = ""
+            wallpaperPath = ""
         End If
-        Return function_return
+        Return wallpaperPath
     End Function
 
     Public Function Set_Wallpaper(wallpaper As String) As Boolean
