@@ -105,8 +105,9 @@ Module CreateMoonWallpaper
                     End Using
                     ' Draw Moon if Moon Film present
                     If moonImage IsNot Nothing Then
-                        ' The fifth ColorMatrix row adds an offset to each channel. A value of 0 gives about
-                        ' -0.50, 128 gives 0, and 255 gives about +0.50 of full scale.
+                        ' The fifth ColorMatrix row adds an offset to each channel. A value of
+                        ' 0 gives about -0.50, 128 gives 0, and 255 gives about +0.50 of full
+                        ' scale.
                         Dim moonShadowNorm As Single = (moonShadow255 - 128) / 255.0F
                         Dim moonShadowColorMatrix As New ColorMatrix(New Single()() {
                             New Single() {moonBrightnessFactor, 0, 0, 0, 0},
