@@ -276,9 +276,6 @@ Partial Public Class Form_Mainform
         'If non App related change, check preview for changes
         If isloaded Then
             If Not InternalUpdate Then
-                ' ActiveNumeric is also kept current here because
-                ' Update_HSc_Fast_Setting_Scrollbar reads its Value.
-                ActiveNumeric = CType(sender, NumericUpDown)
                 Check_Preview_Changed()
             End If
         End If

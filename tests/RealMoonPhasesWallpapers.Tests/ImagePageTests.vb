@@ -179,7 +179,7 @@ Public Class ImagePageTests
     End Sub
 
     <Fact>
-    Public Sub WallpaperWidth_AndThePreviewColour_AreSaved()
+    Public Sub WallpaperSize_LeftByTabOrByAClickIntoAnotherBox_AndThePreviewColour_AreSaved()
         Dim run As New ProgramRun()
         Dim app = OpenImagePage(run, "Alpha")
         Try
@@ -187,6 +187,12 @@ Public Class ImagePageTests
             ' Typed again until the start-up's preview work is done and keys reach the page.
             Assert.True(ProgramRun.WaitFor(Function() Click(400, 90) AndAlso ProgramRun.Xdo("key ctrl+a type 800") AndAlso ProgramRun.Xdo("key Tab") AndAlso
                 ProgramRun.WaitFor(Function() CInt(Settings(run)("Common_Wallpaper_Image_Size_Width")) = 800, 5), 90))
+            ' The height typed, then a click into the background brightness box: the height box
+            ' commits after that box is entered, and the fast setting follows the clicked box.
+            Assert.True(Click(548, 90) AndAlso ProgramRun.Xdo("key ctrl+a type 1000") AndAlso Click(698, 90))
+            Assert.True(ProgramRun.WaitFor(Function() CInt(Settings(run)("Common_Wallpaper_Image_Size_Height")) = 1000, 10))
+            Assert.True(ProgramRun.WindowShows("Hintergrundbild - Helligkeit:", 5))
+            Assert.False(app.HasExited)
             Assert.True(ProgramRun.WaitFor(Function() Click(PreviewX, PreviewY, 3) AndAlso Click(PreviewX + 160, PreviewY + 70) AndAlso
                 ProgramRun.WindowShows("OK", 5), 60))
             ' The colour dialog: the red base colour (left of and above its OK button), then OK.
